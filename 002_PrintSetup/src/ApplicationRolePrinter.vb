@@ -1,0 +1,172 @@
+Option Compare Text
+
+Imports C1.C1Preview
+Imports Microsoft.SqlServer.Management.Smo
+Imports S1PrintPreviewControl
+
+Friend NotInheritable Class ApplicationRolePrinter
+    Inherits ReportBuilder
+
+    Private m_RenderHolder As RolePrintPreview.RenderHolder
+
+    ''' <summary>
+    ''' Creates one render area, hands it to the base builder and appends it to the document
+    ''' body, so this role's output lands there.
+    ''' </summary>
+    Friend Sub New(ByVal printDocument As S1PrintDocument, ByVal parentForm As Form, ByVal indexBuilder As PrintIndexBuilder, _
+                   ByVal tocBuilder As TocBuilder)
+        Dim renderArea As New S1RenderArea(printDocument)
+        m_RenderHolder.RenderArea = renderArea
+        Me.Initialize(printDocument, m_RenderHolder.RenderArea, parentForm, indexBuilder, tocBuilder)
+        printDocument.Body.Children.Add(m_RenderHolder.RenderArea)
+    End Sub
+
+    Friend Sub PrintApplicationRole(ByVal role As ApplicationRole, ByVal roleNode As TreeNode)
+        Dim details As PrintGlobals.SortedListHolder
+        Dim nodeText As String
+        Dim routineName As String = LanguageRegistry.DecodeString(757235928, 1)
+        Dim objectText As String
+        Dim rgTextBox As S1RenderGrid
+        Dim eoTypes As ArrayList
+
+        Try
+            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149209535, 6), ObjectPrintPreview.DecodeString(273804306, 4), _
+                LanguageRegistry.DecodeString(757235934, 7))
+
+            eoTypes = New ArrayList
+            nodeText = LanguageRegistry.DecodeString(757235933, 4)
+            objectText = LanguageRegistry.DecodeString(757235931, 2)
+
+            ' PrintGlobals.IsConnected is checked again before each later section; once it is
+            ' True, nothing further is added for this role.
+            If PrintGlobals.IsConnected Then
+                Return
+            End If
+
+            PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS
+            details = PrintGlobals.UserOptions.ObjectDetails.GetDetails(TypeName(role))
+
+            ' PrintOwnedSchemas reads CurrentDatabase, so it must be set before that call.
+            PrintGlobals.CurrentDatabase = role.Parent
+            PrintGlobals.CurrentObject = role
+
+            If PrintGlobals.IsConnected Then
+                Return
+            End If
+
+            rgTextBox = PrintGlobals.CreateRenderGrid(m_RenderHolder.RenderArea)
+            Me.ApplyPageSetup(details.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintOnNewPage))
+
+            Me.RenderTreeNode(roleNode, role, True, nodeText)
+
+            If PrintGlobals.IsConnected Then
+                Return
+            End If
+
+            If details.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintProperties) Then
+                Me.RenderProperties(role)
+            End If
+
+            Try
+                If role.ExtendedProperties.Count > 0 Then
+                    ' A role whose only extended property has this one name prints no
+                    ' extended-property section; any error reading the properties is swallowed
+                    ' so the later sections still print.
+                    If role.ExtendedProperties.Count = 1 And role.ExtendedProperties(0).Name = ObjectPrintPreview.DecodeResourceString(676699346, 8) Then
+                    ElseIf details.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsConnected Then
+                        Me.RenderExtendedProperties(role)
+                    End If
+                End If
+            Catch ex As Exception
+            End Try
+
+            If details.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintDependencies) And Not PrintGlobals.IsConnected Then
+                Me.RenderDependencies(role)
+            End If
+
+            If details.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintSecurables) And Not PrintGlobals.IsConnected Then
+                Me.RenderPermissionList(role.EnumObjectPermissions())
+            End If
+
+            If details.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintOwnedSchemas) And Not PrintGlobals.IsConnected Then
+                PrintOwnedSchemas(role)
+            End If
+
+            Me.AppendLine(LanguageRegistry.DecodeString(757235930, 3))
+            PrintGlobals.InitializeSettings()
+            role = Nothing
+
+            rgTextBox = Nothing
+            Me.AppendLine(LanguageRegistry.DecodeString(757235934, 7))
+
+        Catch objException As Exception
+
+            ' Errors are logged under routineName and not rethrown, so a failure ends only
+            ' this role's output.
+            PrintGlobals.LogError(objException, routineName)
+
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' Lists the schemas in the current database whose owner is this role.
+    ''' </summary>
+    Private Sub PrintOwnedSchemas(ByVal role As ApplicationRole)
+        Dim ownedSchemas As Collection
+        Dim ownedSchema As Schema
+        Dim routineName As String = LanguageRegistry.DecodeString(757235930, 3)
+        Dim schemaRows As DataTable
+
+        Try
+            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149209532, 5), EncodedStrings.LookupString(1149209491, 2), _
+                LanguageRegistry.DecodeString(757235928, 1))
+
+            ownedSchemas = New Collection
+
+            If PrintGlobals.IsConnected Then
+                Return
+            End If
+
+            Me.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, _
+                PrintPreviewBuilder2.DecodeString(1710164137, 8), New Object() {}))
+
+            ' Schemas come back sorted by name, and the Collection keeps insertion order, so
+            ' owned schemas print alphabetically.
+            schemaRows = PrintGlobals.CurrentDatabase.EnumObjects(DatabaseObjectTypes.Schema, Microsoft.SqlServer.Management.Smo.SortOrder.Name)
+
+            For Each schemaRow As DataRow In schemaRows.Rows
+                ' Resolves the Schema object by calling a member of the database's Schemas
+                ' collection with a value from this row.
+                ownedSchema = CType(CallByName(PrintGlobals.CurrentDatabase.Schemas, LanguageRegistry.DecodeString(757236568, 5), CallType.Get, _
+                    schemaRow(ObjectPrintPreview.DecodeResourceString(676699786, 5))), Schema)
+                ' Option Compare Text makes this owner match case-insensitive.
+                If ownedSchema.Owner = role.Name Then
+                    Try
+                        ' The collection is keyed by schema name, so a repeated name makes Add
+                        ' throw; the empty Catch drops it and each schema is listed once.
+                        ownedSchemas.Add(ownedSchema, ownedSchema.Name)
+                    Catch ex As Exception
+                    End Try
+                End If
+            Next
+
+            ' With no owned schemas, only the header text is added.
+            If ownedSchemas.Count = 0 Then
+                Me.AddHeaderText()
+            Else
+                For Each ownedSchema In ownedSchemas
+                    Me.CreateUnitObject(ownedSchema.Name, CType(ViewPrinter.ResolveText(1555217923, 4), Unit))
+                Next
+            End If
+
+            PrintGlobals.InitializeSettings()
+
+        Catch objException As Exception
+
+            PrintGlobals.LogError(objException, routineName)
+
+        End Try
+
+    End Sub
+End Class

@@ -1,0 +1,273 @@
+Option Compare Text
+
+Imports Microsoft.SqlServer.Management.Smo
+
+''' <summary>
+''' Lays out one user-defined function in the shared render area, one section per detail level the
+''' user has enabled.
+''' </summary>
+Friend NotInheritable Class ObjectDetailsPrintForm
+    Inherits ReportBuilder
+
+    Private holder As RolePrintPreview.RenderHolder
+
+#Region "Constructors - Initialization"
+
+    ' *******************************************************************
+    '
+    '   New
+    '
+    ' *******************************************************************
+    Friend Sub New(ByVal document As S1PrintPreviewControl.S1PrintDocument, ByVal parentForm As Form, ByVal indexBuilder As PrintIndexBuilder, ByVal tocBuilder As TocBuilder)
+
+        Dim area As S1PrintPreviewControl.S1RenderArea
+
+        area = New S1PrintPreviewControl.S1RenderArea(document)
+
+        ' The render area is created before Initialize, which receives it, and is only then added
+        ' to the document body.
+        holder.RenderArea = area
+
+        Me.Initialize(document, holder.RenderArea, parentForm, indexBuilder, tocBuilder)
+
+        document.Body.Children.Add(holder.RenderArea)
+
+    End Sub
+
+#End Region
+
+#Region "Report Functions"
+    ' *******************************************************************
+    '
+    '   PrintUserFunction
+    '
+    ' *******************************************************************
+    Friend Sub PrintUserFunction(ByVal userFunction As UserDefinedFunction, ByVal node As TreeNode)
+
+        Dim procName As String = LanguageRegistry.DecodeString(757235934, 7)
+
+        Dim section As PrintGlobals.SortedListHolder
+
+        Dim fontItem As S1PrintPreviewControl.clsFontItem
+        Dim grid As S1PrintPreviewControl.S1RenderGrid
+        Dim items As ArrayList
+        Dim objectType As String
+        Dim objectTypes As String
+
+        Try
+
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207728, 7), ObjectPrintPreview.DecodeString(273804308, 2), LanguageRegistry.DecodeString(757235930, 3))
+
+            items = New ArrayList
+
+            objectType = LanguageRegistry.DecodeString(757235928, 1)
+            objectTypes = LanguageRegistry.DecodeString(757235935, 6)
+
+            If PrintGlobals.IsConnected Then
+                Return
+            End If
+
+            PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS
+
+            ' Options are keyed by the runtime type name of the SMO object, so every
+            ' UserDefinedFunction shares one entry.
+            section = PrintGlobals.UserOptions.Sections.GetEntry(TypeName(userFunction))
+
+            ' These globals are set before any of the rendering calls below.
+            PrintGlobals.CurrentDatabase = userFunction.Parent
+
+            PrintGlobals.CurrentObject = userFunction
+
+            ' IsConnected is checked again between stages, so the work stops at the next check
+            ' once it turns True.
+            If PrintGlobals.IsConnected Then
+                Return
+            End If
+
+            grid = PrintGlobals.CreateRenderGrid(holder.RenderArea)
+
+            ' Starts the function on a new page only when the user enabled that detail level.
+            Me.ApplyPageSetup(section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintOnNewPage))
+
+            Me.RenderTreeNode(node, userFunction, True, objectType)
+
+            If PrintGlobals.IsConnected Then
+                Return
+            End If
+
+            If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintProperties) Then
+                Me.RenderProperties(userFunction)
+            End If
+
+            ' Errors while reading extended properties are ignored, so the later sections still
+            ' print.
+            Try
+                If userFunction.ExtendedProperties.Count > 0 Then
+                    ' With Option Compare Text this name test ignores case; a lone property with
+                    ' this name is not printed.
+                    If Not (userFunction.ExtendedProperties.Count = 1 And userFunction.ExtendedProperties(0).Name = ObjectPrintPreview.DecodeResourceString(676699355, 1)) Then
+                        If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsConnected Then
+                            Me.RenderExtendedProperties(userFunction)
+                        End If
+                    End If
+                End If
+            Catch ex As Exception
+            End Try
+
+            ' TextHeader and TextBody are joined to give the complete function text.
+            If userFunction.Properties(EncodedStrings.LookupString(1149208886, 0)).ToString() <> LanguageRegistry.DecodeString(757235934, 7) Then
+                Me.PrintScript(userFunction.TextHeader & userFunction.TextBody)
+            End If
+
+            ' System functions get a parameter table; other functions get permissions and
+            ' dependencies instead.
+            If userFunction.IsSystemObject Then
+                Me.PrintFunctionParameters(userFunction)
+            Else
+                If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintPermissions) And Not PrintGlobals.IsConnected Then
+                    Me.RenderPermissionList(userFunction.EnumObjectPermissions())
+                End If
+
+                If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintDependencies) And Not PrintGlobals.IsConnected Then
+                    Me.RenderDependencies(userFunction)
+                End If
+            End If
+
+            Me.AppendLine(LanguageRegistry.DecodeString(757235932, 5))
+            PrintGlobals.InitializeSettings()
+            userFunction = Nothing
+
+            grid = Nothing
+            fontItem = Nothing
+
+            Me.AppendLine(LanguageRegistry.DecodeString(757235921, 8))
+        Catch ex As Exception
+            ' Errors are logged under procName and not rethrown, so the caller carries on.
+            PrintGlobals.LogError(ex, procName)
+        End Try
+
+    End Sub
+
+    ' *******************************************************************
+    '
+    '   PrintFunctionParameters
+    '
+    ' *******************************************************************
+    Friend Sub PrintFunctionParameters(ByVal userFunction As UserDefinedFunction)
+
+        Dim procName As String = LanguageRegistry.DecodeString(757235934, 7)
+
+        Dim grid As S1PrintPreviewControl.S1RenderGrid
+        Dim currentGrid As S1PrintPreviewControl.S1RenderGrid
+        Dim param As Parameter
+        Dim valueText As String
+        Dim fontItem As S1PrintPreviewControl.clsFontItem
+        Dim sorted As System.Collections.SortedList
+        Dim caption As String
+        Dim typeText As String
+        Dim baseTypeName As String
+
+        Try
+
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207734, 1), EncodedStrings.LookupString(1149207688, 0), LanguageRegistry.DecodeString(757235929, 0))
+
+            sorted = New SortedList
+
+            caption = LanguageRegistry.DecodeString(757235921, 8)
+
+            If PrintGlobals.IsConnected Then
+                Return
+            End If
+
+            MyBase.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, LanguageRegistry.DecodeString(757238673, 6)))
+
+            grid = PrintGlobals.CreateRenderGrid(holder.RenderArea)
+
+            currentGrid = grid
+
+            valueText = LanguageRegistry.DecodeString(757235932, 5)
+
+            typeText = LanguageRegistry.DecodeString(757235931, 2)
+
+            ' Each parameter adds its name cell, its type and default cells, then a new grid row.
+            For Each param In userFunction.Parameters
+
+                PrintPreviewHelper.AppendCellText(currentGrid, New String() {param.Name}, 497, 456)
+
+                ' A form message is shown unless the parameter's DefaultValue differs from the
+                ' value compared below.
+                valueText = PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, ViewPrinter.ResolveText(1555217287, 8))
+
+                If param.DefaultValue <> LanguageRegistry.DecodeString(757235934, 7) Then
+                    valueText = param.DefaultValue
+                End If
+
+                typeText = param.DataType.Name
+                baseTypeName = param.DataType.Name
+
+                ' Option Compare Text makes these type-name tests ignore case; only these three
+                ' types get MaximumLength appended.
+                If baseTypeName = ViewPrinter.ResolveText(1555217403, 8) OrElse baseTypeName = LanguageRegistry.DecodeString(757238666, 8) OrElse baseTypeName = LanguageRegistry.DecodeString(757238653, 1) Then
+                    typeText = typeText & ViewPrinter.ResolveText(1555218124, 3) & param.DataType.MaximumLength.ToString & PrintPreviewBuilder2.DecodeString(1710164082, 6)
+                End If
+
+                PrintPreviewHelper.AppendCellText(currentGrid, New String() {typeText, valueText}, 749, 724)
+
+                PrintPreviewBuilder2.InsertGridRow(currentGrid, 731, 765)
+            Next
+
+            ' The grid joins the render area only after every row is filled; an exception in the
+            ' loop leaves it out.
+            holder.RenderArea.Children.Add(grid)
+            PrintGlobals.InitializeSettings()
+
+            currentGrid = Nothing
+            PrintGlobals.InitializeSettings()
+
+            grid = Nothing
+            fontItem = Nothing
+
+            Me.AppendLine(LanguageRegistry.DecodeString(757235931, 2))
+        Catch ex As Exception
+            PrintGlobals.LogError(ex, procName)
+        End Try
+
+    End Sub
+
+    ' *******************************************************************
+    '
+    '   PrintScript
+    '
+    ' *******************************************************************
+    Private Sub PrintScript(ByVal script As String)
+
+        Dim procName As String = LanguageRegistry.DecodeString(757235928, 1)
+
+        Dim objectType As String
+        Dim caption As String
+
+        Try
+
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207731, 4), EncodedStrings.LookupString(1149207146, 6), LanguageRegistry.DecodeString(757235934, 7))
+
+            objectType = LanguageRegistry.DecodeString(757235930, 3)
+            caption = LanguageRegistry.DecodeString(757235921, 8)
+
+            If PrintGlobals.IsConnected Then
+                Return
+            End If
+
+            MyBase.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, ObjectPrintPreview.DecodeResourceString(676699629, 5)))
+
+            ' The heading above is rendered first, so it precedes the script text.
+            Me.RenderSourceScript(script, True)
+            PrintGlobals.InitializeSettings()
+        Catch ex As Exception
+            PrintGlobals.LogError(ex, procName)
+        End Try
+
+    End Sub
+
+#End Region
+
+End Class

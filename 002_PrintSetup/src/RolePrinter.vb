@@ -1,0 +1,155 @@
+Option Compare Text
+Option Explicit On
+Option Infer On
+Option Strict On 'On
+
+Imports System.Collections
+Imports System.Windows.Forms
+
+Imports C1.C1Preview
+Imports C1.C1Report
+
+Imports Microsoft.Win32
+
+Imports S1PrintPreviewControl
+
+Imports Microsoft
+Imports Microsoft.SqlServer
+Imports Microsoft.SqlServer.Management
+Imports Microsoft.SqlServer.Management.Smo
+Imports Microsoft.SqlServer.Management.Common
+
+''' <summary>
+''' Prints a single server role into the render area that the constructor adds to the preview
+''' document.
+''' </summary>
+Friend NotInheritable Class RolePrinter
+    Inherits ReportBuilder
+
+    Private areaHolder As RolePrintPreview.RenderHolder
+
+    'Función: New
+    'Objetivo: Constructor
+    'Parámetros: Doc: Documento a donde se van a añadir las páginas
+    '                Frm: Formulario de reporteo
+    '                oParamSrv: Parámetros sobre el reporteo
+    Friend Sub New(ByVal Doc As S1PrintPreviewControl.S1PrintDocument, _
+                                    ByVal Frm As System.Windows.Forms.Form, _
+                    ByVal oParamSrv As PrintIndexBuilder, _
+                    ByVal oGeneradorSQL As TocBuilder)
+
+        ' The render area must exist before Initialize, which receives it.
+        areaHolder.RenderArea = New S1PrintPreviewControl.S1RenderArea(Doc)
+        Initialize(Doc, areaHolder.RenderArea, Frm, oParamSrv, oGeneradorSQL)
+
+        'Añadimos el area de render al documento de preview
+        ImageResources.GetDocumentChildren(ServerPrintReport.GetDocumentBody(Doc, 731, 660), 752, 655).Add(areaHolder.RenderArea)
+    End Sub
+
+    'Función: PrintServerRole
+    'Objetivo: Generar el informe de un rol de servidor
+    'Parámetros: dbSLRole: Rol de servidor
+    '                ContainerNode: Carpeta del treeview que contendrá el rol
+    Friend Sub PrintServerRole(ByVal dbSLRole As Microsoft.SqlServer.Management.Smo.ServerRole, ByVal ContainerNode As TreeNode)
+        Dim SourceProc As String = LanguageRegistry.DecodeString(757235930, 3)
+        Dim rfHeasderStyle As S1RenderGrid
+        Dim paramsDetails As PrintGlobals.SortedListHolder
+        Dim style As clsFontItem
+        Dim strTitle As String
+
+        Try
+            PrintGlobals.Logger.WriteEntry(EncodedStrings.LookupString(1149207277, 4), ObjectPrintPreview.DecodeString(273804309, 3), LanguageRegistry.DecodeString(757235929, 0))
+            Dim htSLpermisos As New ArrayList
+
+            strTitle = LanguageRegistry.DecodeString(757235921, 8)
+            PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS
+
+            'Obtener los parámetros del informe
+            paramsDetails = PrintGlobals.UserOptions.ObjectDetails.GetDetails(PrintPreviewHelper.GetTypeName(dbSLRole, 1013, 955))
+
+            PrintGlobals.CurrentDatabase = Nothing
+            PrintGlobals.CurrentObject = dbSLRole
+            ' Returning here leaves CurrentDatabase and CurrentObject as just set, prints
+            ' nothing, and skips InitializeSettings.
+            If PrintGlobals.IsConnected Then Exit Sub
+
+            rfHeasderStyle = PrintGlobals.CreateRenderGrid(areaHolder.RenderArea)
+
+            'Si hay que imprimir el objeto en una nueva página
+            Call ApplyPageSetup(paramsDetails.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintOnNewPage))
+
+            Call RenderTreeNode(ContainerNode, dbSLRole, True, strTitle)
+
+            'Si hay que añadir los roles que forman parte de este rol
+            If paramsDetails.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintMembers) And (Not PrintGlobals.IsConnected) Then
+                ' IsConnected is checked again because the member list is skipped if it has
+                ' become true since the first check; And still evaluates both sides.
+                Call AddServerRoleMember(dbSLRole)
+            End If
+
+            'Añadimos las propiedades
+            If paramsDetails.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintProperties) Then
+                Call RenderProperties(dbSLRole)
+            End If
+
+            Call AppendLine(LanguageRegistry.DecodeString(757235935, 6))
+            PrintGlobals.InitializeSettings()
+            ' Clearing a ByVal parameter affects only this local copy, not the caller's
+            ' reference.
+            dbSLRole = Nothing
+
+            rfHeasderStyle = Nothing
+
+            style = Nothing
+            Call AppendLine(LanguageRegistry.DecodeString(757235932, 5))
+
+        Catch ex As Exception
+            ' Errors are logged and not rethrown, so the caller gets no signal; the remaining
+            ' steps, including InitializeSettings, are skipped.
+            PrintGlobals.LogError(ex, SourceProc)
+        End Try
+
+    End Sub
+
+    'Función: AddServerRoleMember
+    'Objetivo: Añadir al informe los miembros de un rol de servidor
+    'Parámetros: dbLoginRole: Rol de servidor del cual hay que imprimir el listado de miembros
+    Private Sub AddServerRoleMember(ByVal dbLoginRole As ServerRole)
+        Dim memberRolesBD As Collections.Specialized.StringCollection
+        Dim numberRoles As Integer
+        Dim rofBanner As RenderObject
+        Dim row As Integer
+        Dim SourceProc As String = LanguageRegistry.DecodeString(757235928, 1)
+
+        Try
+            PrintGlobals.Logger.WriteEntry(EncodedStrings.LookupString(1149207275, 2), PrintPreviewBuilder2.DecodeString(1710165944, 3), LanguageRegistry.DecodeString(757235933, 4))
+            If PrintGlobals.IsConnected Then Exit Sub
+
+            Call RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, LanguageRegistry.DecodeString(757238067, 6), New Object() {}))
+
+            memberRolesBD = ViewPrinter.GetRoleMembers(dbLoginRole, 955, 944)
+
+            'Obtenemos si existen miembros
+            If ServerPrintReport.GetCount(memberRolesBD, 694, 651) = 0 Then
+                ' An empty member list gets this text instead of any member rows.
+                Call AddHeaderText()
+            Else
+                ' Upper bound of the loop is one less than the member count, for example 3
+                ' members give rows 0 to 2; an empty list never gets here.
+                numberRoles = ServerPrintReport.GetCount(memberRolesBD, 545, 540) - 1
+                For row = 0 To numberRoles
+                    rofBanner = CreateUnitObject(PrintPreviewHelper.GetStringAt(memberRolesBD, row, 133, 200), ApplicationRolePrinter.ToUnit(ViewPrinter.ResolveText(1555217925, 2), 943, 1020))
+
+                    ' Each member's render object is registered under that member's own string
+                    ' from the same row.
+                    Call RegisterRenderObject(PrintPreviewHelper.GetStringAt(memberRolesBD, row, 677, 744), rofBanner)
+                Next
+            End If
+
+            ' Only reached when every member was added without an exception.
+            PrintGlobals.InitializeSettings()
+        Catch ex As Exception
+            PrintGlobals.LogError(ex, SourceProc)
+        End Try
+    End Sub
+End Class
