@@ -9,7 +9,7 @@ Public Module BasPrintPreviewMain
     Friend Workspace As New TraceLogger
     Friend IsInitialized As Boolean
     Friend PrintGraphics As Graphics
-    Friend Culture As New CultureInfo(clsFonts.DecryptString(2079971311, 2))
+    Friend Culture As CultureInfo = clsFonts.GetCulture(clsFonts.DecryptString(2079971311, 2))
     Friend Declare Function ShellExecuteA Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
 
     Function IsAlpha(ByVal strToCheck As String) As Boolean
@@ -94,11 +94,12 @@ Public Module BasPrintPreviewMain
     End Enum
 
     Enum enOutlineKind
-        Connection = 1
+        ConnectingLine = 1
         Open = 2
         Closed = 3
-        [End] = 4
+        EndOutline = 4
         None = 5
+        OutlineArrow = 6
     End Enum
 
 End Module

@@ -596,7 +596,7 @@ Public Class S1PrintDocument
                     End If
                     ' Some Render Styles override.
                     Select Case objFonts.ColorUsing
-                        Case clsFonts.enColorUsing.Printer
+                        Case enColorUsing.PRINTER_FONTS_AND_COLORS
                             If oFontItem.Background = "White" Or oFontItem.Background = "WhiteSmoke" Or oFontItem.Background = "Snow" _
                                Or oFontItem.Background = "GhostWhite" Or oFontItem.Background = "FloralWhite" Then
                                 .BackColor = System.Drawing.Color.Transparent
@@ -612,7 +612,7 @@ Public Class S1PrintDocument
                             .TextColor = Me.TranslateColor(oFontItem.Foreground)
                     End Select
                     Select Case objFonts.ColorUsing
-                        Case clsFonts.enColorUsing.Printer
+                        Case enColorUsing.PRINTER_FONTS_AND_COLORS
                             If oFontItem.Foreground = "White" Or oFontItem.Foreground = "WhiteSmoke" Or oFontItem.Foreground = "Snow" _
                                Or oFontItem.Foreground = "GhostWhite" Or oFontItem.Foreground = "FloralWhite" Then
                                 .TextColor = Me.TranslateColor(oBodyFont.Foreground)

@@ -260,5 +260,33 @@ Public Class S1RenderArea
 #End Region
 
 
+    Friend Shared Sub CloseTraceListener(ByVal listener As TextWriterTraceListener, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 47
+        Loop
+        listener.Close()
+    End Sub
+
+    Friend Shared Function FormatDateTime(ByVal value As Date, ByVal key1 As Integer, ByVal key2 As Integer) As String
+        Do Until (key2 Xor key1) = 14
+        Loop
+        Return value.ToString()
+    End Function
+
+    Friend Shared Function GetCurrentTime(ByVal key1 As Integer, ByVal key2 As Integer) As Date
+        Do Until (key2 Xor key1) = 2
+        Loop
+        Return Now
+    End Function
+
+    Friend Shared Function GetStyleOffsets(ByVal source As Style, ByVal key1 As Integer, ByVal key2 As Integer) As Offsets
+        Do
+            Select Case key2 Xor key1
+                Case 1
+                    Return source.Padding
+                Case 2
+                    Return source.Spacing
+            End Select
+        Loop
+    End Function
 End Class
 End Namespace

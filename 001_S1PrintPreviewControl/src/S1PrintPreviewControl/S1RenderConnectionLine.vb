@@ -61,6 +61,24 @@ Namespace S1PrintPreviewControl
 			Friend FileListener As TextWriterTraceListener
 		End Structure
 
+		Friend Shared Function IsSwitchEnabled(ByVal switch As BooleanSwitch, ByVal key1 As Integer, ByVal key2 As Integer) As Boolean
+			Do Until (key2 Xor key1) = 47
+			Loop
+			Return switch.Enabled
+		End Function
+
+		Friend Shared Function ResolveColor(ByVal key1 As Integer, ByVal key2 As Integer) As Color
+			Do
+				Select Case key2 Xor key1
+					Case 114
+						Return Color.White
+					Case 115
+						Return Color.Transparent
+					Case 118
+						Return Color.Black
+				End Select
+			Loop
+		End Function
 	End Class
 
 End Namespace

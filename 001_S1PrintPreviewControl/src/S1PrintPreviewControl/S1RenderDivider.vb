@@ -72,5 +72,29 @@ Public Class S1RenderDivider
 		End Get
 	End Property
 
+	Friend Shared Function GetFontHeight(ByVal font As Font, ByVal graphics As Graphics, ByVal key1 As Integer, ByVal key2 As Integer) As Single
+		Do Until (key2 Xor key1) = 36
+		Loop
+		Return font.GetHeight(graphics)
+	End Function
+
+	Friend Shared Function ParseByte(ByVal text As String, ByVal key1 As Integer, ByVal key2 As Integer) As Byte
+		Do Until (key2 Xor key1) = 104
+		Loop
+		Return Byte.Parse(text)
+	End Function
+
+	Friend Shared Sub SetParenTag(ByVal document As S1PrintDocument, ByVal value As String, ByVal key1 As Integer, ByVal key2 As Integer)
+		Do
+			Select Case key2 Xor key1
+				Case 75
+					document.TagOpenParen = value
+					Return
+				Case 76
+					document.TagCloseParen = value
+					Return
+			End Select
+		Loop
+	End Sub
 End Class
 End Namespace

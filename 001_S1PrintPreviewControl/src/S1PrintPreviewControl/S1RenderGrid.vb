@@ -464,5 +464,40 @@ Public Class S1RenderGrid
     End Property
 
 
+    Private Shared staticsInitialized As Boolean
+
+    ''' <summary>
+    ''' Runs once per application domain: answers a request for this library's own assembly name
+    ''' with this assembly.
+    ''' </summary>
+    Friend Shared Sub InitializeStatics()
+        If staticsInitialized Then Return
+        staticsInitialized = True
+        AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveLibraryAssembly
+    End Sub
+
+    Private Shared Function ResolveLibraryAssembly(ByVal sender As Object, ByVal args As ResolveEventArgs) As System.Reflection.Assembly
+        Dim thisAssembly As System.Reflection.Assembly = S1RenderSourceCode.GetCurrentAssembly(0, 0)
+        If args.Name = thisAssembly.FullName Then Return thisAssembly
+        Return Nothing
+    End Function
+
+    Friend Shared Sub PumpMessages(ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 67
+        Loop
+        Application.DoEvents()
+    End Sub
+
+    Friend Shared Function GetFragmentChildren(ByVal fragment As RenderFragment, ByVal key1 As Integer, ByVal key2 As Integer) As RenderFragmentCollection
+        Do Until (key2 Xor key1) = 110
+        Loop
+        Return fragment.Children
+    End Function
+
+    Friend Shared Function GetFragmentIndex(ByVal fragment As RenderFragment, ByVal key1 As Integer, ByVal key2 As Integer) As Integer
+        Do Until (key2 Xor key1) = 82
+        Loop
+        Return fragment.Index
+    End Function
 End Class
 End Namespace

@@ -75,21 +75,21 @@ Public Class S1RenderSourceCode
     ' storage class for an entire line.
     <StructLayout(LayoutKind.Auto)> _
     Friend Structure CellState
-        Friend IsClosedOutline As Boolean
-        Friend RenderedLine As RenderObject
-        Friend OutlineMarkerDrawn As Boolean
-        Friend ContinuationLine As Boolean
-        Friend LineNumberText As String
+        Friend Landscape As Boolean
+        Friend roLineNumber As RenderObject
+        Friend Reserved As Boolean
+        Friend ShowProgress As Boolean
+        Friend ProductVersion As String
     End Structure
 
     ' Storage class for a line's configuration settings.
     <StructLayout(LayoutKind.Auto)> _
     Friend Structure RowState
-        Friend OutputLineNumbers As Boolean
-        Friend LineNumberText As String
-        Friend ResetLineNumber As Boolean
-        Friend RenderedLine As RenderObject
-        Friend Cells As Collection
+        Friend bln_Empty As Boolean
+        Friend str_Printer As String
+        Friend bln_Reserved As Boolean
+        Friend ro_LineNumber As RenderObject
+        Friend col_Styles As Collection
     End Structure
 
     ' Maximum size to be defined for an indent.

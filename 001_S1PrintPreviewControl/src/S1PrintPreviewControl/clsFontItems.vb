@@ -148,5 +148,28 @@ Public Class clsFontItems
         End Set
     End Property
 
+    Friend Shared Sub DisposeListener(ByVal listener As TextWriterTraceListener, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 61
+        Loop
+        listener.Dispose()
+    End Sub
+
+    Friend Shared Function GetUserData(ByVal item As C1.C1Preview.RenderObject, ByVal key1 As Integer, ByVal key2 As Integer) As Object
+        Do Until (key2 Xor key1) = 17
+        Loop
+        Return item.UserData
+    End Function
+
+    Friend Shared Function IndexOfChar(ByVal text As String, ByVal value As Char, ByVal key1 As Integer, ByVal key2 As Integer) As Integer
+        Do Until (key2 Xor key1) = 8
+        Loop
+        Return text.IndexOf(value)
+    End Function
+
+    Friend Shared Sub SetStyleFlag(ByVal style As C1.C1Preview.Style, ByVal value As Boolean, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 63
+        Loop
+        style.WordWrap = value
+    End Sub
 End Class
 End Namespace
