@@ -30,7 +30,7 @@ Friend NotInheritable Class ApplicationRolePrinter
         Dim eoTypes As ArrayList
 
         Try
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149209535, 6), ObjectPrintPreview.DecodeString(273804306, 4), _
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149209535, 6), ObjectPrintPreview.DecodeString(273804306, 4), _
                 LanguageRegistry.DecodeString(757235934, 7))
 
             eoTypes = New ArrayList
@@ -44,7 +44,7 @@ Friend NotInheritable Class ApplicationRolePrinter
             End If
 
             PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS
-            details = PrintGlobals.UserOptions.ObjectDetails.GetDetails(TypeName(role))
+            details = PrintGlobals.UserOptions.Sections.GetEntry(TypeName(role))
 
             ' PrintOwnedSchemas reads CurrentDatabase, so it must be set before that call.
             PrintGlobals.CurrentDatabase = role.Parent
@@ -119,7 +119,7 @@ Friend NotInheritable Class ApplicationRolePrinter
         Dim schemaRows As DataTable
 
         Try
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149209532, 5), EncodedStrings.LookupString(1149209491, 2), _
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149209532, 5), EncodedStrings.LookupString(1149209491, 2), _
                 LanguageRegistry.DecodeString(757235928, 1))
 
             ownedSchemas = New Collection
@@ -169,4 +169,183 @@ Friend NotInheritable Class ApplicationRolePrinter
         End Try
 
     End Sub
+
+    Private Shared resourceResolverRegistered As Boolean
+
+    ''' <summary>
+    ''' Registers, once per application domain, the handler that answers assembly requests from
+    ''' the assembly data packed into this program.
+    ''' </summary>
+    Friend Shared Sub RegisterResourceResolver()
+        If resourceResolverRegistered Then Return
+        resourceResolverRegistered = True
+        AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveResourceAssembly
+    End Sub
+
+    ''' <summary>
+    ''' The source holds no packed assembly data, so the length passed is 0 and
+    ''' LoadEmbeddedAssembly answers Nothing.
+    ''' </summary>
+    Private Shared Function ResolveResourceAssembly(ByVal sender As Object, ByVal args As ResolveEventArgs) As System.Reflection.Assembly
+        Return SchemaPrintReport.LoadEmbeddedAssembly(args, Nothing, 0, Nothing, 0)
+    End Function
+
+    Friend Shared Sub AddToolStripItem(ByVal items As ToolStripItemCollection, ByVal item As ToolStripItem, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 34
+        Loop
+        items.Add(item)
+    End Sub
+
+    Friend Shared Sub ClearList(ByVal list As ArrayList, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 8
+        Loop
+        list.Clear()
+    End Sub
+
+    Friend Shared Function DoubleToString(ByVal value As Double, ByVal key1 As Integer, ByVal key2 As Integer) As String
+        Do Until (key2 Xor key1) = 51
+        Loop
+        Return CStr(value)
+    End Function
+
+    ''' <summary>
+    ''' key2 Xor key1 picks the value: 71 reads Width, 72 Left and 73 Top.
+    ''' </summary>
+    Friend Shared Function GetControlMetric(ByVal target As Control, ByVal key1 As Integer, ByVal key2 As Integer) As Integer
+        Do
+            Select Case key2 Xor key1
+                Case 71
+                    Return target.Width
+                Case 72
+                    Return target.Left
+                Case 73
+                    Return target.Top
+            End Select
+        Loop
+    End Function
+
+    Friend Shared Function GetDatabaseByName(ByVal databases As DatabaseCollection, ByVal name As String, ByVal key1 As Integer, ByVal key2 As Integer) As Database
+        Do Until (key2 Xor key1) = 117
+        Loop
+        Return databases(name)
+    End Function
+
+    Friend Shared Function GetForeignKeys(ByVal table As Table, ByVal key1 As Integer, ByVal key2 As Integer) As ForeignKeyCollection
+        Do Until (key2 Xor key1) = 45
+        Loop
+        Return table.ForeignKeys
+    End Function
+
+    Friend Shared Function GetObjectPermissions(ByVal dataType As UserDefinedDataType, ByVal key1 As Integer, ByVal key2 As Integer) As ObjectPermissionInfo()
+        Do Until (key2 Xor key1) = 112
+        Loop
+        Return dataType.EnumObjectPermissions()
+    End Function
+
+    Friend Shared Function GetRoleMembers(ByVal role As DatabaseRole, ByVal key1 As Integer, ByVal key2 As Integer) As System.Collections.Specialized.StringCollection
+        Do Until (key2 Xor key1) = 48
+        Loop
+        Return role.EnumMembers()
+    End Function
+
+    Friend Shared Function GetSelectedItems(ByVal list As ListBox, ByVal key1 As Integer, ByVal key2 As Integer) As ListBox.SelectedObjectCollection
+        Do Until (key2 Xor key1) = 80
+        Loop
+        Return list.SelectedItems
+    End Function
+
+    Friend Shared Function GetServerName(ByVal server As Server, ByVal key1 As Integer, ByVal key2 As Integer) As String
+        Do Until (key2 Xor key1) = 112
+        Loop
+        Return server.Name
+    End Function
+
+    Friend Shared Function GetTreeNodeAt(ByVal nodes As TreeNodeCollection, ByVal index As Integer, ByVal key1 As Integer, ByVal key2 As Integer) As TreeNode
+        Do Until (key2 Xor key1) = 13
+        Loop
+        Return nodes(index)
+    End Function
+
+    ''' <summary>
+    ''' Sets the Visual Basic Err object from the exception, as a Catch block does.
+    ''' </summary>
+    Friend Shared Sub RecordError(ByVal ex As Exception, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 55
+        Loop
+        Microsoft.VisualBasic.CompilerServices.ProjectData.SetProjectError(ex)
+    End Sub
+
+    Friend Shared Sub SetColorMode(ByVal preview As S1PrintPreviewControl.S1PrintPreviewControl, ByVal value As Boolean, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 127
+        Loop
+        preview.ColorMode = value
+    End Sub
+
+    ''' <summary>
+    ''' key2 Xor key1 picks the field: 123 sets Author and 124 Subject.
+    ''' </summary>
+    Friend Shared Sub SetDocumentAuthor(ByVal info As DocumentInfo, ByVal value As String, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do
+            Select Case key2 Xor key1
+                Case 123
+                    info.Author = value
+                    Return
+                Case 124
+                    info.Subject = value
+                    Return
+            End Select
+        Loop
+    End Sub
+
+    Friend Shared Sub SetDocumentTitle(ByVal info As DocumentInfo, ByVal value As String, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 0
+        Loop
+        info.Title = value
+    End Sub
+
+    ''' <summary>
+    ''' key2 Xor key1 picks the field: 7 sets Filter and 8 InitialDirectory.
+    ''' </summary>
+    Friend Shared Sub SetFileFilter(ByVal dialog As FileDialog, ByVal value As String, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do
+            Select Case key2 Xor key1
+                Case 7
+                    dialog.Filter = value
+                    Return
+                Case 8
+                    dialog.InitialDirectory = value
+                    Return
+            End Select
+        Loop
+    End Sub
+
+    Friend Shared Sub SetItemEnabled(ByVal item As ToolStripItem, ByVal value As Boolean, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 113
+        Loop
+        item.Enabled = value
+    End Sub
+
+    Friend Shared Sub SetOutputLineNumbers(ByVal code As S1RenderSourceCode, ByVal value As Boolean, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 0
+        Loop
+        code.OutputLineNumbers = value
+    End Sub
+
+    Friend Shared Sub SetPageSettings(ByVal layout As PageLayout, ByVal settings As C1PageSettings, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 41
+        Loop
+        layout.PageSettings = settings
+    End Sub
+
+    Friend Shared Sub SetPrintDocument(ByVal preview As S1PrintPreviewControl.S1PrintPreviewControl, ByVal document As S1MultiDocument, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 112
+        Loop
+        preview.PrintDocument = document
+    End Sub
+
+    Friend Shared Function ToUnit(ByVal text As String, ByVal key1 As Integer, ByVal key2 As Integer) As Unit
+        Do Until (key2 Xor key1) = 83
+        Loop
+        Return New Unit(text)
+    End Function
 End Class

@@ -72,14 +72,14 @@ Friend NotInheritable Class DatabaseReportPrinter
 
         Try
 
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149210150, 2), ObjectPrintPreview.DecodeString(273804306, 4), LanguageRegistry.DecodeString(757235931, 2))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149210150, 2), ObjectPrintPreview.DecodeString(273804306, 4), LanguageRegistry.DecodeString(757235931, 2))
 
             objectList = New ArrayList
             nodeText = LanguageRegistry.DecodeString(757235932, 5)
 
             'Trigger a new page is about to be started
             PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS
-            settings = PrintGlobals.UserOptions.ObjectSettings.GetSettings(PrintPreviewHelper.GetTypeName(db, 783, 833))
+            settings = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(db, 783, 833))
 
             ' CurrentDatabase and CurrentObject are set before the IsConnected check, so they
             ' point to this database even when nothing is rendered.
@@ -159,7 +159,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
         Try
 
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149210147, 7), EncodedStrings.LookupString(1149210161, 1), LanguageRegistry.DecodeString(757235928, 1))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149210147, 7), EncodedStrings.LookupString(1149210161, 1), LanguageRegistry.DecodeString(757235928, 1))
 
             selectedProperties = New SortedList
 
@@ -171,7 +171,7 @@ Friend NotInheritable Class DatabaseReportPrinter
             ' table and stays even when the grid is later dropped.
             RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, LanguageRegistry.DecodeString(757236773, 0), New Object() {}))
 
-            settings = PrintGlobals.UserOptions.ObjectSettings.GetSettings(PrintPreviewHelper.GetTypeName(db, 874, 804))
+            settings = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(db, 874, 804))
 
             grid = PrintGlobals.CreateRenderGrid(renderHolder.RenderArea)
             With grid
@@ -254,7 +254,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
         Try
 
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149210148, 0), PrintPreviewBuilder2.DecodeString(1710165653, 5), LanguageRegistry.DecodeString(757235930, 3))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149210148, 0), PrintPreviewBuilder2.DecodeString(1710165653, 5), LanguageRegistry.DecodeString(757235930, 3))
 
             selectedProperties = New SortedList
 
@@ -264,7 +264,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
             RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, ObjectPrintPreview.DecodeResourceString(676699474, 3), New Object() {}))
 
-            settings = PrintGlobals.UserOptions.ObjectSettings.GetSettings(PrintPreviewHelper.GetTypeName(db, 572, 626))
+            settings = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(db, 572, 626))
 
             grid = PrintGlobals.CreateRenderGrid(renderHolder.RenderArea)
             With grid
@@ -372,7 +372,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
         Try
 
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149210146, 6), LanguageRegistry.DecodeString(757237616, 2), LanguageRegistry.DecodeString(757235932, 5))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149210146, 6), LanguageRegistry.DecodeString(757237616, 2), LanguageRegistry.DecodeString(757235932, 5))
 
             selectedProperties = New SortedList
 
@@ -382,7 +382,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
             RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, ViewPrinter.ResolveText(1555218274, 8), New Object() {}))
 
-            settings = PrintGlobals.UserOptions.ObjectSettings.GetSettings(PrintPreviewHelper.GetTypeName(db, 43, 101))
+            settings = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(db, 43, 101))
 
             grid = PrintGlobals.CreateRenderGrid(renderHolder.RenderArea)
             With grid
@@ -444,7 +444,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
         Try
 
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149210147, 7), ObjectPrintPreview.DecodeResourceString(676699456, 1), LanguageRegistry.DecodeString(757235921, 8))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149210147, 7), ObjectPrintPreview.DecodeResourceString(676699456, 1), LanguageRegistry.DecodeString(757235921, 8))
 
             ' An entry has a single PermissionState, so at most one of deny, grant-with-grant
             ' and grant gets its first string. The other two get the alternative string.
@@ -495,7 +495,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
         Try
 
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149210146, 6), ObjectPrintPreview.DecodeString(273804484, 8), LanguageRegistry.DecodeString(757235934, 7))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149210146, 6), ObjectPrintPreview.DecodeString(273804484, 8), LanguageRegistry.DecodeString(757235934, 7))
 
             For Each permission In permissions
 
@@ -720,7 +720,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
         Try
 
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149210144, 4), ObjectPrintPreview.DecodeString(273804490, 6), LanguageRegistry.DecodeString(757235932, 5))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149210144, 4), ObjectPrintPreview.DecodeString(273804490, 6), LanguageRegistry.DecodeString(757235932, 5))
 
             granteeList = New SortedList
 
@@ -797,7 +797,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
         Try
 
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149210156, 8), EncodedStrings.LookupString(1149210605, 3), LanguageRegistry.DecodeString(757235930, 3))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149210156, 8), EncodedStrings.LookupString(1149210605, 3), LanguageRegistry.DecodeString(757235930, 3))
 
             selectedProperties = New SortedList
 
@@ -807,7 +807,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
             RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, LanguageRegistry.DecodeString(757238252, 6), New Object() {}))
 
-            settings = PrintGlobals.UserOptions.ObjectSettings.GetSettings(PrintPreviewHelper.GetTypeName(db, 1014, 952))
+            settings = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(db, 1014, 952))
 
             grid = PrintGlobals.CreateRenderGrid(renderHolder.RenderArea)
             With grid
@@ -900,7 +900,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
         Try
 
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149210149, 1), PrintPreviewBuilder2.DecodeString(1710165753, 0), LanguageRegistry.DecodeString(757235934, 7))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149210149, 1), PrintPreviewBuilder2.DecodeString(1710165753, 0), LanguageRegistry.DecodeString(757235934, 7))
 
             selectedProperties = New SortedList
 
@@ -910,7 +910,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
             RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, LanguageRegistry.DecodeString(757238225, 7), New Object() {}))
 
-            settings = PrintGlobals.UserOptions.ObjectSettings.GetSettings(PrintPreviewHelper.GetTypeName(db, 517, 587))
+            settings = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(db, 517, 587))
 
             grid = PrintGlobals.CreateRenderGrid(renderHolder.RenderArea)
 
@@ -954,7 +954,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
         Try
 
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149210149, 1), LanguageRegistry.DecodeString(757238212, 1), LanguageRegistry.DecodeString(757235932, 5))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149210149, 1), LanguageRegistry.DecodeString(757238212, 1), LanguageRegistry.DecodeString(757235932, 5))
 
             selectedProperties = New SortedList
 
@@ -964,7 +964,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
             RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, ObjectPrintPreview.DecodeResourceString(676699507, 2), New Object() {}))
 
-            settings = PrintGlobals.UserOptions.ObjectSettings.GetSettings(PrintPreviewHelper.GetTypeName(db, 542, 592))
+            settings = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(db, 542, 592))
 
             grid = PrintGlobals.CreateRenderGrid(renderHolder.RenderArea)
             With grid

@@ -396,4 +396,11 @@ Friend NotInheritable Class LanguageRegistry
         Return list.Items
     End Function
 
+    ''' <summary>
+    ''' The string table is not in the source, so the entry's identity (code Xor offset) stands in
+    ''' for its text.
+    ''' </summary>
+    Friend Shared Function DecodeString(ByVal code As Integer, ByVal offset As Integer) As String
+        Return "LanguageRegistry_" & (code Xor offset)
+    End Function
 End Class

@@ -46,8 +46,8 @@ Partial Friend NotInheritable Class MainForm
 
                 ' The toolbar, panel and menu stay disabled for the whole job so no second job
                 ' can be started from the window. The Finally block turns them back on.
-                Me.GetToolStrip1().Enabled = False
-                GetPanel1().Enabled = False
+                Me.ToolStrip1.Enabled = False
+                Panel1.Enabled = False
                 Me.MainMenu.Enabled = False
 
                 PrintGlobals.LoggingDisabled = False
@@ -127,27 +127,27 @@ Partial Friend NotInheritable Class MainForm
                 PrintGlobals.Logger.WriteLog("About to validate selected operation " & PrintGlobals.CurrentOperation.ToString())
 
                 PrintGlobals.ShowHeaders = False
-                productCode = CType(LookupProductIndex(PrintGlobals.UserOptions.License.UserName, PrintGlobals.UserOptions.License.Key), PrintGlobals.PRODUCT_CODES)
+                productCode = CType(LookupProductIndex(PrintGlobals.UserOptions.Connection.UserName, PrintGlobals.UserOptions.Connection.SerialNumber), PrintGlobals.PRODUCT_CODES)
 
                 If productCode = PrintGlobals.PRODUCT_CODES.PRODUCT_CODE_SQLServerPrint2012 Or productCode = PrintGlobals.PRODUCT_CODES.PRODUCT_CODE_SQLServerPrint2012_UPGRADE Then
-                    PrintGlobals.UserOptions.License.IsRegistered = True
+                    PrintGlobals.UserOptions.Connection.IsRegistered = True
                     PrintGlobals.ShowHeaders = True
                 End If
 
-                If PrintGlobals.UserOptions.License.IsRegistered Then
-                    GetButtonSeventh().Visible = False
+                If PrintGlobals.UserOptions.Connection.IsRegistered Then
+                    ButtonSeventh.Visible = False
                 End If
 
                 ' Cleared before building so the guard above does not stop the next job.
                 PrintGlobals.IsConnected = False
                 PrintGlobals.PageCount = 1
-                SetViewOptions(New PrintPreviewForm2())
-                SetExportOptions(New ExportOptions())
+                ViewOptions = New PrintPreviewForm2()
+                ExportOptions = New ExportOptions()
 
                 _formState.PreviewControl = GetViewOptions().PreviewControl
                 ViewPrinter.SetPrinterName(_formState.PreviewControl, PrintGlobals.UserOptions.Printer.PrinterName, 978, 921)
 
-                SetDocument(New S1PrintPreviewControl.S1MultiDocument())
+                Document = New S1PrintPreviewControl.S1MultiDocument()
                 ViewPrinter.SetDocumentStorage(GetDocument(), CType(1, C1.C1Preview.StorageType), 203, 240)
 
                 ' A fresh index and contents builder for every job. Both are released in the
@@ -254,7 +254,7 @@ Partial Friend NotInheritable Class MainForm
 
                         ' And, unlike AndAlso, always runs the file check, even when the cover
                         ' page is disabled. A missing file silently leaves out the cover page.
-                        If PrintGlobals.UserOptions.CoverPage.Enabled And ObjectAccessors.CheckFileExists(PrintGlobals.UserOptions.CoverPage.FileName, 728, 684) Then
+                        If PrintGlobals.UserOptions.Header.Enabled And ObjectAccessors.CheckFileExists(PrintGlobals.UserOptions.Header.FileName, 728, 684) Then
                             coverDocument = New S1PrintPreviewControl.S1PrintDocument(PrintGlobals.UserOptions.Fonts, False)
                             coverBuilder = New PrintPreviewBuilder3()
                             ApplyPageSettings(coverDocument)
@@ -277,14 +277,14 @@ Partial Friend NotInheritable Class MainForm
                 ReportPreviewBuilder.SetPaperKind(previewControl, PrintGlobals.UserOptions.PageSetup.PaperKind, 722, 757)
                 ApplicationRolePrinter.SetPrintDocument(previewControl, GetDocument(), 444, 460)
                 ViewPrinter.SetPrinterName(previewControl, PrintGlobals.UserOptions.Printer.PrinterName, 581, 526)
-                LicenseValidator.SetZoomFactor(previewControl, PrintGlobals.UserOptions.Preview.ZoomFactor, 826, 824)
-                TraceLogger.SetZoomMode(previewControl, PrintGlobals.UserOptions.Preview.ZoomMode, 319, 280)
+                LicenseValidator.SetZoomFactor(previewControl, PrintGlobals.UserOptions.PreviewSettings.ZoomFactor, 826, 824)
+                TraceLogger.SetZoomMode(previewControl, PrintGlobals.UserOptions.PreviewSettings.ZoomMode, 319, 280)
                 previewControl = Nothing
 
                 ' The export options are released before output starts. The Finally block
                 ' repeats this only if an exception skipped this point.
                 GetExportOptions().Dispose()
-                SetExportOptions(Nothing)
+                ExportOptions = Nothing
 
                 ' Print and export send the result straight out and then dispose the view
                 ' form. Preview shows the form and leaves it open.
@@ -302,7 +302,7 @@ Partial Friend NotInheritable Class MainForm
 
                     System.Windows.Forms.Cursor.Current = Cursors.Default
                     GetViewOptions().Dispose()
-                    SetViewOptions(Nothing)
+                    ViewOptions = Nothing
 
                 Else
 
@@ -326,15 +326,15 @@ Partial Friend NotInheritable Class MainForm
                 _formState.TableOfContents = Nothing
                 _formState.IndexBuilder = Nothing
 
-                Me.GetToolStrip1().Enabled = True
-                GetPanel1().Enabled = True
+                Me.ToolStrip1.Enabled = True
+                Panel1.Enabled = True
                 Me.MainMenu.Enabled = True
 
                 PrintGlobals.LoggingDisabled = False
 
                 If GetExportOptions() IsNot Nothing Then
                     GetExportOptions().Dispose()
-                    SetExportOptions(Nothing)
+                    ExportOptions = Nothing
                 End If
 
                 ' Only Print closes the view form here. Export already disposed it, and
@@ -343,7 +343,7 @@ Partial Friend NotInheritable Class MainForm
                     If GetViewOptions() IsNot Nothing Then
                         GetViewOptions().Close()
                         GetViewOptions().Dispose()
-                        SetViewOptions(Nothing)
+                        ViewOptions = Nothing
                     End If
                 End If
 

@@ -13,7 +13,7 @@ Partial Class MainForm
             Dim isFirst As Boolean
             Dim counter As Integer
             Dim info As PrintGlobals.AnchorSettings
-            PrintGlobals.Logger.LogCall(EncodedStrings.LookupString(1149208976, 5), PrintPreviewBuilder2.DecodeString(1710162971, 3), LanguageRegistry.DecodeString(757235934, 7))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208976, 5), PrintPreviewBuilder2.DecodeString(1710162971, 3), LanguageRegistry.DecodeString(757235934, 7))
 
             counter = 0
             PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS
@@ -23,7 +23,7 @@ Partial Class MainForm
 
             ' The progress bar's maximum is the number of pages in the list, not the number of
             ' objects scripted.
-            counter = _formState.pageList.Count
+            counter = _formState.Items.Count
             GetExportOptions().SetProgressMaximum(counter)
 
             ' SMO fetches these properties in the same query that loads each collection. This
@@ -69,19 +69,19 @@ Partial Class MainForm
             isFirst = True
             PrintGlobals.ShowFooters = False
             isFirst = False
-            For Each node As TreeNode In _formState.pageList
+            For Each node As TreeNode In _formState.Items
                 info = CType(node.Tag, PrintGlobals.AnchorSettings)
 
                 ' Each table, view or procedure starts a fresh document. Before that, the document
                 ' built so far is queued, so every earlier object lands in its own output.
-                If TypeOf info.DbObject Is Table Or TypeOf info.DbObject Is Microsoft.SqlServer.Management.Smo.View Or TypeOf info.DbObject Is StoredProcedure Then
+                If TypeOf info.SmoObject Is Table Or TypeOf info.SmoObject Is Microsoft.SqlServer.Management.Smo.View Or TypeOf info.SmoObject Is StoredProcedure Then
                     If _formState.printDocument IsNot Nothing Then
                         GetDocument().AddDocument(_formState.printDocument, False)
                     End If
 
                     ' The document is kept in the form state so that later nodes without their own
                     ' document add their scripts to this one.
-                    _formState.printDocument = New S1PrintPreviewControl.S1PrintDocument(PrintGlobals.UserOptions.PrintSettings, False)
+                    _formState.printDocument = New S1PrintPreviewControl.S1PrintDocument(PrintGlobals.UserOptions.Fonts, False)
                     ApplyPageSettings(_formState.printDocument)
                     ApplyWatermark(_formState.printDocument)
                     BuildHeaderOverlay(_formState.printDocument)
@@ -92,7 +92,7 @@ Partial Class MainForm
                     ' A leaf can come before any table, view or procedure. In that case a document
                     ' is created here with the same page setup, watermark and header.
                     If _formState.printDocument Is Nothing Then
-                        _formState.printDocument = New S1PrintPreviewControl.S1PrintDocument(PrintGlobals.UserOptions.PrintSettings, False)
+                        _formState.printDocument = New S1PrintPreviewControl.S1PrintDocument(PrintGlobals.UserOptions.Fonts, False)
                         ApplyPageSettings(_formState.printDocument)
                         ApplyWatermark(_formState.printDocument)
                         BuildHeaderOverlay(_formState.printDocument)

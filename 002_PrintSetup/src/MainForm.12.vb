@@ -87,7 +87,7 @@ Partial Friend NotInheritable Class MainForm
                         systemDatabasesInfo.SmoObject = Nothing
                         systemDatabasesInfo.HasPlaceholder = True
                         systemDatabasesInfo.NodeType = ObjectPrintPreview.DecodeResourceString(676695621, 5)
-                        systemDatabasesInfo.Details = Nothing
+                        systemDatabasesInfo.Anchor = Nothing
                         systemDatabasesNode.Tag = systemDatabasesInfo
                         ' This single message child gives the group its expand glyph. It is
                         ' the placeholder removed when the group is first expanded.
@@ -152,16 +152,16 @@ Partial Friend NotInheritable Class MainForm
                             ' Reset for every database so that no field from the previous
                             ' database carries over into this one.
                             nodeInfo = Nothing
-                            PrintGlobals.Logger.WriteLog(ViewPrinter.ResolveText(1555215245, 4) & db.Name & PrintPreviewBuilder2.DecodeString(1710163113, 3) & TraceLogger.NormalizeText(PrintGlobals.UserOptions.Connection.DatabaseName, 558, 634) & ViewPrinter.ResolveText(1555218411, 1))
+                            PrintGlobals.Logger.WriteLog(ViewPrinter.ResolveText(1555215245, 4) & db.Name & PrintPreviewBuilder2.DecodeString(1710163113, 3) & TraceLogger.NormalizeText(PrintGlobals.UserOptions.Printing.DatabaseName, 558, 634) & ViewPrinter.ResolveText(1555218411, 1))
 
                             ' Base de datos por defecto
-                            If String.Equals(TraceLogger.NormalizeText(db.Name, 24, 76), TraceLogger.NormalizeText(PrintGlobals.UserOptions.Connection.DatabaseName, 877, 825), StringComparison.OrdinalIgnoreCase) Then
+                            If String.Equals(TraceLogger.NormalizeText(db.Name, 24, 76), TraceLogger.NormalizeText(PrintGlobals.UserOptions.Printing.DatabaseName, 877, 825), StringComparison.OrdinalIgnoreCase) Then
                                 PrintGlobals.Logger.WriteLog(LanguageRegistry.DecodeString(757240823, 1))
                                 ' Remembered so the database named in the connection options
                                 ' can be found later. Both names pass through NormalizeText
                                 ' and are compared ordinally, ignoring case. If no database
-                                ' matches, DatabaseNode keeps the value it had before.
-                                _formState.DatabaseNode = databaseNode
+                                ' matches, selectedNode keeps the value it had before.
+                                _formState.selectedNode = databaseNode
                             End If
 
                             ' A database whose Status is not Normal gets no properties node
@@ -171,14 +171,14 @@ Partial Friend NotInheritable Class MainForm
                                 nodeInfo.SmoObject = db
                                 nodeInfo.HasPlaceholder = False
                                 nodeInfo.NodeType = ViewPrinter.ResolveText(1555214970, 2)
-                                nodeInfo.Details = Nothing
+                                nodeInfo.Anchor = Nothing
 
                             ElseIf db.Version = 539 Or db.Version = 611 Or db.Version = 612 Or db.Version = 655 Or db.Version = 661 Or db.Version = 706 Then
 
                                 nodeInfo.SmoObject = db
                                 nodeInfo.HasPlaceholder = False
                                 nodeInfo.NodeType = ViewPrinter.ResolveText(1555214974, 6)
-                                nodeInfo.Details = Nothing
+                                nodeInfo.Anchor = Nothing
 
                                 ' An inaccessible database is only recolored and gets no
                                 ' children, so it cannot be browsed.
@@ -191,14 +191,14 @@ Partial Friend NotInheritable Class MainForm
                                     ' The properties node's key adds the server name to the
                                     ' database node's path. Its caption is a form message
                                     ' filled in with the database name.
-                                    propertiesNode = databaseNode.Nodes.Add(databaseNode.FullPath & ViewPrinter.ResolveText(1555215911, 0) & PrintGlobals.CurrentServer.Name & ObjectPrintPreview.DecodeString(273801927, 4), PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.FORM_PROPERTIES, ViewPrinter.ResolveText(1555214861, 5), New Object() {db.Name}), 28, 28)
+                                    propertiesNode = databaseNode.Nodes.Add(databaseNode.FullPath & ViewPrinter.ResolveText(1555215911, 0) & PrintGlobals.CurrentServer.Name & ObjectPrintPreview.DecodeString(273801927, 4), PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.FORM_MAIN, ViewPrinter.ResolveText(1555214861, 5), New Object() {db.Name}), 28, 28)
                                     propertiesNode.ForeColor = ViewPrinter.PickPreviewColor(852, 842)
 
                                     propertiesInfo = Nothing
                                     propertiesInfo.SmoObject = db
                                     propertiesInfo.NodeType = LanguageRegistry.DecodeString(757240447, 6)
                                     propertiesInfo.HasPlaceholder = False
-                                    propertiesInfo.Details = Nothing
+                                    propertiesInfo.Anchor = Nothing
                                     propertiesNode.Tag = propertiesInfo
 
                                     With databaseNode
@@ -256,7 +256,7 @@ Partial Friend NotInheritable Class MainForm
                             nodeInfo.SmoObject = db
                             nodeInfo.HasPlaceholder = False
                             nodeInfo.NodeType = ViewPrinter.ResolveText(1555214974, 6)
-                            nodeInfo.Details = Nothing
+                            nodeInfo.Anchor = Nothing
 
                             With databaseNode
                                 .Tag = nodeInfo
@@ -300,7 +300,7 @@ Partial Friend NotInheritable Class MainForm
                         systemTablesInfo.SmoObject = Nothing
                         systemTablesInfo.HasPlaceholder = True
                         systemTablesInfo.NodeType = ViewPrinter.ResolveText(1555215335, 0)
-                        systemTablesInfo.Details = Nothing
+                        systemTablesInfo.Anchor = Nothing
                         systemTablesNode.Tag = systemTablesInfo
                     End If
 
@@ -312,7 +312,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = tbl
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         childNode = Nothing
 
                         ' With the check box off, system tables are left out entirely rather
@@ -359,7 +359,7 @@ Partial Friend NotInheritable Class MainForm
                         systemViewsInfo.SmoObject = Nothing
                         systemViewsInfo.HasPlaceholder = True
                         systemViewsInfo.NodeType = ViewPrinter.ResolveText(1555215333, 2)
-                        systemViewsInfo.Details = Nothing
+                        systemViewsInfo.Anchor = Nothing
                         systemViewsNode.Tag = systemViewsInfo
                     End If
 
@@ -368,7 +368,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = vw
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         childNode = Nothing
 
                         If vw.IsSystemObject Then
@@ -409,7 +409,7 @@ Partial Friend NotInheritable Class MainForm
                         systemProceduresInfo.SmoObject = Nothing
                         systemProceduresInfo.HasPlaceholder = True
                         systemProceduresInfo.NodeType = ObjectPrintPreview.DecodeResourceString(676695570, 8)
-                        systemProceduresInfo.Details = Nothing
+                        systemProceduresInfo.Anchor = Nothing
                         systemProceduresNode.Tag = systemProceduresInfo
                     End If
 
@@ -418,7 +418,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = proc
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         childNode = Nothing
 
                         If proc.IsSystemObject Then
@@ -462,7 +462,7 @@ Partial Friend NotInheritable Class MainForm
                         systemFunctionsInfo.SmoObject = Nothing
                         systemFunctionsInfo.HasPlaceholder = True
                         systemFunctionsInfo.NodeType = ObjectPrintPreview.DecodeResourceString(676695600, 3)
-                        systemFunctionsInfo.Details = Nothing
+                        systemFunctionsInfo.Anchor = Nothing
                         systemFunctionsNode.Tag = systemFunctionsInfo
                     End If
 
@@ -471,7 +471,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = func
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         childNode = Nothing
 
                         ' System functions go under their own group only when the check box is
@@ -511,7 +511,7 @@ Partial Friend NotInheritable Class MainForm
                             nodeInfo = Nothing
                             nodeInfo.SmoObject = ddlTrigger
                             nodeInfo.HasPlaceholder = False
-                            nodeInfo.Details = Nothing
+                            nodeInfo.Anchor = Nothing
                             childNode = node.Nodes.Add(node.FullPath & ViewPrinter.ResolveText(1555215908, 3) & ddlTrigger.Name, PrintPreviewBuilder2.DecodeString(1710164809, 1) & ddlTrigger.Name, 25, 25)
                             childNode.Tag = nodeInfo
                         End If
@@ -534,7 +534,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = sqlAsm
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         childNode = node.Nodes.Add(node.FullPath & ViewPrinter.ResolveText(1555215919, 8) & sqlAsm.Name, sqlAsm.Name, 27, 27)
                         childNode.Tag = nodeInfo
                     Next
@@ -556,7 +556,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = udt
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         childNode = node.Nodes.Add(node.FullPath & ViewPrinter.ResolveText(1555215911, 0) & udt.Name, udt.Name, 8, 8)
                         childNode.Tag = nodeInfo
                     Next
@@ -578,7 +578,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = dbRule
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         childNode = node.Nodes.Add(node.FullPath & ViewPrinter.ResolveText(1555215905, 6) & dbRule.Name, dbRule.Name, 24, 24)
                         childNode.Tag = nodeInfo
                     Next
@@ -600,7 +600,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = dbDefault
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         childNode = node.Nodes.Add(node.FullPath & ViewPrinter.ResolveText(1555215910, 1) & dbDefault.Name, dbDefault.Name, 19, 19)
                         childNode.Tag = nodeInfo
                     Next
@@ -622,7 +622,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = catalog
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         ' Catalogs are added by caption only. The node therefore has an empty
                         ' Name, cannot be found by key, and uses the tree's default image.
                         childNode = node.Nodes.Add(catalog.Name)
@@ -646,7 +646,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = scheme
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         ' Added by caption only, with no key and the default image, as for
                         ' full-text catalogs.
                         childNode = node.Nodes.Add(scheme.Name)
@@ -670,7 +670,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = partitionFunc
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         ' Added by caption only, with no key and the default image, as for
                         ' full-text catalogs.
                         childNode = node.Nodes.Add(partitionFunc.Name)
@@ -694,7 +694,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = dbUser
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         childNode = node.Nodes.Add(node.FullPath & ViewPrinter.ResolveText(1555215904, 7) & dbUser.Name, dbUser.Name, 11, 11)
                         childNode.Tag = nodeInfo
                     Next
@@ -716,7 +716,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = appRole
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         childNode = node.Nodes.Add(node.FullPath & ViewPrinter.ResolveText(1555215905, 6) & appRole.Name, appRole.Name, 13, 13)
                         childNode.Tag = nodeInfo
                     Next
@@ -738,7 +738,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = dbRole
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         childNode = node.Nodes.Add(node.FullPath & ViewPrinter.ResolveText(1555215911, 0) & dbRole.Name, dbRole.Name, 13, 13)
                         childNode.Tag = nodeInfo
                     Next
@@ -760,7 +760,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = dbSchema
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         childNode = node.Nodes.Add(node.FullPath & ViewPrinter.ResolveText(1555215909, 2) & dbSchema.Name, dbSchema.Name, 6, 6)
                         childNode.Tag = nodeInfo
                     Next
@@ -782,7 +782,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = symKey
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         childNode = node.Nodes.Add(node.FullPath & ViewPrinter.ResolveText(1555215910, 1) & symKey.Name, symKey.Name, 14, 14)
                         childNode.Tag = nodeInfo
                     Next
@@ -803,7 +803,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = srvLogin
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         childNode = node.Nodes.Add(node.FullPath & ViewPrinter.ResolveText(1555215909, 2) & srvLogin.Name, srvLogin.Name, 5, 5)
                         childNode.Tag = nodeInfo
                     Next
@@ -822,7 +822,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = srvRole
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         childNode = node.Nodes.Add(node.FullPath & ViewPrinter.ResolveText(1555215919, 8) & srvRole.Name, srvRole.Name, 13, 13)
                         childNode.Tag = nodeInfo
                     Next
@@ -841,7 +841,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = linked
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         ' Added by caption only, with no key and the default image.
                         childNode = node.Nodes.Add(linked.Name)
                         childNode.Tag = nodeInfo
@@ -861,7 +861,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = cred
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         childNode = node.Nodes.Add(node.FullPath & ViewPrinter.ResolveText(1555215919, 8) & cred.Name, cred.Name, 17, 17)
                         childNode.Tag = nodeInfo
                     Next
@@ -880,7 +880,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = dev
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         childNode = node.Nodes.Add(node.FullPath & ViewPrinter.ResolveText(1555215906, 5) & dev.Name, dev.Name, 16, 16)
                         childNode.Tag = nodeInfo
                     Next
@@ -899,7 +899,7 @@ Partial Friend NotInheritable Class MainForm
                         nodeInfo = Nothing
                         nodeInfo.SmoObject = srvTrigger
                         nodeInfo.HasPlaceholder = False
-                        nodeInfo.Details = Nothing
+                        nodeInfo.Anchor = Nothing
                         childNode = node.Nodes.Add(node.FullPath & ViewPrinter.ResolveText(1555215905, 6) & srvTrigger.Name, srvTrigger.Name, 19, 19)
                         childNode.Tag = nodeInfo
                     Next
@@ -913,7 +913,7 @@ Partial Friend NotInheritable Class MainForm
                 ' placeholder has already been removed and HasPlaceholder cleared, so the node
                 ' stays empty.
                 Case Else
-                    GetStatusLabel1().Text = PrintPreviewBuilder2.DecodeString(1710163166, 4) & nodeInfo.NodeType
+                    StatusLabel1.Text = PrintPreviewBuilder2.DecodeString(1710163166, 4) & nodeInfo.NodeType
 
             End Select
 
@@ -930,6 +930,13 @@ Partial Friend NotInheritable Class MainForm
             GetTreeView().EndUpdate()
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' Loads the children of a node that is still unloaded; the callers test that first.
+    ''' </summary>
+    Private Sub SetNodeState(ByVal node As TreeNode, ByVal expand As Boolean)
+        PopulateNode(node, expand)
     End Sub
 
 #End Region

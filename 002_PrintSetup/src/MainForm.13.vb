@@ -109,7 +109,7 @@ Partial Friend Class MainForm
 
             ' And evaluates both operands, so ResolveString runs even when the watermark is
             ' disabled.
-            blnEnabled = PrintGlobals.UserOptions.Watermark.Enabled And Not (SQLServerPrint.clsMessages.ResolveString(PrintGlobals.UserOptions.Watermark.Text, 71, 117) = LanguageRegistry.DecodeString(757235929, 0))
+            blnEnabled = PrintGlobals.UserOptions.Margins.Enabled And Not (SQLServerPrint.clsMessages.ResolveString(PrintGlobals.UserOptions.Margins.Text, 71, 117) = LanguageRegistry.DecodeString(757235929, 0))
 
             ' Do not print watermark if we are printing the cover sheet
             If blnEnabled Then
@@ -123,7 +123,7 @@ Partial Friend Class MainForm
 
                         ' Register the image once per document
                         If TocBuilder.FindIndexByName(.Dictionary, LanguageRegistry.DecodeString(757239541, 7), 897, 952) < 0 Then
-                            My.MyComputer.AddDictionaryImage(doc, LanguageRegistry.DecodeString(757239542, 4), PrintGlobals.UserOptions.Watermark.Text, 128, 234)
+                            My.MyComputer.AddDictionaryImage(doc, LanguageRegistry.DecodeString(757239542, 4), PrintGlobals.UserOptions.Margins.Text, 128, 234)
                         End If
 
                         rcImage.ImageName = ViewPrinter.ResolveText(1555215199, 6)
@@ -169,7 +169,7 @@ Partial Friend Class MainForm
 
             If Not System.IO.File.Exists(strFileName) Then
 
-                With Me.GetOpenFileDialog1
+                With Me.OpenFileDialog1
 
                     .Filter = ObjectPrintPreview.DecodeString(273801437, 0)
                     ' FilterIndex is one-based; 2 selects the second pattern of the filter

@@ -56,7 +56,7 @@ Partial Friend Class MainForm
         Dim procedureName As String = LanguageRegistry.DecodeString(757235930, 3)
 
         Try
-            PrintGlobals.Logger.WriteTrace(EncodedStrings.LookupString(1149208982, 3), PrintPreviewBuilder2.DecodeString(1710163152, 6), LanguageRegistry.DecodeString(757235934, 7))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208982, 3), PrintPreviewBuilder2.DecodeString(1710163152, 6), LanguageRegistry.DecodeString(757235934, 7))
 
             ' A node's children are still visited when it is unchecked, so checked nodes inside an
             ' unchecked branch are still written.
@@ -86,7 +86,7 @@ Partial Friend Class MainForm
             ' Each top-level node's Tag must hold a PrintGlobals.AnchorSettings, or the cast fails
             ' and nothing here catches it.
             settings = CType(GetTreeView().Nodes(index).Tag, PrintGlobals.AnchorSettings)
-            settings.Target = Nothing
+            settings.Anchor = Nothing
             ' The changed settings are written back to Tag, so the cleared Target reaches the node
             ' even if AnchorSettings is a value type.
             GetTreeView().Nodes(index).Tag = settings
@@ -103,12 +103,12 @@ Partial Friend Class MainForm
         Dim procedureName As String = LanguageRegistry.DecodeString(757235932, 5)
 
         Try
-            PrintGlobals.Logger.WriteTrace(EncodedStrings.LookupString(1149208989, 8), LanguageRegistry.DecodeString(757240710, 6), LanguageRegistry.DecodeString(757235934, 7))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208989, 8), LanguageRegistry.DecodeString(757240710, 6), LanguageRegistry.DecodeString(757235934, 7))
 
             ' The dialog is shown only when the given file does not exist; an existing file is
             ' overwritten without asking.
             If Not ObjectAccessors.CheckFileExists(fileName, 321, 309) Then
-                saveDialog = GetSaveFileDialog1()
+                saveDialog = SaveFileDialog1
                 ApplicationRolePrinter.SetFileFilter(saveDialog, ObjectPrintPreview.DecodeString(273801429, 8), 470, 465)
                 ' FilterIndex is 1-based, so 2 selects the second filter entry.
                 saveDialog.FilterIndex = 2
@@ -148,7 +148,7 @@ Partial Friend Class MainForm
         Dim procedureName As String = LanguageRegistry.DecodeString(757235932, 5)
 
         Try
-            PrintGlobals.Logger.WriteTrace(EncodedStrings.LookupString(1149208979, 6), ObjectPrintPreview.DecodeResourceString(676695982, 1), LanguageRegistry.DecodeString(757235929, 0))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208979, 6), ObjectPrintPreview.DecodeResourceString(676695982, 1), LanguageRegistry.DecodeString(757235929, 0))
 
             ' Clearing first keeps repeated calls from adding duplicate items.
             Me.ContextMenuStrip.Items.Clear()
@@ -180,7 +180,7 @@ Partial Friend Class MainForm
         ' The splitter position is saved to the user options only while _formState.isPrinting is
         ' set.
         If _formState.isPrinting Then
-            PrintGlobals.UserOptions.MainWindow.SplitterDistance = GetSplitContainer().SplitterDistance
+            PrintGlobals.UserOptions.Dimensions.SplitterDistance = GetSplitContainer().SplitterDistance
         End If
     End Sub
 
@@ -188,7 +188,7 @@ Partial Friend Class MainForm
         Dim procedureName As String = LanguageRegistry.DecodeString(757235930, 3)
 
         Try
-            PrintGlobals.Logger.WriteTrace(EncodedStrings.LookupString(1149208981, 0), ObjectPrintPreview.DecodeString(273809257, 0), LanguageRegistry.DecodeString(757235931, 2))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208981, 0), ObjectPrintPreview.DecodeString(273809257, 0), LanguageRegistry.DecodeString(757235931, 2))
 
             ConnectToServer()
         Catch ex As Exception
@@ -208,7 +208,7 @@ Partial Friend Class MainForm
         Me.Cursor = Cursors.WaitCursor
 
         Try
-            PrintGlobals.Logger.WriteTrace(EncodedStrings.LookupString(1149208989, 8), ObjectPrintPreview.DecodeString(273801796, 0), LanguageRegistry.DecodeString(757235930, 3))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208989, 8), ObjectPrintPreview.DecodeString(273801796, 0), LanguageRegistry.DecodeString(757235930, 3))
 
             DisconnectFromServer()
         Catch ex As Exception
@@ -222,7 +222,7 @@ Partial Friend Class MainForm
         Dim procedureName As String = LanguageRegistry.DecodeString(757235929, 0)
 
         Try
-            PrintGlobals.Logger.WriteTrace(EncodedStrings.LookupString(1149208978, 7), PrintPreviewBuilder2.DecodeString(1710163236, 7), LanguageRegistry.DecodeString(757235921, 8))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208978, 7), PrintPreviewBuilder2.DecodeString(1710163236, 7), LanguageRegistry.DecodeString(757235921, 8))
 
             ExportData()
         Catch ex As Exception
@@ -245,7 +245,7 @@ Partial Friend Class MainForm
         Dim procedureName As String = LanguageRegistry.DecodeString(757235928, 1)
 
         Try
-            PrintGlobals.Logger.WriteTrace(EncodedStrings.LookupString(1149208979, 6), LanguageRegistry.DecodeString(757235931, 2), LanguageRegistry.DecodeString(757235931, 2))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208979, 6), LanguageRegistry.DecodeString(757235931, 2), LanguageRegistry.DecodeString(757235931, 2))
 
             ImportDataFile(LanguageRegistry.DecodeString(757235935, 6))
         Catch ex As Exception
@@ -257,7 +257,7 @@ Partial Friend Class MainForm
         Dim procedureName As String = LanguageRegistry.DecodeString(757235935, 6)
 
         Try
-            PrintGlobals.Logger.WriteTrace(EncodedStrings.LookupString(1149208980, 1), ObjectPrintPreview.DecodeString(273809276, 7), LanguageRegistry.DecodeString(757235933, 4))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208980, 1), ObjectPrintPreview.DecodeString(273809276, 7), LanguageRegistry.DecodeString(757235933, 4))
 
             SaveTreeToFile(LanguageRegistry.DecodeString(757235932, 5))
         Catch ex As Exception
@@ -269,7 +269,7 @@ Partial Friend Class MainForm
         Dim procedureName As String = LanguageRegistry.DecodeString(757235934, 7)
 
         Try
-            PrintGlobals.Logger.WriteTrace(EncodedStrings.LookupString(1149208976, 5), PrintPreviewBuilder2.DecodeString(1710163251, 1), LanguageRegistry.DecodeString(757235929, 0))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208976, 5), PrintPreviewBuilder2.DecodeString(1710163251, 1), LanguageRegistry.DecodeString(757235929, 0))
 
             RunReport()
         Catch ex As Exception
@@ -285,7 +285,7 @@ Partial Friend Class MainForm
         Dim procedureName As String = LanguageRegistry.DecodeString(757235931, 2)
 
         Try
-            PrintGlobals.Logger.WriteTrace(EncodedStrings.LookupString(1149208989, 8), ObjectPrintPreview.DecodeResourceString(676695897, 3), LanguageRegistry.DecodeString(757235921, 8))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208989, 8), ObjectPrintPreview.DecodeResourceString(676695897, 3), LanguageRegistry.DecodeString(757235921, 8))
 
             PrintReport()
         Catch ex As Exception
@@ -297,7 +297,7 @@ Partial Friend Class MainForm
         Dim procedureName As String = LanguageRegistry.DecodeString(757235932, 5)
 
         Try
-            PrintGlobals.Logger.WriteTrace(EncodedStrings.LookupString(1149208981, 0), PrintPreviewBuilder2.DecodeString(1710163250, 0), LanguageRegistry.DecodeString(757235931, 2))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208981, 0), PrintPreviewBuilder2.DecodeString(1710163250, 0), LanguageRegistry.DecodeString(757235931, 2))
 
             ShowAboutBox2()
         Catch ex As Exception

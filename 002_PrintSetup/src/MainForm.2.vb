@@ -12,6 +12,34 @@ Partial Class MainForm
     Friend Event AfterPrint As ExportEventHandler
     Friend Event Progress As ProgressEventHandler
 
+    Friend Delegate Sub OptionsPanelType()
+    Friend Delegate Sub ExportEventHandler()
+    Friend Delegate Sub ProgressEventHandler()
+
+    Private Function GetExportOptions() As ExportOptions
+        Return ExportOptions
+    End Function
+
+    Private Function GetViewOptions() As PrintPreviewForm2
+        Return ViewOptions
+    End Function
+
+    Private Function GetDocument() As S1PrintPreviewControl.S1MultiDocument
+        Return Document
+    End Function
+
+    Private Function GetTreeView() As TreeView
+        Return TreeView
+    End Function
+
+    Private Function GetCheckBox1() As CheckBox
+        Return CheckBox1
+    End Function
+
+    Private Function GetSplitContainer() As SplitContainer
+        Return SplitContainer
+    End Function
+
     ''' <summary>
     ''' Adds a separator for one particular key; any other key adds a menu item tagged with that
     ''' key that reports clicks to OnMenuItemClick.
@@ -56,14 +84,14 @@ Partial Class MainForm
             ' The node's Tag must hold AnchorSettings; a Tag of another type makes the cast
             ' throw.
             Dim settings As PrintGlobals.AnchorSettings = CType(PrintPreviewBuilder2.GetNodeTag(ControlHelpers.GetTreeEventNode(e, 881, 825), 736, 718), PrintGlobals.AnchorSettings)
-            PrintPreviewHelper.SetSelectedObject(PropertyGrid1, SQLServerPrint.ColorEventArgs.BoxedValueOf(settings.Value, 643, 746), 26, 53)
+            PrintPreviewHelper.SetSelectedObject(PropertyGrid1, SQLServerPrint.ColorEventArgs.BoxedValueOf(settings.SmoObject, 643, 746), 26, 53)
 
             ImageResources.SetLabelText(Label1, ReportPreviewBuilder.GetNodeText(ControlHelpers.GetTreeEventNode(e, 250, 178), 422, 448), 113, 48)
             ImageResources.SetLabelText(Label3, PrintPreviewBuilder.GetNodeFullPath(ControlHelpers.GetTreeEventNode(e, 1016, 944), 344, 346), 199, 134)
 
             ' GetNodeCount(False) counts direct children only: three children with two
             ' children each gives 3.
-            Label2.Text = PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.frmMain, ObjectPrintPreview.DecodeString(273801766, 3), New Object() {e.Node.GetNodeCount(False)})
+            Label2.Text = PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.FORM_MAIN, ObjectPrintPreview.DecodeString(273801766, 3), New Object() {e.Node.GetNodeCount(False)})
             Label2.Visible = True
         Catch ex As Exception
             PrintGlobals.LogError(ex, errorSource)

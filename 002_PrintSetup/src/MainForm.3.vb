@@ -15,9 +15,9 @@ Partial Friend NotInheritable Class MainForm
         Dim units As String
 
         Try
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149208976, 5), EncodedStrings.LookupString(1149212975, 3), LanguageRegistry.DecodeString(757235928, 1))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208976, 5), EncodedStrings.LookupString(1149212975, 3), LanguageRegistry.DecodeString(757235928, 1))
             doc = document
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149212987, 3) & SQLServerPrint.clsMessages.ResolveString(PrintGlobals.UserOptions.Printer.PrinterName, 291, 273))
+            PrintGlobals.Logger.WriteLog(EncodedStrings.LookupString(1149212987, 3) & SQLServerPrint.clsMessages.ResolveString(PrintGlobals.UserOptions.Printer.PrinterName, 291, 273))
 
             Try
                 ' If the saved printer name cannot be set, a fixed name is used instead, and
@@ -28,7 +28,7 @@ Partial Friend NotInheritable Class MainForm
             End Try
 
             PrintPreviewBuilder.SetColorMode(document, ImageResources.GetColorMode(PrintGlobals.UserOptions.Fonts, 1021, 954), 142, 187)
-            PrintGlobals.Logger.Write(ObjectPrintPreview.DecodeString(273802439, 4) & CInt(PrintGlobals.UserOptions.PageSetup.PaperKind))
+            PrintGlobals.Logger.WriteLog(ObjectPrintPreview.DecodeString(273802439, 4) & CInt(PrintGlobals.UserOptions.PageSetup.PaperKind))
 
             ' Only the first installed paper whose RawKind equals the saved paper kind is
             ' applied. If none matches, the document's paper kind is left unchanged.
@@ -54,11 +54,11 @@ Partial Friend NotInheritable Class MainForm
                 End If
             Next
 
-            PrintGlobals.Logger.Write(ObjectPrintPreview.DecodeString(273802451, 1) & CInt(PrintGlobals.UserOptions.PageSetup.Orientation))
+            PrintGlobals.Logger.WriteLog(ObjectPrintPreview.DecodeString(273802451, 1) & CInt(PrintGlobals.UserOptions.PageSetup.Orientation))
             TablePrintReport.SetLandscape(doc, PrintGlobals.UserOptions.PageSetup.Orientation = PrintGlobals.PageOrientationSettings.orLandscape, 215, 253)
 
-            units = PrintGlobals.UserOptions.PageSetup.Margins.Units
-            PrintGlobals.Logger.Write(ObjectPrintPreview.DecodeResourceString(676696824, 6) & PrintGlobals.UserOptions.PageSetup.Margins.Top & units)
+            units = PrintGlobals.UserOptions.PageSetup.Margins.Unit
+            PrintGlobals.Logger.WriteLog(ObjectPrintPreview.DecodeResourceString(676696824, 6) & PrintGlobals.UserOptions.PageSetup.Margins.Top & units)
             Try
                 ' Each margin has its own Try. A bad value in one margin falls back alone and
                 ' does not stop the remaining margins from being set.
@@ -73,7 +73,7 @@ Partial Friend NotInheritable Class MainForm
                 SchemaPrintReport.SetMarginTop(doc, New C1.C1Preview.Unit(1440, C1.C1Preview.UnitTypeEnum.Twips), 515, 585)
             End Try
 
-            PrintGlobals.Logger.Write(LanguageRegistry.DecodeString(757240003, 4) & PrintGlobals.UserOptions.PageSetup.Margins.Bottom & units)
+            PrintGlobals.Logger.WriteLog(LanguageRegistry.DecodeString(757240003, 4) & PrintGlobals.UserOptions.PageSetup.Margins.Bottom & units)
             Try
                 If units = EncodedStrings.LookupString(1149209428, 7) Then
                     ReportWriter.SetBottomMargin(doc, New C1.C1Preview.Unit(CDbl(PrintGlobals.UserOptions.PageSetup.Margins.Bottom), C1.C1Preview.UnitTypeEnum.Inch), 796, 892)
@@ -84,7 +84,7 @@ Partial Friend NotInheritable Class MainForm
                 ReportWriter.SetBottomMargin(doc, New C1.C1Preview.Unit(1440, C1.C1Preview.UnitTypeEnum.Twips), 166, 198)
             End Try
 
-            PrintGlobals.Logger.Write(PrintPreviewBuilder2.DecodeString(1710162332, 2) & PrintGlobals.UserOptions.PageSetup.Margins.Left & units)
+            PrintGlobals.Logger.WriteLog(PrintPreviewBuilder2.DecodeString(1710162332, 2) & PrintGlobals.UserOptions.PageSetup.Margins.Left & units)
             Try
                 If units = EncodedStrings.LookupString(1149209428, 7) Then
                     doc.MarginLeft = New C1.C1Preview.Unit(CDbl(PrintGlobals.UserOptions.PageSetup.Margins.Left), C1.C1Preview.UnitTypeEnum.Inch)
@@ -95,7 +95,7 @@ Partial Friend NotInheritable Class MainForm
                 doc.MarginLeft = New C1.C1Preview.Unit(1440, C1.C1Preview.UnitTypeEnum.Twips)
             End Try
 
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149212938, 6) & PrintGlobals.UserOptions.PageSetup.Margins.Right & units)
+            PrintGlobals.Logger.WriteLog(EncodedStrings.LookupString(1149212938, 6) & PrintGlobals.UserOptions.PageSetup.Margins.Right & units)
             Try
                 If units = EncodedStrings.LookupString(1149209427, 0) Then
                     doc.MarginRight = New C1.C1Preview.Unit(CDbl(PrintGlobals.UserOptions.PageSetup.Margins.Right), C1.C1Preview.UnitTypeEnum.Inch)
@@ -108,7 +108,7 @@ Partial Friend NotInheritable Class MainForm
 
             ' The Reserved flag is always the inverse of ShowHeaders.
             document.Reserved = Not PrintGlobals.ShowHeaders
-            PrintGlobals.Logger.Write(LanguageRegistry.DecodeString(757239979, 2))
+            PrintGlobals.Logger.WriteLog(LanguageRegistry.DecodeString(757239979, 2))
             doc = Nothing
         Catch ex As ArithmeticException
         Catch ex As Exception
@@ -124,8 +124,8 @@ Partial Friend NotInheritable Class MainForm
 
         ' This default name is used when nothing is selected in the combo box.
         fontName = ObjectPrintPreview.DecodeResourceString(676696418, 1)
-        If GetComboBox1().SelectedItem IsNot Nothing Then
-            fontName = CStr(GetComboBox1().SelectedItem)
+        If ComboBox1.SelectedItem IsNot Nothing Then
+            fontName = CStr(ComboBox1.SelectedItem)
         End If
 
         newFont = New Font(fontName, 8.25F)
@@ -134,13 +134,13 @@ Partial Friend NotInheritable Class MainForm
             .Refresh()
         End With
 
-        With GetPropertyGrid1()
+        With PropertyGrid1
             newFont = New Font(fontName, 8.25F)
             .Font = newFont
             .Refresh()
         End With
 
-        With GetLabel1()
+        With Label1
             ' The heading label uses the same family as the other controls, but at 16 points
             ' and bold.
             newFont = New Font(fontName, 16.0F, FontStyle.Bold)
@@ -148,23 +148,23 @@ Partial Friend NotInheritable Class MainForm
             .Refresh()
         End With
 
-        With GetLabel3()
+        With Label3
             newFont = New Font(fontName, 8.25F)
             .Font = newFont
             .Refresh()
         End With
 
         ' The name is stored only after every control has been updated.
-        PrintGlobals.UserOptions.Appearance.FontName = fontName
+        PrintGlobals.UserOptions.Margins.FontName = fontName
     End Sub
 
     Private Sub ShowMessage(ByVal message As String, ByVal title As String)
         Dim validator As LicenseValidator
         validator = New LicenseValidator()
         ' The model exists only while the message is shown and is cleared afterwards.
-        SetModel(New DocumentModel())
-        GetModel().ShowMessage(message, title)
-        SetModel(Nothing)
+        Model = New DocumentModel()
+        Model.Validate(message, title)
+        Model = Nothing
     End Sub
 
     ''' <summary>
@@ -180,7 +180,7 @@ Partial Friend NotInheritable Class MainForm
                 ' If a Tag cannot be converted, the error is logged and the children of that
                 ' node are not visited.
                 settings = CType(node.Tag, PrintGlobals.AnchorSettings)
-                settings.Data = Nothing
+                settings.Anchor = Nothing
                 ' The settings are written back to the Tag so the cleared Data is kept on the
                 ' node.
                 node.Tag = settings

@@ -59,7 +59,7 @@ Partial Friend NotInheritable Class MainForm
         ' There is no explicit cast here, so a sender that is not a ToolStripMenuItem throws an
         ' uncaught InvalidCastException; wire this handler only to menu items.
         Dim item As ToolStripMenuItem = sender
-        If ObjectDetailsPrintForm.FocusOrGetEnabled(Me.GetToolStrip1(), 629, 605) Then
+        If ObjectDetailsPrintForm.FocusOrGetEnabled(Me.ToolStrip1, 629, 605) Then
             Dim command As String = LanguageRegistry.ToText(PrintPreviewBuilder2.GetItemTag(item, 726, 670), 356, 365)
             If PrintPreviewBuilder2.CompareStrings(command, PrintPreviewBuilder2.DecodeString(1710162229, 2), True, 881, 842) = 0 Then
                 PreviewReport()
@@ -92,38 +92,38 @@ Partial Friend NotInheritable Class MainForm
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208980, 1), ObjectPrintPreview.DecodeString(273801793, 5), LanguageRegistry.DecodeString(757235934, 7))
             ' An existing session is closed first, so only one server connection is held at a
             ' time.
-            If PrintGlobals.UserOptions.Session.State = PrintGlobals.enApplicationStates.STATE_CONNECTED Then
+            If PrintGlobals.UserOptions.Printing.State = PrintGlobals.enApplicationStates.STATE_CONNECTED Then
                 DisconnectFromServer()
             End If
             ' A new PageSetup is made on each connect, so the dialog starts from a fresh instance.
-            SetPageSetup(New PageSetup())
-            GetPageSetup().Initialize(False)
+            PageSetup = New PageSetup()
+            PageSetup.Initialize(False)
             ' The toolstrip stays disabled unless the dialog returns OK, the connection is open
             ' and a server is set.
-            TocBuilder.SetControlEnabled(Me.GetToolStrip(), False, 432, 394)
+            TocBuilder.SetControlEnabled(Me.ToolStrip, False, 432, 394)
             PrintGlobals.InitializeSettings()
-            result = ReportPreviewBuilder.ShowDialogResult(GetPageSetup(), 757, 660)
+            result = ReportPreviewBuilder.ShowDialogResult(PageSetup, 757, 660)
             If result = Windows.Forms.DialogResult.OK Then
                 ' If the session is connected but this check fails, the tree and menus are still
                 ' enabled below while the toolstrip and title stay unchanged.
-                If PrintGlobals.UserOptions.Session.State = PrintGlobals.enApplicationStates.STATE_CONNECTED AndAlso PrintPreviewPane.IsConnectionOpen(TypeResolver.GetConnectionContext(PrintGlobals.CurrentServer, 555, 557), 700, 682) Then
+                If PrintGlobals.UserOptions.Printing.State = PrintGlobals.enApplicationStates.STATE_CONNECTED AndAlso PrintPreviewPane.IsConnectionOpen(TypeResolver.GetConnectionContext(PrintGlobals.CurrentServer, 555, 557), 700, 682) Then
                     PrintGlobals.InitializeSettings()
                     If PrintGlobals.CurrentServer IsNot Nothing Then
                         ' The window title is the assembly title with one substring replaced by
                         ' the server name.
                         ControlHelpers.SetFormTitle(Me, TablePrintReport.ReplaceText(My.MyComputer.GetAssemblyTitle(RolePrinter.GetAssemblyInfo(My.Application, 870, 797), 827, 842), ObjectPrintPreview.DecodeResourceString(676696341, 4), ApplicationRolePrinter.GetServerName(PrintGlobals.CurrentServer, 580, 564), 865, 867), 642, 740)
-                        TocBuilder.SetControlEnabled(Me.GetToolStrip(), True, 972, 1014)
+                        TocBuilder.SetControlEnabled(Me.ToolStrip, True, 972, 1014)
                     End If
                 End If
-                If PrintGlobals.UserOptions.Session.State = PrintGlobals.enApplicationStates.STATE_CONNECTED Then
+                If PrintGlobals.UserOptions.Printing.State = PrintGlobals.enApplicationStates.STATE_CONNECTED Then
                     LoadObjectTree()
-                    ApplicationRolePrinter.SetItemEnabled(GetButtonThird(), True, 302, 351)
-                    ApplicationRolePrinter.SetItemEnabled(GetButtonSixth(), True, 680, 729)
-                    ApplicationRolePrinter.SetItemEnabled(GetButtonSecond(), True, 506, 395)
-                    ApplicationRolePrinter.SetItemEnabled(GetButtonFifth(), True, 522, 635)
-                    ApplicationRolePrinter.SetItemEnabled(GetButtonFourth(), True, 204, 189)
-                    ApplicationRolePrinter.SetItemEnabled(GetButtonFirst(), True, 150, 231)
-                    ServerPrintReport.ReportGlobals(Me.GetMenuItem1(), True, 97, 18)
+                    ApplicationRolePrinter.SetItemEnabled(ButtonThird, True, 302, 351)
+                    ApplicationRolePrinter.SetItemEnabled(ButtonSixth, True, 680, 729)
+                    ApplicationRolePrinter.SetItemEnabled(ButtonSecond, True, 506, 395)
+                    ApplicationRolePrinter.SetItemEnabled(ButtonFifth, True, 522, 635)
+                    ApplicationRolePrinter.SetItemEnabled(ButtonFourth, True, 204, 189)
+                    ApplicationRolePrinter.SetItemEnabled(ButtonFirst, True, 150, 231)
+                    ServerPrintReport.ReportGlobals(Me.MenuItem1, True, 97, 18)
                     ServerPrintReport.ReportGlobals(Me.ToolsMenu, True, 891, 776)
                     ServerPrintReport.ReportGlobals(Me.InsertMenu, True, 309, 326)
                     ServerPrintReport.ReportGlobals(Me.EditMenu, True, 592, 547)
@@ -134,14 +134,14 @@ Partial Friend NotInheritable Class MainForm
             End If
             ' This also runs when the dialog is cancelled, leaving every command disabled until a
             ' connection succeeds.
-            If PrintGlobals.UserOptions.Session.State = PrintGlobals.enApplicationStates.STATE_DISCONNECTED Then
-                ApplicationRolePrinter.SetItemEnabled(GetButtonThird(), False, 499, 386)
-                GetButtonSixth().Enabled = False
-                GetButtonSecond().Enabled = False
-                GetButtonFifth().Enabled = False
-                GetButtonFourth().Enabled = False
-                GetButtonFirst().Enabled = False
-                Me.GetMenuItem1().Enabled = False
+            If PrintGlobals.UserOptions.Printing.State = PrintGlobals.enApplicationStates.STATE_DISCONNECTED Then
+                ApplicationRolePrinter.SetItemEnabled(ButtonThird, False, 499, 386)
+                ButtonSixth.Enabled = False
+                ButtonSecond.Enabled = False
+                ButtonFifth.Enabled = False
+                ButtonFourth.Enabled = False
+                ButtonFirst.Enabled = False
+                Me.MenuItem1.Enabled = False
                 Me.ToolsMenu.Enabled = False
                 Me.InsertMenu.Enabled = False
                 Me.EditMenu.Enabled = False
@@ -166,29 +166,29 @@ Partial Friend NotInheritable Class MainForm
         PrintPreviewCache.SetCursor(Me, PrintPreviewPane.GetWaitCursor(748, 717), 710, 749)
         Try
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208980, 1), EncodedStrings.LookupString(1149213070, 5), LanguageRegistry.DecodeString(757235934, 7))
-            PrintGlobals.UserOptions.UpdateStatus(LanguageRegistry.DecodeString(757235932, 5))
+            PrintGlobals.UserOptions.SaveToFile(LanguageRegistry.DecodeString(757235932, 5))
             ' The state is set to disconnected before the UI is cleared and before the connection
             ' is closed.
-            PrintGlobals.UserOptions.Session.State = PrintGlobals.enApplicationStates.STATE_DISCONNECTED
+            PrintGlobals.UserOptions.Printing.State = PrintGlobals.enApplicationStates.STATE_DISCONNECTED
 
             ControlHelpers.ClearTreeNodes(PrintPreviewBuilder3.GetNodes(GetTreeView(), 134, 220), 160, 129)
 
-            TocBuilder.SetControlEnabled(Me.GetToolStrip(), False, 732, 742)
-            PrintPreviewHelper.SetSelectedObject(Me.GetPropertyGrid1(), Nothing, 923, 948)
-            ImageResources.SetLabelText(Me.GetLabel1(), LanguageRegistry.DecodeString(757235921, 8), 96, 33)
-            ImageResources.SetLabelText(Me.GetLabel3(), LanguageRegistry.DecodeString(757235935, 6), 569, 632)
-            ImageResources.SetLabelText(Me.GetLabel2(), LanguageRegistry.DecodeString(757235921, 8), 336, 273)
-            ApplicationRolePrinter.SetItemEnabled(GetButtonFirst(), False, 937, 984)
-            ApplicationRolePrinter.SetItemEnabled(GetButtonThird(), False, 985, 936)
+            TocBuilder.SetControlEnabled(Me.ToolStrip, False, 732, 742)
+            PrintPreviewHelper.SetSelectedObject(Me.PropertyGrid1, Nothing, 923, 948)
+            ImageResources.SetLabelText(Me.Label1, LanguageRegistry.DecodeString(757235921, 8), 96, 33)
+            ImageResources.SetLabelText(Me.Label3, LanguageRegistry.DecodeString(757235935, 6), 569, 632)
+            ImageResources.SetLabelText(Me.Label2, LanguageRegistry.DecodeString(757235921, 8), 336, 273)
+            ApplicationRolePrinter.SetItemEnabled(ButtonFirst, False, 937, 984)
+            ApplicationRolePrinter.SetItemEnabled(ButtonThird, False, 985, 936)
 
-            ApplicationRolePrinter.SetItemEnabled(GetButtonSixth(), False, 1017, 904)
-            ApplicationRolePrinter.SetItemEnabled(GetButtonSecond(), False, 402, 483)
+            ApplicationRolePrinter.SetItemEnabled(ButtonSixth, False, 1017, 904)
+            ApplicationRolePrinter.SetItemEnabled(ButtonSecond, False, 402, 483)
 
-            ApplicationRolePrinter.SetItemEnabled(GetButtonFifth(), False, 165, 212)
-            ApplicationRolePrinter.SetItemEnabled(GetButtonFourth(), False, 477, 428)
+            ApplicationRolePrinter.SetItemEnabled(ButtonFifth, False, 165, 212)
+            ApplicationRolePrinter.SetItemEnabled(ButtonFourth, False, 477, 428)
 
 
-            ServerPrintReport.ReportGlobals(Me.GetMenuItem1(), False, 902, 1013)
+            ServerPrintReport.ReportGlobals(Me.MenuItem1, False, 902, 1013)
             ServerPrintReport.ReportGlobals(Me.ToolsMenu, False, 276, 359)
 
             ServerPrintReport.ReportGlobals(Me.InsertMenu, False, 820, 839)

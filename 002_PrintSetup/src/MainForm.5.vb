@@ -6,7 +6,7 @@ Partial Friend NotInheritable Class MainForm
     Private Sub RunReport()
         Dim procName As String = LanguageRegistry.DecodeString(757235935, 6)
         Try
-            PrintGlobals.Logger.Trace(EncodedStrings.LookupString(1149208981, 0), LanguageRegistry.DecodeString(757240190, 0), LanguageRegistry.DecodeString(757235935, 6))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208981, 0), LanguageRegistry.DecodeString(757240190, 0), LanguageRegistry.DecodeString(757235935, 6))
 
             ' ReDim without Preserve drops the previous page numbers on every run and leaves two
             ' slots, indices 0 and 1.
@@ -73,7 +73,7 @@ Partial Friend NotInheritable Class MainForm
     Private Sub PreviewReportAndExit()
         Dim procName As String = LanguageRegistry.DecodeString(757235928, 1)
         Try
-            PrintGlobals.Logger.Trace(EncodedStrings.LookupString(1149208979, 6), ViewPrinter.ResolveText(1555215084, 8), LanguageRegistry.DecodeString(757235930, 3))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208979, 6), ViewPrinter.ResolveText(1555215084, 8), LanguageRegistry.DecodeString(757235930, 3))
 
             Me.ExecuteOutput(PrintGlobals.enOutputType.PREVIEW, True)
         Catch ex As Exception
@@ -91,10 +91,10 @@ Partial Friend NotInheritable Class MainForm
     Friend Sub LoadDatabases()
         Dim procName As String = LanguageRegistry.DecodeString(757235932, 5)
         Try
-            PrintGlobals.Logger.Trace(EncodedStrings.LookupString(1149208976, 5), EncodedStrings.LookupString(1149213087, 3), LanguageRegistry.DecodeString(757235929, 0))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208976, 5), EncodedStrings.LookupString(1149213087, 3), LanguageRegistry.DecodeString(757235929, 0))
 
             ' Nothing is reloaded unless the application state is connected.
-            If PrintGlobals.UserOptions.Printing.ApplicationState = PrintGlobals.enApplicationStates.STATE_CONNECTED Then
+            If PrintGlobals.UserOptions.Printing.State = PrintGlobals.enApplicationStates.STATE_CONNECTED Then
                 Dim StrInfo As String
                 StrInfo = RolePrinter.GetExecutableOrTempPath(659, 738)
                 ' The tree is saved to this path before the reload and read back from it after
@@ -136,7 +136,7 @@ Partial Friend NotInheritable Class MainForm
     Private Sub ShowAboutBox2()
         Dim procName As String = LanguageRegistry.DecodeString(757235921, 8)
         Try
-            PrintGlobals.Logger.Trace(EncodedStrings.LookupString(1149208978, 7), PrintPreviewBuilder2.DecodeString(1710163823, 8), LanguageRegistry.DecodeString(757235935, 6))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208978, 7), PrintPreviewBuilder2.DecodeString(1710163823, 8), LanguageRegistry.DecodeString(757235935, 6))
 
             Dim keyForm As New ProductKeyForm()
             ReportPreviewBuilder.ShowDialogResult(keyForm, 454, 423)

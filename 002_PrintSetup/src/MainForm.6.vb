@@ -25,13 +25,13 @@ Partial Friend NotInheritable Class MainForm
             PrintGlobals.Logger = New TraceLogger()
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208977, 4), ViewPrinter.ResolveText(1555215067, 5), LanguageRegistry.DecodeString(757235933, 4))
 
-            ImageResources.SetLabelText(GetLabel2(), LanguageRegistry.DecodeString(757235928, 1), 259, 322)
-            ImageResources.SetLabelText(GetLabel1(), LanguageRegistry.DecodeString(757235933, 4), 135, 198)
-            ImageResources.SetLabelText(GetLabel3(), LanguageRegistry.DecodeString(757235928, 1), 872, 809)
+            ImageResources.SetLabelText(Label2, LanguageRegistry.DecodeString(757235928, 1), 259, 322)
+            ImageResources.SetLabelText(Label1, LanguageRegistry.DecodeString(757235933, 4), 135, 198)
+            ImageResources.SetLabelText(Label3, LanguageRegistry.DecodeString(757235928, 1), 872, 809)
 
             routineName = ObjectPrintPreview.DecodeString(273801813, 5)
             installedFonts = New System.Drawing.Text.InstalledFontCollection()
-            UserPrintReport.GetToolStripItems(GetComboBox1(), 113, 40).Clear()
+            UserPrintReport.GetToolStripItems(ComboBox1, 113, 40).Clear()
 
             PrintGlobals.UserOptions = New ReportSettings()
             PrintGlobals.MessageCatalog = New SQLServerPrint.clsMessages()
@@ -50,18 +50,18 @@ Partial Friend NotInheritable Class MainForm
             PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.FORM_COMMON, ObjectPrintPreview.DecodeResourceString(676699361, 0), New Object() {GetVersionString()})
 
             'Tool tips for the toolbar buttons
-            UtilityModule.SetToolTipText(GetButtonEighth(), PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, LanguageRegistry.DecodeString(757240013, 6), New Object() {}), 179, 220)
-            UtilityModule.SetToolTipText(GetButtonFirst(), PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, EncodedStrings.LookupString(1149213022, 5), New Object() {}), 136, 231)
-            UtilityModule.SetToolTipText(GetButtonThird(), PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, LanguageRegistry.DecodeString(757239928, 4), New Object() {}), 318, 337)
-            UtilityModule.SetToolTipText(GetButtonSixth(), PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, LanguageRegistry.DecodeString(757239887, 2), New Object() {}), 479, 432)
-            UtilityModule.SetToolTipText(GetButtonNinth(), PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, ObjectPrintPreview.DecodeString(273802331, 3), New Object() {}), 30, 113)
-            UtilityModule.SetToolTipText(GetToolButton2(), PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, ObjectPrintPreview.DecodeResourceString(676696346, 1), New Object() {}), 229, 138)
-            TraceLogger.SetItemText(GetToolButton3(), PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.FORM_MAIN, ObjectPrintPreview.DecodeResourceString(676697361, 3), New Object() {}), 350, 345)
-            UtilityModule.SetToolTipText(GetToolButton3(), PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, ObjectPrintPreview.DecodeResourceString(676697370, 8), New Object() {}), 690, 733)
-            UtilityModule.SetToolTipText(GetButtonSecond(), PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, ViewPrinter.ResolveText(1555214605, 7), New Object() {}), 372, 283)
-            UtilityModule.SetToolTipText(GetButtonFifth(), PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, ViewPrinter.ResolveText(1555214703, 8), New Object() {}), 517, 618)
-            UtilityModule.SetToolTipText(GetButtonFourth(), PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, EncodedStrings.LookupString(1149212953, 2), New Object() {}), 423, 456)
-            UtilityModule.SetToolTipText(GetButtonSeventh(), PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, PrintPreviewBuilder2.DecodeString(1710163503, 2), New Object() {}), 120, 23)
+            UtilityModule.SetToolTipText(ButtonEighth, PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, LanguageRegistry.DecodeString(757240013, 6), New Object() {}), 179, 220)
+            UtilityModule.SetToolTipText(ButtonFirst, PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, EncodedStrings.LookupString(1149213022, 5), New Object() {}), 136, 231)
+            UtilityModule.SetToolTipText(ButtonThird, PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, LanguageRegistry.DecodeString(757239928, 4), New Object() {}), 318, 337)
+            UtilityModule.SetToolTipText(ButtonSixth, PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, LanguageRegistry.DecodeString(757239887, 2), New Object() {}), 479, 432)
+            UtilityModule.SetToolTipText(ButtonNinth, PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, ObjectPrintPreview.DecodeString(273802331, 3), New Object() {}), 30, 113)
+            UtilityModule.SetToolTipText(ToolButton2, PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, ObjectPrintPreview.DecodeResourceString(676696346, 1), New Object() {}), 229, 138)
+            TraceLogger.SetItemText(ToolButton3, PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.FORM_MAIN, ObjectPrintPreview.DecodeResourceString(676697361, 3), New Object() {}), 350, 345)
+            UtilityModule.SetToolTipText(ToolButton3, PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, ObjectPrintPreview.DecodeResourceString(676697370, 8), New Object() {}), 690, 733)
+            UtilityModule.SetToolTipText(ButtonSecond, PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, ViewPrinter.ResolveText(1555214605, 7), New Object() {}), 372, 283)
+            UtilityModule.SetToolTipText(ButtonFifth, PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, ViewPrinter.ResolveText(1555214703, 8), New Object() {}), 517, 618)
+            UtilityModule.SetToolTipText(ButtonFourth, PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, EncodedStrings.LookupString(1149212953, 2), New Object() {}), 423, 456)
+            UtilityModule.SetToolTipText(ButtonSeventh, PrintGlobals.GetFormMessageById(PrintGlobals.enFORM_IDS.FORM_MAIN, PrintPreviewBuilder2.DecodeString(1710163503, 2), New Object() {}), 120, 23)
 
             'Window title with product name and version
             ControlHelpers.SetFormTitle(Me, PrintGlobals.FormatMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.FORM_MAIN, ViewPrinter.ResolveText(1555216833, 0), New Object() {}), New Object() {My.MyComputer.GetProductTitle(RolePrinter.GetAssemblyInfo(My.Application, 770, 889), 904, 1017), EncodedStrings.VersionToString(ObjectDetailsPrinter.GetAssemblyVersion(RolePrinter.GetAssemblyInfo(My.Application, 219, 160), 61, 84), 255, 129)}), 625, 535)
@@ -89,7 +89,7 @@ Partial Friend NotInheritable Class MainForm
 
                 ' Anything recorded before this line, such as the entry above, is written before
                 ' the saved logging setting applies.
-                PrintGlobals.Logger.SetEnabled(PrintGlobals.UserOptions._isInitialized)
+                PrintGlobals.Logger.Enabled = PrintGlobals.UserOptions._isInitialized
 
                 'Restore the saved size and layout
                 Me.Height = PrintGlobals.UserOptions.Dimensions.Height
@@ -100,7 +100,7 @@ Partial Friend NotInheritable Class MainForm
                 PrintGlobals.UserOptions.Printing.State = PrintGlobals.enApplicationStates.STATE_DISCONNECTED
 
                 PrintGlobals.HasErrors = False
-                GetLabel2().Visible = False
+                Label2.Visible = False
                 LoadToolbarImages()
 
                 Me.Show()
@@ -170,7 +170,7 @@ Partial Friend NotInheritable Class MainForm
 
             ' LookupProductIndex reads the registration fields from the options itself, so the
             ' arguments here have no effect on the result.
-            productCode = CType(LookupProductIndex(PrintGlobals.UserOptions.Connection.RegisteredName, PrintGlobals.UserOptions.Connection.RegistrationKey), PrintGlobals.PRODUCT_CODES)
+            productCode = CType(LookupProductIndex(PrintGlobals.UserOptions.Connection.UserName, PrintGlobals.UserOptions.Connection.SerialNumber), PrintGlobals.PRODUCT_CODES)
 
             ' Only these two codes count as registered. Any other code, including zero, opens the
             ' connect dialog.
@@ -185,7 +185,7 @@ Partial Friend NotInheritable Class MainForm
             ' This is checked after both branches, so a registration made in the connect dialog
             ' also hides this button.
             If PrintGlobals.UserOptions.Connection.IsRegistered Then
-                LicenseValidator.SetItemVisible(GetButtonSeventh(), False, 391, 451)
+                LicenseValidator.SetItemVisible(ButtonSeventh, False, 391, 451)
             End If
 
             _formState.gridRenderState = New QueryForm()
@@ -201,7 +201,7 @@ Partial Friend NotInheritable Class MainForm
             ConnectToServer()
 
             UtilityModule.SetCurrentCursor(PrintPreviewPane.GetWaitCursor(605, 636), 592, 556)
-            TraceLogger.SetItemText(GetStatusLabel3(), ObjectPrintPreview.DecodeResourceString(676696365, 1), 786, 789)
+            TraceLogger.SetItemText(StatusLabel3, ObjectPrintPreview.DecodeResourceString(676696365, 1), 786, 789)
 
             PrintGlobals.InitializeSettings()
 
@@ -210,7 +210,7 @@ Partial Friend NotInheritable Class MainForm
         Finally
             ' The cursor and status text are reset even if connecting fails.
             Me.Cursor = Cursors.Default
-            GetStatusLabel3().Text = ViewPrinter.ResolveText(1555215050, 5)
+            StatusLabel3.Text = ViewPrinter.ResolveText(1555215050, 5)
         End Try
 
     End Sub
@@ -257,11 +257,11 @@ Partial Friend NotInheritable Class MainForm
 
     Private Function LookupProductIndex(ByVal registeredName As String, ByVal registrationKey As String) As Int32
 
-        ' The result is zero unless ShowMessage sets pageNumber.
-        _formState.pageNumber = 0
-        ShowMessage(PrintGlobals.UserOptions.Connection.RegisteredName, SQLServerPrint.clsMessages.ResolveString(PrintGlobals.UserOptions.Connection.RegistrationKey, 843, 889))
+        ' The result is zero unless ShowMessage sets ProductCode.
+        _formState.ProductCode = 0
+        ShowMessage(PrintGlobals.UserOptions.Connection.UserName, SQLServerPrint.clsMessages.ResolveString(PrintGlobals.UserOptions.Connection.SerialNumber, 843, 889))
 
-        Return _formState.pageNumber
+        Return _formState.ProductCode
 
     End Function
 
@@ -281,7 +281,7 @@ Partial Friend NotInheritable Class MainForm
             settings = CType(PrintPreviewBuilder2.GetNodeTag(node, 485, 459), PrintGlobals.AnchorSettings)
 
             ' Option Compare Text makes this key match case-insensitive.
-            If settings.Key = key Then Exit Do
+            If settings.NodeType = key Then Exit Do
 
             node = PrintPreviewBuilder3.GetParentNode(node, 127, 121)
 

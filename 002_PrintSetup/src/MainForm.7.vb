@@ -25,10 +25,10 @@ Partial Friend NotInheritable Class MainForm
             path = "GetTreeView()"
             ' Stays set while the tree is rebuilt and is cleared at the end of the normal
             ' path.
-            Me._formState.colorMode = True
+            Me._formState.IsLoading = True
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208981, 0), ObjectPrintPreview.DecodeResourceString(676695795, 6), "GetTreeView()")
 
-            If PrintGlobals.UserOptions.Connection.State = PrintGlobals.enApplicationStates.STATE_CONNECTED Then
+            If PrintGlobals.UserOptions.Printing.State = PrintGlobals.enApplicationStates.STATE_CONNECTED Then
 
                 path = DatabaseReportPrinter.CombinePath(TraceLogger.GetDirectoryPath(RolePrinter.GetAssemblyInfo(My.Application, 961, 954), 624, 638), PrintPreviewBuilder2.DecodeString(1710163827, 1), 724, 728)
                 PrintGlobals.Logger.WriteLog(TablePrintReport.ReplaceText(ObjectPrintPreview.DecodeString(273801825, 6), path, ObjectPrintPreview.DecodeString(273801887, 5), 123, 121))
@@ -41,14 +41,14 @@ Partial Friend NotInheritable Class MainForm
                     ' Cleared before the rebuild, so the first root node is selected below
                     ' unless something sets it again.
                     Me._formState.selectedNode = Nothing
-                    UtilityModule.LoadDocument(Me._formState.layoutXml, path, 635, 617)
+                    UtilityModule.LoadDocument(Me._formState.Document, path, 635, 617)
 
                     ' Only "prop" elements are read; each becomes a branch under the server
                     ' node in the loop below.
-                    propertyNodes = UserPrintReport.SelectNodeList(Me._formState.layoutXml, "prop", 784, 790)
+                    propertyNodes = UserPrintReport.SelectNodeList(Me._formState.Document, "prop", 784, 790)
 
                     tree = GetTreeView()
-                    PrintPreviewHelper.SetImageList(tree, Me.GetImageList1(), 673, 739)
+                    PrintPreviewHelper.SetImageList(tree, Me.ImageList1, 673, 739)
                     ControlHelpers.ClearTreeNodes(PrintPreviewBuilder3.GetNodes(tree, 67, 25), 740, 709)
                     ' Paired with EndUpdate after the loop, so the tree does not repaint while
                     ' nodes are added.
@@ -57,9 +57,9 @@ Partial Friend NotInheritable Class MainForm
 
                     serverNode = RolePrinter.AddTreeNode(PrintPreviewBuilder3.GetNodes(GetTreeView(), 562, 616), ApplicationRolePrinter.GetServerName(PrintGlobals.CurrentServer, 980, 932), ApplicationRolePrinter.GetServerName(PrintGlobals.CurrentServer, 147, 227), 12, 12, 898, 921)
 
-                    anchor.Server = PrintGlobals.CurrentServer
-                    anchor.Key = LanguageRegistry.DecodeString(757240115, 4)
-                    anchor.Loaded = False
+                    anchor.SmoObject = PrintGlobals.CurrentServer
+                    anchor.NodeType = LanguageRegistry.DecodeString(757240115, 4)
+                    anchor.HasPlaceholder = False
 
                     smoServer = PrintGlobals.CurrentServer
                     ' These calls must run before the loop below enumerates SMO collections.
@@ -101,16 +101,16 @@ Partial Friend NotInheritable Class MainForm
                     serverNode.Tag = anchor
                     ' The node key is the server name plus "_Prop_node". Because this node is
                     ' added before the loop, it sits ahead of the XML branches.
-                    propertiesNode = serverNode.Nodes.Add(PrintGlobals.CurrentServer.Name & "_Prop_node", PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.FRM_MAIN, ViewPrinter.ResolveText(1555214861, 5), New Object() {PrintGlobals.CurrentServer.Name}), 28, 28)
+                    propertiesNode = serverNode.Nodes.Add(PrintGlobals.CurrentServer.Name & "_Prop_node", PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.FORM_MAIN, ViewPrinter.ResolveText(1555214861, 5), New Object() {PrintGlobals.CurrentServer.Name}), 28, 28)
                     propertiesNode.ForeColor = Color.RoyalBlue
 
                     ' A new instance is needed because serverNode.Tag still holds the previous
                     ' one. Changing that one would also change the server node's tag.
                     anchor = New PrintGlobals.AnchorSettings
-                    anchor.Server = PrintGlobals.CurrentServer
-                    anchor.Key = LanguageRegistry.DecodeString(757240540, 1)
-                    anchor.Loaded = False
-                    anchor.Value = Nothing
+                    anchor.SmoObject = PrintGlobals.CurrentServer
+                    anchor.NodeType = LanguageRegistry.DecodeString(757240540, 1)
+                    anchor.HasPlaceholder = False
+                    anchor.Anchor = Nothing
                     propertiesNode.Tag = anchor
 
                     For Each propertyNode As XmlNode In propertyNodes
@@ -139,7 +139,7 @@ Partial Friend NotInheritable Class MainForm
                 GetTreeView().SelectedNode = Me._formState.selectedNode
             End If
 
-            Me._formState.colorMode = False
+            Me._formState.IsLoading = False
 
         Catch ex As Exception
             PrintGlobals.LogError(ex, TheStartNodeText)

@@ -19,9 +19,9 @@ Partial Friend NotInheritable Class MainForm
 			
 			Dim settings As New PrintGlobals.AnchorSettings
 			
-			settings.Key = ReadXmlAttribute(element, PrintPreviewBuilder2.DecodeString(1710163942, 1))
-			settings.IsSelectable = PrintPreviewBuilder2.CompareStrings(ReadXmlAttribute(element, LanguageRegistry.DecodeString(757240526, 6)), ObjectPrintPreview.DecodeResourceString(676699824, 6), True, 158, 165) = 0
-			settings.Tag = SQLServerPrint.ColorEventArgs.BoxedValueOf(tag, 237, 132)
+			settings.NodeType = ReadXmlAttribute(element, PrintPreviewBuilder2.DecodeString(1710163942, 1))
+			settings.HasPlaceholder = PrintPreviewBuilder2.CompareStrings(ReadXmlAttribute(element, LanguageRegistry.DecodeString(757240526, 6)), ObjectPrintPreview.DecodeResourceString(676699824, 6), True, 158, 165) = 0
+			settings.SmoObject = SQLServerPrint.ColorEventArgs.BoxedValueOf(tag, 237, 132)
 			
 			RolePrinter.SetTag(node, settings, 566, 521)
 			
@@ -70,7 +70,7 @@ Partial Friend NotInheritable Class MainForm
 				
 				settings = CType(PrintPreviewBuilder2.GetNodeTag(node, 137, 167), PrintGlobals.AnchorSettings)
 				settings.Visited = False
-				isSelectable = settings.IsSelectable
+				isSelectable = settings.HasPlaceholder
 				If isSelectable Then
 					SetNodeState(node, True)
 					DatabaseReportPrinter.SetChecked(node, True, 645, 646)
@@ -268,7 +268,7 @@ Partial Friend NotInheritable Class MainForm
 	End Sub
 	
 	Private Sub OnNodeHover(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseHoverEventArgs)
-		GetStatusLabel1().Text = PrintPreviewBuilder.GetNodeFullPath(RolePrinter.GetHoverNode(e, 941, 930), 886, 884)
+		StatusLabel1.Text = PrintPreviewBuilder.GetNodeFullPath(RolePrinter.GetHoverNode(e, 941, 930), 886, 884)
 	End Sub
 	
 	Private Sub SetSearchText(ByRef value As String)
@@ -298,12 +298,12 @@ Partial Friend NotInheritable Class MainForm
 			' Selectable nodes are prepared with SetNodeState before they open. For other nodes
 			' only the status text changes. The expansion itself is never cancelled here.
 			settings = CType(PrintPreviewBuilder2.GetNodeTag(ObjectPrintPreview.GetCancelledNode(e, 659, 664), 265, 295), PrintGlobals.AnchorSettings)
-			isSelectable = settings.IsSelectable
+			isSelectable = settings.HasPlaceholder
 			If isSelectable Then
-				PrintGlobals.Logger.SetMessage(PrintIndexBuilder.ConcatStrings(LanguageRegistry.DecodeString(757240479, 8), ReportPreviewBuilder.GetNodeText(ObjectPrintPreview.GetCancelledNode(e, 909, 902), 336, 310), EncodedStrings.LookupString(1149213476, 7), settings.Key, 981, 919))
+				PrintGlobals.Logger.Message = PrintIndexBuilder.ConcatStrings(LanguageRegistry.DecodeString(757240479, 8), ReportPreviewBuilder.GetNodeText(ObjectPrintPreview.GetCancelledNode(e, 909, 902), 336, 310), EncodedStrings.LookupString(1149213476, 7), settings.NodeType, 981, 919)
 				SetNodeState(ObjectPrintPreview.GetCancelledNode(e, 220, 215), False)
 			Else
-				GetStatusLabel1().Text = LanguageRegistry.DecodeString(757235932, 5)
+				StatusLabel1.Text = LanguageRegistry.DecodeString(757235932, 5)
 			End If
 		Catch ex As Exception
 			PrintGlobals.LogError(ex, methodName)

@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class MainForm
 
         Try
 
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149208982, 3), ObjectPrintPreview.DecodeString(273801508, 7), LanguageRegistry.DecodeString(757235935, 6))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208982, 3), ObjectPrintPreview.DecodeString(273801508, 7), LanguageRegistry.DecodeString(757235935, 6))
 
             Dim o As TreeNode
 
@@ -26,7 +26,7 @@ Partial Friend NotInheritable Class MainForm
             Dim settings As PrintGlobals.AnchorSettings = CType(node.Tag, PrintGlobals.AnchorSettings)
             ' Cleared before any printer runs, so a value left from an earlier walk is dropped
             ' even when no branch below matches this node.
-            settings.RenderedObject = Nothing
+            settings.Anchor = Nothing
             ' Counted before the type checks, so nodes that print nothing (grouping nodes,
             ' unmatched types) still advance the progress value.
             count = count + 1
@@ -36,7 +36,7 @@ Partial Friend NotInheritable Class MainForm
             blnTable = (TypeOf settings.SmoObject Is Microsoft.SqlServer.Management.Smo.Table)
             If blnTable = True Then
 
-                With New TablePrintReport(_formState.printDocument, GetExportOptions(), _formState.printOptions, _formState.printContext)
+                With New TablePrintReport(_formState.printDocument, GetExportOptions(), _formState.IndexBuilder, _formState.TableOfContents)
                     .WriteTableDetails(CType(settings.SmoObject, Microsoft.SqlServer.Management.Smo.Table), node)
                 End With
 
@@ -49,7 +49,7 @@ Partial Friend NotInheritable Class MainForm
             blnView = (TypeOf settings.SmoObject Is Microsoft.SqlServer.Management.Smo.View)
             If blnView = True Then
 
-                With New ViewPrinter(_formState.printDocument, GetExportOptions(), _formState.printOptions, _formState.printContext)
+                With New ViewPrinter(_formState.printDocument, GetExportOptions(), _formState.IndexBuilder, _formState.TableOfContents)
                     .PrintViewDetails(CType(settings.SmoObject, Microsoft.SqlServer.Management.Smo.View), node)
                 End With
 
@@ -63,7 +63,7 @@ Partial Friend NotInheritable Class MainForm
             blnSP = (TypeOf settings.SmoObject Is Microsoft.SqlServer.Management.Smo.StoredProcedure)
             If blnSP = True Then
 
-                With New ObjectPrintPreview(_formState.printDocument, GetExportOptions(), _formState.printOptions, _formState.printContext)
+                With New ObjectPrintPreview(_formState.printDocument, GetExportOptions(), _formState.IndexBuilder, _formState.TableOfContents)
                     .PrintStoredProcedure(CType(settings.SmoObject, Microsoft.SqlServer.Management.Smo.StoredProcedure), node)
                 End With
 
@@ -75,7 +75,7 @@ Partial Friend NotInheritable Class MainForm
             blnAR = (TypeOf settings.SmoObject Is Microsoft.SqlServer.Management.Smo.ApplicationRole)
             If blnAR = True Then
 
-                With New ApplicationRolePrinter(_formState.printDocument, GetExportOptions(), _formState.printOptions, _formState.printContext)
+                With New ApplicationRolePrinter(_formState.printDocument, GetExportOptions(), _formState.IndexBuilder, _formState.TableOfContents)
                     .PrintApplicationRole(CType(settings.SmoObject, Microsoft.SqlServer.Management.Smo.ApplicationRole), node)
                 End With
 
@@ -89,7 +89,7 @@ Partial Friend NotInheritable Class MainForm
             blnDBR = (TypeOf settings.SmoObject Is Microsoft.SqlServer.Management.Smo.DatabaseRole)
             If blnDBR = True Then
 
-                With New RolePrintPreview(_formState.printDocument, GetExportOptions(), _formState.printOptions, _formState.printContext)
+                With New RolePrintPreview(_formState.printDocument, GetExportOptions(), _formState.IndexBuilder, _formState.TableOfContents)
                     .PrintRole(CType(settings.SmoObject, Microsoft.SqlServer.Management.Smo.DatabaseRole), node)
                 End With
 
@@ -102,7 +102,7 @@ Partial Friend NotInheritable Class MainForm
             blnUDF = (TypeOf settings.SmoObject Is Microsoft.SqlServer.Management.Smo.UserDefinedFunction)
             If blnUDF = True Then
 
-                With New ObjectDetailsPrintForm(_formState.printDocument, GetExportOptions(), _formState.printOptions, _formState.printContext)
+                With New ObjectDetailsPrintForm(_formState.printDocument, GetExportOptions(), _formState.IndexBuilder, _formState.TableOfContents)
                     .PrintUserFunction(CType(settings.SmoObject, Microsoft.SqlServer.Management.Smo.UserDefinedFunction), node)
                 End With
 
@@ -116,7 +116,7 @@ Partial Friend NotInheritable Class MainForm
             blnDDLT = (TypeOf settings.SmoObject Is Microsoft.SqlServer.Management.Smo.DatabaseDdlTrigger)
             If blnDDLT = True Then
 
-                With New ObjectDetailsPrinter(_formState.printDocument, GetExportOptions(), _formState.printOptions, _formState.printContext)
+                With New ObjectDetailsPrinter(_formState.printDocument, GetExportOptions(), _formState.IndexBuilder, _formState.TableOfContents)
                     .PrintObjectDetails(CType(settings.SmoObject, Microsoft.SqlServer.Management.Smo.DatabaseDdlTrigger), node)
                 End With
 
@@ -129,7 +129,7 @@ Partial Friend NotInheritable Class MainForm
             blnSA = (TypeOf settings.SmoObject Is Microsoft.SqlServer.Management.Smo.SqlAssembly)
             If blnSA = True Then
 
-                With New ReportPreviewBuilder(_formState.printDocument, GetExportOptions(), _formState.printOptions, _formState.printContext)
+                With New ReportPreviewBuilder(_formState.printDocument, GetExportOptions(), _formState.IndexBuilder, _formState.TableOfContents)
                     .PrintObjectReport(CType(settings.SmoObject, Microsoft.SqlServer.Management.Smo.SqlAssembly), node)
                 End With
 
@@ -144,7 +144,7 @@ Partial Friend NotInheritable Class MainForm
             blnUDDT = (TypeOf settings.SmoObject Is Microsoft.SqlServer.Management.Smo.UserDefinedDataType)
             If blnUDDT = True Then
 
-                With New PrintPreviewBuilder2(_formState.printDocument, GetExportOptions(), _formState.printOptions, _formState.printContext)
+                With New PrintPreviewBuilder2(_formState.printDocument, GetExportOptions(), _formState.IndexBuilder, _formState.TableOfContents)
                     .PrintUserDataType(CType(settings.SmoObject, Microsoft.SqlServer.Management.Smo.UserDefinedDataType), node)
                 End With
 
@@ -157,7 +157,7 @@ Partial Friend NotInheritable Class MainForm
             blnR = (TypeOf settings.SmoObject Is Microsoft.SqlServer.Management.Smo.Rule)
             If blnR = True Then
 
-                With New PrintPreviewBuilder(_formState.printDocument, GetExportOptions(), _formState.printOptions, _formState.printContext)
+                With New PrintPreviewBuilder(_formState.printDocument, GetExportOptions(), _formState.IndexBuilder, _formState.TableOfContents)
                     .PrintRuleDetails(CType(settings.SmoObject, Microsoft.SqlServer.Management.Smo.Rule), node)
                 End With
 
@@ -170,7 +170,7 @@ Partial Friend NotInheritable Class MainForm
             blnD = (TypeOf settings.SmoObject Is Microsoft.SqlServer.Management.Smo.[Default])
             If blnD = True Then
 
-                With New PrintPreviewPane(_formState.printDocument, GetExportOptions(), _formState.printOptions, _formState.printContext)
+                With New PrintPreviewPane(_formState.printDocument, GetExportOptions(), _formState.IndexBuilder, _formState.TableOfContents)
                     .PrintSelectedObject(CType(settings.SmoObject, Microsoft.SqlServer.Management.Smo.[Default]), node)
                 End With
 
@@ -185,7 +185,7 @@ Partial Friend NotInheritable Class MainForm
             blnU = (TypeOf settings.SmoObject Is Microsoft.SqlServer.Management.Smo.User)
             If blnU = True Then
 
-                With New UserPrintReport(_formState.printDocument, GetExportOptions(), _formState.printOptions, _formState.printContext)
+                With New UserPrintReport(_formState.printDocument, GetExportOptions(), _formState.IndexBuilder, _formState.TableOfContents)
                     .BuildUserReport(CType(settings.SmoObject, Microsoft.SqlServer.Management.Smo.User), node)
                 End With
 
@@ -198,7 +198,7 @@ Partial Friend NotInheritable Class MainForm
 
             blnS = (TypeOf settings.SmoObject Is Microsoft.SqlServer.Management.Smo.Schema)
             If blnS = True Then
-                With New SchemaPrintReport(_formState.printDocument, GetExportOptions(), _formState.printOptions, _formState.printContext)
+                With New SchemaPrintReport(_formState.printDocument, GetExportOptions(), _formState.IndexBuilder, _formState.TableOfContents)
                     .PrintSchemaObject(CType(settings.SmoObject, Microsoft.SqlServer.Management.Smo.Schema), node)
                 End With
 
@@ -213,7 +213,7 @@ Partial Friend NotInheritable Class MainForm
             blnL = (TypeOf settings.SmoObject Is Microsoft.SqlServer.Management.Smo.Login)
             If blnL = True Then
 
-                With New ReportWriter(_formState.printDocument, GetExportOptions(), _formState.printOptions, _formState.printContext)
+                With New ReportWriter(_formState.printDocument, GetExportOptions(), _formState.IndexBuilder, _formState.TableOfContents)
                     .WriteLoginReport(CType(settings.SmoObject, Microsoft.SqlServer.Management.Smo.Login), node)
                 End With
 
@@ -226,7 +226,7 @@ Partial Friend NotInheritable Class MainForm
             blnSR = (TypeOf settings.SmoObject Is Microsoft.SqlServer.Management.Smo.ServerRole)
             If blnSR = True Then
 
-                With New RolePrinter(_formState.printDocument, GetExportOptions(), _formState.printOptions, _formState.printContext)
+                With New RolePrinter(_formState.printDocument, GetExportOptions(), _formState.IndexBuilder, _formState.TableOfContents)
                     .PrintServerRole(CType(settings.SmoObject, Microsoft.SqlServer.Management.Smo.ServerRole), node)
                 End With
 
@@ -239,11 +239,11 @@ Partial Friend NotInheritable Class MainForm
 
             ' Database and server nodes are matched by their ObjectType text rather than by SMO
             ' type. Because of Option Compare Text, this comparison ignores case.
-            blnDB = settings.ObjectType = LanguageRegistry.DecodeString(757240446, 7)
+            blnDB = settings.NodeType = LanguageRegistry.DecodeString(757240446, 7)
             If blnDB = True Then
 
 
-                With New DatabaseReportPrinter(_formState.printDocument, GetExportOptions(), _formState.printOptions, _formState.printContext)
+                With New DatabaseReportPrinter(_formState.printDocument, GetExportOptions(), _formState.IndexBuilder, _formState.TableOfContents)
                     ' This cast assumes that an ObjectType match means SmoObject really is a
                     ' Database. If it is not, the cast throws and the exception is handled like
                     ' any other failure on this node.
@@ -257,10 +257,10 @@ Partial Friend NotInheritable Class MainForm
 
             Dim blnSV As Boolean
 
-            blnSV = settings.ObjectType = LanguageRegistry.DecodeString(757240542, 3)
+            blnSV = settings.NodeType = LanguageRegistry.DecodeString(757240542, 3)
             If blnSV = True Then
 
-                With New ServerPrintReport(_formState.printDocument, GetExportOptions(), _formState.printOptions, _formState.printContext)
+                With New ServerPrintReport(_formState.printDocument, GetExportOptions(), _formState.IndexBuilder, _formState.TableOfContents)
                     ' Same assumption as the database branch: SmoObject must be a Server when the
                     ' ObjectType text matches.
                     .PrintObjectDetails(CType(settings.SmoObject, Microsoft.SqlServer.Management.Smo.Server), node)

@@ -6,10 +6,9 @@ Friend NotInheritable Partial Class MainForm
 
     Private components As System.ComponentModel.IContainer
 
-    Private Items As New ArrayList
-    Private Document As New XmlDocument
-
     Public Sub New()
+        _formState.Items = New ArrayList
+        _formState.Document = New XmlDocument
         InitializeComponent()
     End Sub
 

@@ -2,7 +2,7 @@ Partial Friend NotInheritable Class MainForm
     Inherits System.Windows.Forms.Form
 
     Private Sub InitializeComponent()
-        Me._formState.Components = New System.ComponentModel.Container()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(MainForm))
         Me.MainMenu = New System.Windows.Forms.MenuStrip()
         Me.FileMenu = New System.Windows.Forms.ToolStripMenuItem()
@@ -72,8 +72,8 @@ Partial Friend NotInheritable Class MainForm
         Me.ComboBox2 = New System.Windows.Forms.ToolStripComboBox()
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
         Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog()
-        Me.ImageList1 = New System.Windows.Forms.ImageList(Me._formState.Components)
-        Me.ContextMenu1 = New System.Windows.Forms.ContextMenuStrip(Me._formState.Components)
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
+        Me.ContextMenu1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.ToolButton4 = New System.Windows.Forms.ToolStripButton()
         Me.ToolButton5 = New System.Windows.Forms.ToolStripButton()
         Me.ToolButton6 = New System.Windows.Forms.ToolStripButton()

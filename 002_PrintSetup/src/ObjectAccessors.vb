@@ -73,4 +73,129 @@ Friend NotInheritable Class ObjectAccessors
         Dim plainText As String = System.Text.Encoding.UTF8.GetString(plainBytes, 0, byteCount)
         Return plainText
     End Function
+
+    Friend Shared Sub AddCheckedChangedHandler(ByVal button As RadioButton, ByVal handler As EventHandler, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 99
+        Loop
+        AddHandler button.CheckedChanged, handler
+    End Sub
+
+    Friend Shared Sub ApplyPageHeaderFooter(ByVal area As S1PrintPreviewControl.S1RenderArea, ByVal header As String, ByVal footer As String, ByVal columns As Integer, ByVal forceLandscape As Boolean, ByVal startNewPage As Boolean, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 115
+        Loop
+        area.SetPageHeaderFooter(header, footer, columns, forceLandscape, startNewPage)
+    End Sub
+
+    ''' <summary>
+    ''' key2 Xor key1 picks the check: 116 tests that the file exists, 117 that the text is empty.
+    ''' </summary>
+    Friend Shared Function CheckFileExists(ByVal path As String, ByVal key1 As Integer, ByVal key2 As Integer) As Boolean
+        Do
+            Select Case key2 Xor key1
+                Case 116
+                    Return File.Exists(path)
+                Case 117
+                    Return String.IsNullOrEmpty(path)
+            End Select
+        Loop
+    End Function
+
+    Friend Shared Function GetCollectionCount(ByVal collection As SmoCollectionBase, ByVal key1 As Integer, ByVal key2 As Integer) As Integer
+        Do Until (key2 Xor key1) = 125
+        Loop
+        Return collection.Count
+    End Function
+
+    Friend Shared Function GetColumnName(ByVal column As Column, ByVal key1 As Integer, ByVal key2 As Integer) As String
+        Do Until (key2 Xor key1) = 116
+        Loop
+        Return column.Name
+    End Function
+
+    Friend Shared Function GetDatabases(ByVal server As Server, ByVal key1 As Integer, ByVal key2 As Integer) As DatabaseCollection
+        Do Until (key2 Xor key1) = 13
+        Loop
+        Return server.Databases
+    End Function
+
+    Friend Shared Function GetDataColumns(ByVal table As DataTable, ByVal key1 As Integer, ByVal key2 As Integer) As DataColumnCollection
+        Do Until (key2 Xor key1) = 12
+        Loop
+        Return table.Columns
+    End Function
+
+    Friend Shared Function GetPrintDocument(ByVal area As S1PrintPreviewControl.S1RenderArea, ByVal key1 As Integer, ByVal key2 As Integer) As S1PrintPreviewControl.S1PrintDocument
+        Do Until (key2 Xor key1) = 77
+        Loop
+        Return area.S1PrintDocument
+    End Function
+
+    Friend Shared Function GetPropertyByName(ByVal properties As SqlPropertyCollection, ByVal name As String, ByVal key1 As Integer, ByVal key2 As Integer) As [Property]
+        Do Until (key2 Xor key1) = 94
+        Loop
+        Return properties(name)
+    End Function
+
+    Friend Shared Function GetSelectedTreeNode(ByVal tree As TreeView, ByVal key1 As Integer, ByVal key2 As Integer) As TreeNode
+        Do Until (key2 Xor key1) = 43
+        Loop
+        Return tree.SelectedNode
+    End Function
+
+    Friend Shared Function GetTempFolder(ByVal key1 As Integer, ByVal key2 As Integer) As String
+        Do Until (key2 Xor key1) = 102
+        Loop
+        Return Path.GetTempPath()
+    End Function
+
+    ''' <summary>
+    ''' The text colour used when colour mode is off.
+    ''' </summary>
+    Friend Shared Function GetThemeColor(ByVal key1 As Integer, ByVal key2 As Integer) As Color
+        Do Until (key2 Xor key1) = 91
+        Loop
+        Return Color.Black
+    End Function
+
+    Friend Shared Function GetUserTypeExtendedProperties(ByVal dataType As UserDefinedDataType, ByVal key1 As Integer, ByVal key2 As Integer) As ExtendedPropertyCollection
+        Do Until (key2 Xor key1) = 55
+        Loop
+        Return dataType.ExtendedProperties
+    End Function
+
+    Friend Shared Sub LoadRichTextFile(ByVal box As RichTextBox, ByVal path As String, ByVal fileType As RichTextBoxStreamType, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 81
+        Loop
+        box.LoadFile(path, fileType)
+    End Sub
+
+    Friend Shared Function SelectXmlNode(ByVal node As System.Xml.XmlNode, ByVal xpath As String, ByVal key1 As Integer, ByVal key2 As Integer) As System.Xml.XmlNode
+        Do Until (key2 Xor key1) = 77
+        Loop
+        Return node.SelectSingleNode(xpath)
+    End Function
+
+    Friend Shared Sub SetFontBold(ByVal fontItem As S1PrintPreviewControl.clsFontItem, ByVal value As Boolean, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 100
+        Loop
+        fontItem.Bold = value
+    End Sub
+
+    Friend Shared Sub SetObjectY(ByVal target As C1.C1Preview.RenderObject, ByVal value As C1.C1Preview.Unit, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 85
+        Loop
+        target.Y = value
+    End Sub
+
+    Friend Shared Sub SetStyleFontSize(ByVal style As C1.C1Preview.Style, ByVal value As Single, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 71
+        Loop
+        style.FontSize = value
+    End Sub
+
+    Friend Shared Function ShowMessageBox(ByVal prompt As String, ByVal buttons As MsgBoxStyle, ByVal title As Object, ByVal key1 As Integer, ByVal key2 As Integer) As MsgBoxResult
+        Do Until (key2 Xor key1) = 94
+        Loop
+        Return MsgBox(prompt, buttons, title)
+    End Function
 End Class

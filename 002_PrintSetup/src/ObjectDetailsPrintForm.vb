@@ -270,4 +270,120 @@ Friend NotInheritable Class ObjectDetailsPrintForm
 
 #End Region
 
+    ''' <summary>
+    ''' The state fields of MainForm.
+    ''' </summary>
+    Friend Structure MainFormControls
+        Friend PrintDocument As S1PrintPreviewControl.S1PrintDocument
+        Friend PreviewControl As S1PrintPreviewControl.S1PrintPreviewControl
+        Friend IndexBuilder As PrintIndexBuilder
+        Friend TableOfContents As TocBuilder
+        Friend Document As System.Xml.XmlDocument
+        Friend Items As ArrayList
+        Friend fontList As PrintPreviewForm
+        Friend gridRenderState As QueryForm
+        Friend SettingsForm As Form
+        Friend selectedNode As TreeNode
+        Friend isPrinting As Boolean
+        Friend IsLoading As Boolean
+        Friend IsUpdating As Boolean
+        Friend ProductCode As PrintGlobals.PRODUCT_CODES
+        Friend FileName As String
+        Friend PortNumber As String
+        Friend SearchText As String
+    End Structure
+
+    Friend Shared Sub AddValidatingHandler(ByVal control As Control, ByVal handler As System.ComponentModel.CancelEventHandler, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 7
+        Loop
+        AddHandler control.Validating, handler
+    End Sub
+
+    Friend Shared Function EnumPermissions(ByVal schema As Schema, ByVal key1 As Integer, ByVal key2 As Integer) As ObjectPermissionInfo()
+        Do Until (key2 Xor key1) = 38
+        Loop
+        Return schema.EnumObjectPermissions()
+    End Function
+
+    Friend Shared Function FocusOrGetEnabled(ByVal control As Control, ByVal key1 As Integer, ByVal key2 As Integer) As Boolean
+        Do Until (key2 Xor key1) = 40
+        Loop
+        Return control.Enabled
+    End Function
+
+    Friend Shared Function GetExtendedProperties(ByVal user As User, ByVal key1 As Integer, ByVal key2 As Integer) As ExtendedPropertyCollection
+        Do Until (key2 Xor key1) = 111
+        Loop
+        Return user.ExtendedProperties
+    End Function
+
+    Friend Shared Function GetFiles(ByVal fileGroup As FileGroup, ByVal key1 As Integer, ByVal key2 As Integer) As DataFileCollection
+        Do Until (key2 Xor key1) = 106
+        Loop
+        Return fileGroup.Files
+    End Function
+
+    Friend Shared Function GetGrowth(ByVal file As DataFile, ByVal key1 As Integer, ByVal key2 As Integer) As Double
+        Do Until (key2 Xor key1) = 83
+        Loop
+        Return file.Growth
+    End Function
+
+    Friend Shared Function GetSortedValue(ByVal list As SortedList, ByVal key As Object, ByVal key1 As Integer, ByVal key2 As Integer) As Object
+        Do Until (key2 Xor key1) = 121
+        Loop
+        Return list(key)
+    End Function
+
+    Friend Shared Function GetSqlDataType(ByVal dataType As DataType, ByVal key1 As Integer, ByVal key2 As Integer) As SqlDataType
+        Do Until (key2 Xor key1) = 7
+        Loop
+        Return dataType.SqlDataType
+    End Function
+
+    Friend Shared Function PadRightText(ByVal text As String, ByVal width As Integer, ByVal key1 As Integer, ByVal key2 As Integer) As String
+        Do Until (key2 Xor key1) = 38
+        Loop
+        Return text.PadRight(width)
+    End Function
+
+    Friend Shared Sub RenderLine(ByVal area As S1PrintPreviewControl.S1RenderArea, ByVal color As Color, ByVal thickness As C1.C1Preview.Unit, ByVal paddingTop As C1.C1Preview.Unit, ByVal paddingBottom As C1.C1Preview.Unit, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 25
+        Loop
+        area.RenderLine(color, thickness, paddingTop, paddingBottom)
+    End Sub
+
+    Friend Shared Sub SetImage(ByVal target As C1.C1Preview.RenderImage, ByVal image As Image, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 124
+        Loop
+        target.Image = image
+    End Sub
+
+    Friend Shared Sub SetWidth(ByVal settings As C1.C1Preview.C1PageSettings, ByVal width As C1.C1Preview.Unit, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 75
+        Loop
+        settings.Width = width
+    End Sub
+
+    Friend Shared Sub ShowOrRefresh(ByVal form As Form, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 93
+        Loop
+        If form.Visible Then
+            form.Refresh()
+        Else
+            form.Show()
+        End If
+    End Sub
+
+    Friend Shared Function ToText(ByVal smoObject As SqlSmoObject, ByVal key1 As Integer, ByVal key2 As Integer) As String
+        Do Until (key2 Xor key1) = 19
+        Loop
+        Return smoObject.ToString()
+    End Function
+
+    Friend Shared Function TrimEndChars(ByVal text As String, ByVal trimChars() As Char, ByVal key1 As Integer, ByVal key2 As Integer) As String
+        Do Until (key2 Xor key1) = 118
+        Loop
+        Return text.TrimEnd(trimChars)
+    End Function
 End Class

@@ -34,7 +34,7 @@ Friend NotInheritable Class ObjectDetailsPrinter
 
         Try
 
-            PrintGlobals.Logger.WriteEntry(EncodedStrings.LookupString(1149207788, 5), ObjectPrintPreview.DecodeString(273804308, 2), LanguageRegistry.DecodeString(757235929, 0))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207788, 5), ObjectPrintPreview.DecodeString(273804308, 2), LanguageRegistry.DecodeString(757235929, 0))
 
             File = New ArrayList
             TempFileName = LanguageRegistry.DecodeString(757235929, 0)
@@ -46,7 +46,7 @@ Friend NotInheritable Class ObjectDetailsPrinter
             End If
 
             PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS
-            ThisDetailLevel = PrintGlobals.UserOptions.ObjectOptions.GetOptions(PrintPreviewHelper.GetTypeName(Trigger, 322, 268))
+            ThisDetailLevel = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(Trigger, 322, 268))
 
             PrintGlobals.CurrentDatabase = Trigger.Parent
             PrintGlobals.CurrentObject = Trigger
@@ -117,7 +117,7 @@ Friend NotInheritable Class ObjectDetailsPrinter
 
         Try
 
-            PrintGlobals.Logger.WriteEntry(EncodedStrings.LookupString(1149207777, 8), EncodedStrings.LookupString(1149207148, 0), LanguageRegistry.DecodeString(757235928, 1))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207777, 8), EncodedStrings.LookupString(1149207148, 0), LanguageRegistry.DecodeString(757235928, 1))
 
             FirstText = LanguageRegistry.DecodeString(757235921, 8)
             SecondText = LanguageRegistry.DecodeString(757235933, 4)
@@ -144,13 +144,115 @@ Friend NotInheritable Class ObjectDetailsPrinter
     ''' </summary>
     <StructLayout(LayoutKind.Auto)>
     Friend Structure PrintState
-        Friend FirstText As String
-        Friend SecondText As String
-        Friend FirstDocument As System.Xml.XmlDocument
-        Friend SecondDocument As System.Xml.XmlDocument
-        Friend ThirdDocument As System.Xml.XmlDocument
-        Friend FirstBytes() As Byte
-        Friend SecondBytes() As Byte
+        Friend sType As String
+        Friend sKeywords As String
+        Friend xmlMessages As System.Xml.XmlDocument
+        Friend xmlTypes As System.Xml.XmlDocument
+        Friend xmlKeywords As System.Xml.XmlDocument
+        Friend bFirstByte() As Byte
+        Friend bSecondByte() As Byte
     End Structure
 
+    Friend Shared Sub BindControlHandler(ByVal control As Control, ByVal handler As EventHandler, ByVal key1 As Integer, ByVal key2 As Integer)
+        ' 17 wires the handler to Click (buttons), 19 to TextChanged (combos, typed or picked).
+        Do
+            Select Case key2 Xor key1
+                Case 17
+                    AddHandler control.Click, handler
+                    Return
+                Case 19
+                    AddHandler control.TextChanged, handler
+                    Return
+            End Select
+        Loop
+    End Sub
+
+    Friend Shared Function GetAssemblyVersion(ByVal info As Microsoft.VisualBasic.ApplicationServices.AssemblyInfo, ByVal key1 As Integer, ByVal key2 As Integer) As Version
+        Do Until (key2 Xor key1) = 105
+        Loop
+        Return info.Version
+    End Function
+
+    Friend Shared Function GetFileSize(ByVal file As DataFile, ByVal key1 As Integer, ByVal key2 As Integer) As Double
+        Do Until (key2 Xor key1) = 66
+        Loop
+        Return file.Size
+    End Function
+
+    Friend Shared Function GetFontItem(ByVal items As S1PrintPreviewControl.clsFontItems, ByVal name As String, ByVal key1 As Integer, ByVal key2 As Integer) As S1PrintPreviewControl.clsFontItem
+        Do Until (key2 Xor key1) = 66
+        Loop
+        Return items(name)
+    End Function
+
+    Friend Shared Function GetFontSize(ByVal fontItem As S1PrintPreviewControl.clsFontItem, ByVal key1 As Integer, ByVal key2 As Integer) As Single
+        Do Until (key2 Xor key1) = 126
+        Loop
+        Return fontItem.Size
+    End Function
+
+    Friend Shared Function GetIndexedColumnName(ByVal column As IndexedColumn, ByVal key1 As Integer, ByVal key2 As Integer) As String
+        Do Until (key2 Xor key1) = 81
+        Loop
+        Return column.Name
+    End Function
+
+    Friend Shared Function GetPageLayout(ByVal document As C1PrintDocument, ByVal key1 As Integer, ByVal key2 As Integer) As PageLayout
+        Do Until (key2 Xor key1) = 28
+        Loop
+        Return document.PageLayout
+    End Function
+
+    Friend Shared Function GetRectangleX(ByVal bounds As Rectangle, ByVal key1 As Integer, ByVal key2 As Integer) As Integer
+        Do Until (key2 Xor key1) = 114
+        Loop
+        Return bounds.X
+    End Function
+
+    Friend Shared Function GetServerPermission(ByVal permissions As ServerPermissionSet, ByVal key1 As Integer, ByVal key2 As Integer) As Boolean
+        Do
+            Select Case key2 Xor key1
+                Case 73
+                    Return permissions.AdministerBulkOperations
+                Case 74
+                    Return permissions.AlterAnyLinkedServer
+            End Select
+        Loop
+    End Function
+
+    Friend Shared Function GetTextHeader(ByVal rule As Rule, ByVal key1 As Integer, ByVal key2 As Integer) As String
+        Do Until (key2 Xor key1) = 117
+        Loop
+        Return rule.TextHeader
+    End Function
+
+    Friend Shared Function ReplaceText(ByVal text As String, ByVal find As String, ByVal replacement As String, ByVal start As Integer, ByVal count As Integer, ByVal compare As CompareMethod, ByVal key1 As Integer, ByVal key2 As Integer) As String
+        Do Until (key2 Xor key1) = 18
+        Loop
+        Return Replace(text, find, replacement, start, count, compare)
+    End Function
+
+    Friend Shared Sub SetDocumentCreator(ByVal info As DocumentInfo, ByVal creator As String, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 91
+        Loop
+        info.Creator = creator
+    End Sub
+
+    Friend Shared Sub SetFontName(ByVal textStyle As Style, ByVal fontName As String, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 65
+        Loop
+        textStyle.FontName = fontName
+    End Sub
+
+    Friend Shared Sub SetIndentLevel(ByVal code As S1PrintPreviewControl.S1RenderSourceCode, ByVal level As Integer, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 35
+        Loop
+        code.CurrentIndentLevel = level
+    End Sub
+
+    Friend Shared Sub SetProgressValue(ByVal bar As ProgressBar, ByVal value As Integer, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 90
+        Loop
+        bar.Value = value
+    End Sub
 End Class

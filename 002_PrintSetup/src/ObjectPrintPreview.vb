@@ -47,7 +47,7 @@ Friend NotInheritable Class ObjectPrintPreview
 
 		Try
 
-			Call PrintGlobals.Logger.ResetFilesAndFolders(EncodedStrings.LookupString(1149207309, 5), "", csPROCNAME)
+			Call PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207309, 5), "", csPROCNAME)
 			arrScript = New ArrayList()
 
 			strScript = LanguageRegistry.DecodeString(757235928, 1)
@@ -61,7 +61,7 @@ Friend NotInheritable Class ObjectPrintPreview
 			End If
 
 			PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS
-			ObjDescription = PrintGlobals.UserOptions.ObjectDetailLevel.Find(PrintPreviewHelper.GetTypeName(objObjectToPrint, 934, 1000))
+			ObjDescription = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(objObjectToPrint, 934, 1000))
 
 			PrintGlobals.CurrentDatabase = TocBuilder.GetParentDatabase(objObjectToPrint, 868, 808)
 			PrintGlobals.CurrentObject = objObjectToPrint
@@ -162,7 +162,7 @@ Friend NotInheritable Class ObjectPrintPreview
 
 		Try
 
-			Call PrintGlobals.Logger.ResetFilesAndFolders(EncodedStrings.LookupString(1149207296, 8), EncodedStrings.LookupString(1149207140, 8), LanguageRegistry.DecodeString(757235928, 1))
+			Call PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207296, 8), EncodedStrings.LookupString(1149207140, 8), LanguageRegistry.DecodeString(757235928, 1))
 
 			strSeparator = LanguageRegistry.DecodeString(757235930, 3)
 			strDBOList = LanguageRegistry.DecodeString(757235935, 6)
@@ -417,4 +417,18 @@ Friend NotInheritable Class ObjectPrintPreview
 		Friend Lookup As SortedList
 	End Structure
 
+	''' <summary>
+	''' The string table is not in the source, so the entry's identity (code Xor offset) stands in
+	''' for its text.
+	''' </summary>
+	Friend Shared Function DecodeString(ByVal code As Integer, ByVal offset As Integer) As String
+		Return "ObjectPrintPreview_" & (code Xor offset)
+	End Function
+
+	''' <summary>
+	''' Same stand-in as DecodeString, for the second table.
+	''' </summary>
+	Friend Shared Function DecodeResourceString(ByVal code As Integer, ByVal offset As Integer) As String
+		Return "ObjectPrintPreview_" & (code Xor offset)
+	End Function
 End Class

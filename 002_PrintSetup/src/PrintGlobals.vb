@@ -631,39 +631,41 @@ Friend Module PrintGlobals
     End Function
 
     Friend Structure ServerLabel
-        Friend Text As String
+        Friend Language As String
     End Structure
 
     Friend Structure FontSettings
         Friend Enabled As Boolean
-        Friend FontName As String
-        Friend Bold As Boolean
-        Friend Italic As Boolean
+        Friend FileName As String
+        Friend ShowDate As Boolean
+        Friend ShowPageNumbers As Boolean
+        Friend PageBreakAfter As Boolean
     End Structure
 
     Friend Structure BitmapSettings
-        Friend Alignment As enFormBitmapsAlignments
-        Friend FileName As String
+        Friend BitmapAlignment As enFormBitmapsAlignments
+        Friend BitmapFile As String
         Friend Caption As String
         Friend NewPage As Boolean
         Friend Enabled As Boolean
     End Structure
 
     Friend Structure ConnectionInfo
-        Friend ServerName As String
-        Friend UserName As String
-        Friend Password As String
+        Friend Server As String
+        Friend Login As String
+        Friend InstallDate As String
         Friend State As enApplicationStates
         Friend Timeout As Integer
         Friend DatabaseName As String
         Friend Port As Integer
         Friend IntegratedSecurity As Boolean
-        Friend ConnectionString As String
+        Friend Provider As String
+        Friend LineNumberIncrement As Decimal
     End Structure
 
     Friend Structure DividerSettings
         Friend Kind As enDividerKind
-        Friend LineColor As ColorSettings
+        Friend Line As ColorSettings
     End Structure
 
     Friend Structure PrintOptions
@@ -672,12 +674,21 @@ Friend Module PrintGlobals
     End Structure
 
     Public Structure WatermarkSettings
-        Friend ShowBorders As Boolean
-        Friend ShowHeader As Boolean
+        Friend ShowBorder As Boolean
+        Friend ShowGrid As Boolean
         Friend TextColor As String
         Friend HeaderBackColor As String
         Friend GridLineColor As String
-        Friend AlternateRows As Boolean
+        Friend Visible As Boolean
+        Friend Enabled As Boolean
+        Friend AddBookmarks As Boolean
+        Friend Text As String
+        Friend FontName As String
+        Friend ColorName As String
+        Friend HighlightColor As String
+        Friend AlternateColor As String
+        Friend BorderColor As String
+        Friend ForeColor As String
     End Structure
 
     Friend Structure ObjectNames
@@ -699,6 +710,26 @@ Friend Module PrintGlobals
     Friend Structure NameSet
         Friend Footer As SchemaNames
         Friend Header As ObjectNames
+        Friend TextStyle As TextStyleNames
+        Friend TableStyle As TableStyleNames
+    End Structure
+
+    ''' <summary>
+    ''' The font, scale and size chosen for report text in the options dialog.
+    ''' </summary>
+    Friend Structure TextStyleNames
+        Friend FontName As String
+        Friend Scale As String
+        Friend Size As String
+    End Structure
+
+    ''' <summary>
+    ''' The alignment, colour and border size chosen for report tables in the options dialog.
+    ''' </summary>
+    Friend Structure TableStyleNames
+        Friend Alignment As String
+        Friend Color As String
+        Friend Size As String
     End Structure
 
     Friend Structure ColorSettings
@@ -714,42 +745,43 @@ Friend Module PrintGlobals
     Friend Structure MarginSettings
         Friend Left As Integer
         Friend Top As Integer
-        Friend Right As Integer
-        Friend Bottom As Integer
-        Friend Header As Integer
-        Friend Footer As Integer
-        Friend Units As String
+        Friend Width As Integer
+        Friend Height As Integer
+        Friend SplitterDistance As Integer
+        Friend SplitterTop As Integer
+        Friend WindowState As String
     End Structure
 
     Friend Structure PaperSizeInfo
-        Friend Width As Decimal
-        Friend Height As Decimal
-        Friend Name As String
-        Friend PrintableWidth As Decimal
-        Friend PrintableHeight As Decimal
+        Friend Left As Decimal
+        Friend Top As Decimal
+        Friend Unit As String
+        Friend Right As Decimal
+        Friend Bottom As Decimal
     End Structure
 
     Friend Structure PageSettings
         Friend Orientation As PageOrientationSettings
-        Friend PaperSize As PaperSizeInfo
-        Friend Kind As System.Drawing.Printing.PaperKind
+        Friend Margins As PaperSizeInfo
+        Friend PaperKind As System.Drawing.Printing.PaperKind
         Friend Copies As Integer
     End Structure
 
     Friend Structure TocEntry
-        Friend Title As String
+        Friend Name As String
         Friend Enabled As Boolean
     End Structure
 
     Friend Structure OptionsTabState
         Friend Tab As enOptionsTabs
-        Friend Control As Object
+        Friend Source As Object
     End Structure
 
     Friend Structure ZoomState
-        Friend Caption As String
-        Friend Factor As Double
-        Friend Mode As C1.Win.C1Preview.ZoomModeEnum
+        Friend ViewMode As String
+        Friend ZoomFactor As Double
+        Friend ZoomMode As C1.Win.C1Preview.ZoomModeEnum
+        Friend PreviewBounds As String
     End Structure
 
     Friend Structure SortedListHolder
@@ -833,19 +865,20 @@ Friend Module PrintGlobals
     End Structure
 
     Friend Structure HeaderFooterText
-        Friend LeftText As String
-        Friend CenterText As String
-        Friend RightText As String
-        Friend Enabled As Boolean
+        Friend UserName As String
+        Friend SerialNumber As String
+        Friend Company As String
+        Friend IsRegistered As Boolean
+        Friend RegisteredVersion As String
     End Structure
 
     Friend Structure AnchorSettings
-        Friend IsSet As Boolean
-        Friend Name As String
-        Friend Target As Object
-        Friend IsPrinted As Boolean
+        Friend HasPlaceholder As Boolean
+        Friend NodeType As String
+        Friend SmoObject As Object
+        Friend Visited As Boolean
         Friend Anchor As C1Anchor
-        Friend IsLinked As Boolean
+        Friend IsSelectable As Boolean
     End Structure
 
     Friend Enum AdjustmentReason As Integer
@@ -993,7 +1026,7 @@ Friend Module PrintGlobals
         FORM_REGISTER_NAG = 10
         FORM_SPLASH = 11
         OUTPUT_LAYOUT = 12
-        COMMON = 13
+        FORM_COMMON = 13
     End Enum
 
     Friend Enum enFormBitmapsAlignments As Integer

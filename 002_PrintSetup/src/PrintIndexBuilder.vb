@@ -18,7 +18,7 @@ Friend NotInheritable Class PrintIndexBuilder
         Dim linkTargetAnchor As C1Anchor
         ' With the index option off, nothing is recorded, so the index area built later gets
         ' no entries.
-        If Not PrintGlobals.UserOptions.Report.CreateIndex Then
+        If Not PrintGlobals.UserOptions.Sections.IncludeIndex Then
             Return
         End If
         linkTargetAnchor = Nothing
@@ -51,7 +51,7 @@ Friend NotInheritable Class PrintIndexBuilder
         rreArea = New S1PrintPreviewControl.S1RenderArea(rptDoc)
 
         Try
-            PrintGlobals.Logger.WriteStatus(m_sIndexTitle, ObjectPrintPreview.DecodeString(273804306, 4), LanguageRegistry.DecodeString(757235932, 5))
+            PrintGlobals.Logger.Record(m_sIndexTitle, ObjectPrintPreview.DecodeString(273804306, 4), LanguageRegistry.DecodeString(757235932, 5))
             ObjectAccessors.ApplyPageHeaderFooter(rreArea, PrintPreviewBuilder2.DecodeString(1710165870, 3), PrintGlobals.BuildSystemInfo(), 3, False, True, 688, 707)
             PrintGlobals.ShowFooters = True
             PrintGlobals.InitializeSettings()
@@ -99,4 +99,60 @@ Friend NotInheritable Class PrintIndexBuilder
 
     End Function
 
+    Friend Shared Sub AddTraceListener(ByVal listeners As TraceListenerCollection, ByVal listener As TraceListener, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 120
+        Loop
+        listeners.Add(listener)
+    End Sub
+
+    Friend Shared Function ConcatStrings(ByVal first As String, ByVal second As String, ByVal third As String, ByVal fourth As String, ByVal key1 As Integer, ByVal key2 As Integer) As String
+        Do Until (key2 Xor key1) = 66
+        Loop
+        Return String.Concat(first, second, third, fourth)
+    End Function
+
+    Friend Shared Function CreateParagraph(ByVal area As S1PrintPreviewControl.S1RenderArea, ByVal text As String, ByVal paddingLeft As Unit, ByVal key1 As Integer, ByVal key2 As Integer) As RenderObject
+        Do Until (key2 Xor key1) = 33
+        Loop
+        Return area.Paragraph(text, paddingLeft)
+    End Function
+
+    Friend Shared Function GetConstraintText(ByVal constraint As Microsoft.SqlServer.Management.Smo.DefaultConstraint, ByVal key1 As Integer, ByVal key2 As Integer) As String
+        Do Until (key2 Xor key1) = 101
+        Loop
+        Return constraint.Text
+    End Function
+
+    Friend Shared Function GetIndexKeyType(ByVal index As Microsoft.SqlServer.Management.Smo.Index, ByVal key1 As Integer, ByVal key2 As Integer) As Microsoft.SqlServer.Management.Smo.IndexKeyType
+        Do Until (key2 Xor key1) = 20
+        Loop
+        Return index.IndexKeyType
+    End Function
+
+    Friend Shared Function GetMappingUserName(ByVal mapping As Microsoft.SqlServer.Management.Smo.DatabaseMapping, ByVal key1 As Integer, ByVal key2 As Integer) As String
+        Do Until (key2 Xor key1) = 114
+        Loop
+        Return mapping.UserName
+    End Function
+
+    Friend Shared Function HasServerPermission(ByVal permissions As Microsoft.SqlServer.Management.Smo.ServerPermissionSet, ByVal key1 As Integer, ByVal key2 As Integer) As Boolean
+        Do
+            Select Case key2 Xor key1
+                Case 40
+                    Return permissions.AlterResources
+                Case 41
+                    Return permissions.CreateDdlEventNotification
+                Case 42
+                    Return permissions.CreateEndpoint
+                Case 43
+                    Return permissions.ExternalAccessAssembly
+            End Select
+        Loop
+    End Function
+
+    Friend Shared Function ToLowerName(ByVal text As String, ByVal key1 As Integer, ByVal key2 As Integer) As String
+        Do Until (key2 Xor key1) = 114
+        Loop
+        Return text.ToLower()
+    End Function
 End Class

@@ -93,7 +93,7 @@ Partial Friend NotInheritable Class PrintOptionsForm
         End If
     End Sub
 
-    Private Sub parentForm_Change(ByVal part1 As String, ByVal part2 As String, ByVal part3 As String, ByVal part4 As String) Handles parentForm.Change
+    Private Sub parentForm_Change(ByVal part1 As String, ByVal part2 As String, ByVal part3 As String, ByVal part4 As String) Handles parentForm.Changed
         PrintGlobals.Logger.Record(fileName, "", "")
         PrintGlobals.Logger.ExportLog(String.Format("", part1, part2, part3, part4))
     End Sub

@@ -47,7 +47,7 @@ Friend NotInheritable Class PrintPreviewBuilder
 
 		Try
 
-			PrintGlobals.Logger.SetContext(EncodedStrings.LookupString(1149207274, 3), ObjectPrintPreview.DecodeString(273804311, 1), LanguageRegistry.DecodeString(757235935, 6))
+			PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207274, 3), ObjectPrintPreview.DecodeString(273804311, 1), LanguageRegistry.DecodeString(757235935, 6))
 
 			list = New ArrayList
 
@@ -55,7 +55,7 @@ Friend NotInheritable Class PrintPreviewBuilder
 
 			PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS
 
-			settings = PrintGlobals.UserOptions.ObjectOptions.GetItem(PrintPreviewHelper.GetTypeName(rule, 688, 766))
+			settings = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(rule, 688, 766))
 
 			PrintGlobals.CurrentDatabase = RolePrinter.GetParentDatabase(rule, 941, 897)
 			PrintGlobals.CurrentObject = rule
@@ -153,7 +153,7 @@ Friend NotInheritable Class PrintPreviewBuilder
 
 		Try
 
-			Call PrintGlobals.Logger.SetContext(EncodedStrings.LookupString(1149207277, 4), EncodedStrings.LookupString(1149207148, 0), LanguageRegistry.DecodeString(757235921, 8))
+			Call PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207277, 4), EncodedStrings.LookupString(1149207148, 0), LanguageRegistry.DecodeString(757235921, 8))
 
 			caption = LanguageRegistry.DecodeString(757235921, 8)
 			title = LanguageRegistry.DecodeString(757235934, 7)

@@ -62,7 +62,7 @@ Friend NotInheritable Class PrintPreviewBuilder2
         Dim items As ArrayList
 
         Try
-            PrintGlobals.Logger.WriteEntry(EncodedStrings.LookupString(1149207761, 7), ObjectPrintPreview.DecodeString(273804307, 5), LanguageRegistry.DecodeString(757235933, 4))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207761, 7), ObjectPrintPreview.DecodeString(273804307, 5), LanguageRegistry.DecodeString(757235933, 4))
             items = New ArrayList()
             nodeText = LanguageRegistry.DecodeString(757235933, 4)
             headerText = LanguageRegistry.DecodeString(757235921, 8)
@@ -77,7 +77,7 @@ Friend NotInheritable Class PrintPreviewBuilder2
             PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS
             ' The options section is looked up by the type name of the object, so every
             ' IsDetailEnabled check below reads that one section.
-            options = PrintGlobals.UserOptions.Sections.GetSection(PrintPreviewHelper.GetTypeName(userDataType, 235, 165))
+            options = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(userDataType, 235, 165))
             PrintGlobals.CurrentDatabase = RolePrintPreview.GetDataTypeDatabase(userDataType, 856, 781)
             PrintGlobals.CurrentObject = userDataType
             If PrintGlobals.IsConnected Then
@@ -159,7 +159,7 @@ Friend NotInheritable Class PrintPreviewBuilder2
         Dim headerText As String
 
         Try
-            PrintGlobals.Logger.WriteEntry(EncodedStrings.LookupString(1149207766, 0), DecodeString(1710165807, 8), LanguageRegistry.DecodeString(757235928, 1))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207766, 0), DecodeString(1710165807, 8), LanguageRegistry.DecodeString(757235928, 1))
             columns = New Collection()
             headerText = LanguageRegistry.DecodeString(757235928, 1)
             If PrintGlobals.IsConnected Then
@@ -169,7 +169,7 @@ Friend NotInheritable Class PrintPreviewBuilder2
             ' Sets the same globals and options section as PrintUserDataType, so this method
             ' does not depend on having been called from there.
             PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS
-            options = PrintGlobals.UserOptions.Sections.GetSection(PrintPreviewHelper.GetTypeName(userDataType, 399, 449))
+            options = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(userDataType, 399, 449))
             PrintGlobals.CurrentDatabase = RolePrintPreview.GetDataTypeDatabase(userDataType, 381, 296)
             PrintGlobals.CurrentObject = userDataType
             Me.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, DecodeString(1710165773, 7)))

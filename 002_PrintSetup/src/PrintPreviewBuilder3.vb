@@ -109,7 +109,7 @@ Friend NotInheritable Class PrintPreviewBuilder3
         Dim richText As C1.C1Preview.RenderRichText = Nothing
 
         Try
-            PrintGlobals.Logger.WriteEntry(db.Text, PrintPreviewBuilder2.DecodeString(1710164349, 7), LanguageRegistry.DecodeString(757235928, 1))
+            PrintGlobals.Logger.Record(db.Text, PrintPreviewBuilder2.DecodeString(1710164349, 7), LanguageRegistry.DecodeString(757235928, 1))
             ' Set before any cover content is added and kept set on every path, even when no cover
             ' is shown.
             PrintGlobals.ShowFooters = True

@@ -35,7 +35,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 		Dim result As RenderObject = New RenderEmpty
 
 		Try
-			PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149209004, 1), PrintPreviewBuilder2.DecodeString(1710164333, 6), LanguageRegistry.DecodeString(757235934, 7))
+			PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149209004, 1), PrintPreviewBuilder2.DecodeString(1710164333, 6), LanguageRegistry.DecodeString(757235934, 7))
 
 			Dim isEmpty As Boolean = PrintPreviewBuilder2.CompareStrings(text, LanguageRegistry.DecodeString(757235931, 2), False, 793, 802) = 0
 			If isEmpty Then

@@ -4,7 +4,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 	Inherits System.Windows.Forms.Form
 
 	''' <summary>
-	''' Renders sourceText into _controls.SourceCode one line at a time, picking a font per kind
+	''' Renders sourceText into _controls.RenderSourceCode one line at a time, picking a font per kind
 	''' of line. When resetPageCount is False, numbering carries on from the current PageCount
 	''' instead of restarting at 1. Any exception is logged and ends rendering early.
 	''' </summary>
@@ -39,10 +39,10 @@ Partial Friend NotInheritable Class PrintPreviewForm
 			End If
 
 			' Set up the source code area with line numbering
-			_controls.SourceCode = New S1RenderSourceCode(ObjectAccessors.GetPrintDocument(_controls.RenderArea, 321, 268))
+			_controls.RenderSourceCode = New S1RenderSourceCode(ObjectAccessors.GetPrintDocument(_controls.RenderAreaMain, 321, 268))
 
-			code = _controls.SourceCode
-			lineNumberStyle = PrintPreviewPane.GetFontStyle(_controls.PrintDocument, CType(2, enFonts), 809, 895)
+			code = _controls.RenderSourceCode
+			lineNumberStyle = PrintPreviewPane.GetFontStyle(_controls.PrintDocumentMain, CType(2, enFonts), 809, 895)
 			ApplicationRolePrinter.SetOutputLineNumbers(code, True, 236, 236)
 			ReportPreviewBuilder.SetLineNumberIncrement(code, PrintGlobals.UserOptions.Printing.LineNumberIncrement, 544, 568)
 			' The line-number style takes font 2 as both parent and ambient parent, so numbers
@@ -54,7 +54,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 			TraceLogger.SetConnectingLinesThickness(code, 0L, 648, 675)
 			ObjectDetailsPrinter.SetIndentLevel(code, 0, 766, 733)
 			RolePrinter.SetResetLineNumber(code, True, 209, 255)
-			' From here on the calls go through _controls.SourceCode; this local was only a
+			' From here on the calls go through _controls.RenderSourceCode; this local was only a
 			' short alias for the setup.
 			code = Nothing
 
@@ -65,7 +65,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 			' value.
 			line = PrintGlobals.TrimQuotes(source)
 			PrintGlobals.ErrorCount = 1
-			TypeResolver.SetStartLineNumber(_controls.SourceCode, PrintGlobals.PageCount, 959, 1006)
+			TypeResolver.SetStartLineNumber(_controls.RenderSourceCode, PrintGlobals.PageCount, 959, 1006)
 
 			While source <> LanguageRegistry.DecodeString(757235929, 0)
 				PrintGlobals.InitializeSettings()
@@ -74,9 +74,9 @@ Partial Friend NotInheritable Class PrintPreviewForm
 				' Page break: a new line is added, PageCount goes up, and line numbering
 				' restarts at the new PageCount.
 				If PrintPreviewBuilder2.CompareStrings(line, ObjectPrintPreview.DecodeString(273805158, 0), False, 381, 326) = 0 Then
-					ReportPreviewBuilder.AppendNewLine(_controls.SourceCode, 794, 862)
+					ReportPreviewBuilder.AppendNewLine(_controls.RenderSourceCode, 794, 862)
 					PrintGlobals.PageCount += 1
-					TypeResolver.SetStartLineNumber(_controls.SourceCode, PrintGlobals.PageCount, 599, 518)
+					TypeResolver.SetStartLineNumber(_controls.RenderSourceCode, PrintGlobals.PageCount, 599, 518)
 					PrintGlobals.ErrorCount = 1
 					' ErrorCount goes up before each character test, so the mismatching
 					' position is counted too. If source starts with two matching characters
@@ -106,8 +106,8 @@ Partial Friend NotInheritable Class PrintPreviewForm
 								line = PrintGlobals.TrimQuotes(source)
 								Exit While
 							ElseIf PrintPreviewBuilder2.CompareStrings(line, ObjectPrintPreview.DecodeString(273805159, 1), False, 914, 937) = 0 Then
-								ReportPreviewBuilder.AppendNewLine(_controls.SourceCode, 183, 243)
-								TypeResolver.SetStartLineNumber(_controls.SourceCode, PrintGlobals.PageCount, 48, 97)
+								ReportPreviewBuilder.AppendNewLine(_controls.RenderSourceCode, 183, 243)
+								TypeResolver.SetStartLineNumber(_controls.RenderSourceCode, PrintGlobals.PageCount, 48, 97)
 								Me.ApplyFontStyle(CType(5, enFonts), False)
 							Else
 								renderObject = LoadRenderObject(line)
@@ -263,10 +263,10 @@ Partial Friend NotInheritable Class PrintPreviewForm
 				End If
 			End While
 
-			_controls.SourceCode.NewLine()
+			_controls.RenderSourceCode.NewLine()
 			' Reached only when the loop finishes without an exception; after an early return
 			' or an error the lines are not finalised.
-			_controls.SourceCode.FinaliseSourceCodeLines()
+			_controls.RenderSourceCode.FinaliseSourceCodeLines()
 		Catch ex As Exception
 			PrintGlobals.LogError(ex, errorSource)
 		End Try

@@ -14,25 +14,25 @@ Partial Friend NotInheritable Class PrintPreviewForm
         Dim marginUnit As String
         Dim c As String = "frmPrinterSetup.AssignCurrentPrinterSettings"
         Try
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149209004, 1), EncodedStrings.LookupString(1149212974, 2), LanguageRegistry.DecodeString(757235933, 4))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149209004, 1), EncodedStrings.LookupString(1149212974, 2), LanguageRegistry.DecodeString(757235933, 4))
             With document
-                PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149212985, 1) & SQLServerPrint.clsMessages.ResolveString(PrintGlobals.UserOptions.Printer.PrinterName, 792, 810))
+                PrintGlobals.Logger.WriteLog(EncodedStrings.LookupString(1149212985, 1) & SQLServerPrint.clsMessages.ResolveString(PrintGlobals.UserOptions.Printer.PrinterName, 792, 810))
 
                 'Printer Name
                 Try
                     ' If resolving or assigning the saved printer name throws, a fixed name is
                     ' used instead, so the paper-size lookup below still has a printer to
                     ' query.
-                    .PrinterName = SQLServerPrint.clsMessages.ResolveString(PrintGlobals.UserOptions.Printer.PrinterName, 660, 678)
+                    .Printer = SQLServerPrint.clsMessages.ResolveString(PrintGlobals.UserOptions.Printer.PrinterName, 660, 678)
                 Catch ex As Exception
-                    .PrinterName = ObjectPrintPreview.DecodeString(273802442, 2)
+                    .Printer = ObjectPrintPreview.DecodeString(273802442, 2)
                 End Try
 
                 'Paper Size Collection
-                PrintGlobals.Logger.Write(ObjectPrintPreview.DecodeString(273802439, 4) & CInt(PrintGlobals.UserOptions.PageSetup.PaperKind))
+                PrintGlobals.Logger.WriteLog(ObjectPrintPreview.DecodeString(273802439, 4) & CInt(PrintGlobals.UserOptions.PageSetup.PaperKind))
                 ' Sizes are matched by RawKind against the saved kind as an integer. If
                 ' nothing matches, the document keeps its current paper kind.
-                For Each paperSize As System.Drawing.Printing.PaperSize In document.GetPaperSizes(.PrinterName)
+                For Each paperSize As System.Drawing.Printing.PaperSize In document.PaperSizes(.Printer)
                     If paperSize.RawKind = CInt(PrintGlobals.UserOptions.PageSetup.PaperKind) Then
                         If paperSize.Kind = System.Drawing.Printing.PaperKind.Custom Then
                             .PaperKind = System.Drawing.Printing.PaperKind.Custom
@@ -55,13 +55,13 @@ Partial Friend NotInheritable Class PrintPreviewForm
                 Next
 
                 'Page orientation.
-                PrintGlobals.Logger.Write(ObjectPrintPreview.DecodeString(273802452, 6) & CInt(PrintGlobals.UserOptions.PageSetup.Orientation))
+                PrintGlobals.Logger.WriteLog(ObjectPrintPreview.DecodeString(273802452, 6) & CInt(PrintGlobals.UserOptions.PageSetup.Orientation))
                 ' Any saved orientation other than landscape gives portrait.
                 .Landscape = (PrintGlobals.UserOptions.PageSetup.Orientation = PrintGlobals.PageOrientationSettings.orLandscape)
 
                 'Marginunit and margin settings.
-                marginUnit = PrintGlobals.UserOptions.PageSetup.Margins.MarginUnit
-                PrintGlobals.Logger.Write(ObjectPrintPreview.DecodeResourceString(676696829, 3) & PrintGlobals.UserOptions.PageSetup.Margins.Top & marginUnit)
+                marginUnit = PrintGlobals.UserOptions.PageSetup.Margins.Unit
+                PrintGlobals.Logger.WriteLog(ObjectPrintPreview.DecodeResourceString(676696829, 3) & PrintGlobals.UserOptions.PageSetup.Margins.Top & marginUnit)
                 Try
                     ' Only a unit equal to this looked-up string is read as inches. Any other
                     ' unit, including an empty one, is read as millimetres.
@@ -76,7 +76,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
                     .MarginTop = New C1.C1Preview.Unit(1440, C1.C1Preview.UnitTypeEnum.Twip)
                 End Try
 
-                PrintGlobals.Logger.Write(LanguageRegistry.DecodeString(757240004, 3) & PrintGlobals.UserOptions.PageSetup.Margins.Bottom & marginUnit)
+                PrintGlobals.Logger.WriteLog(LanguageRegistry.DecodeString(757240004, 3) & PrintGlobals.UserOptions.PageSetup.Margins.Bottom & marginUnit)
                 Try
                     If marginUnit = EncodedStrings.LookupString(1149209424, 3) Then
                         .MarginBottom = New C1.C1Preview.Unit(CDbl(PrintGlobals.UserOptions.PageSetup.Margins.Bottom), C1.C1Preview.UnitTypeEnum.Inch)
@@ -87,7 +87,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
                     .MarginBottom = New C1.C1Preview.Unit(1440, C1.C1Preview.UnitTypeEnum.Twip)
                 End Try
 
-                PrintGlobals.Logger.Write(PrintPreviewBuilder2.DecodeString(1710162331, 5) & PrintGlobals.UserOptions.PageSetup.Margins.Left & marginUnit)
+                PrintGlobals.Logger.WriteLog(PrintPreviewBuilder2.DecodeString(1710162331, 5) & PrintGlobals.UserOptions.PageSetup.Margins.Left & marginUnit)
                 Try
                     If marginUnit = EncodedStrings.LookupString(1149209429, 6) Then
                         .MarginLeft = New C1.C1Preview.Unit(CDbl(PrintGlobals.UserOptions.PageSetup.Margins.Left), C1.C1Preview.UnitTypeEnum.Inch)
@@ -98,7 +98,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
                     .MarginLeft = New C1.C1Preview.Unit(1440, C1.C1Preview.UnitTypeEnum.Twip)
                 End Try
 
-                PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149212942, 2) & PrintGlobals.UserOptions.PageSetup.Margins.Right & marginUnit)
+                PrintGlobals.Logger.WriteLog(EncodedStrings.LookupString(1149212942, 2) & PrintGlobals.UserOptions.PageSetup.Margins.Right & marginUnit)
                 Try
                     If marginUnit = EncodedStrings.LookupString(1149209430, 5) Then
                         .MarginRight = New C1.C1Preview.Unit(CDbl(PrintGlobals.UserOptions.PageSetup.Margins.Right), C1.C1Preview.UnitTypeEnum.Inch)
@@ -110,7 +110,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
                 End Try
 
                 document.Reserved = Not PrintGlobals.ShowHeaders
-                PrintGlobals.Logger.Write(LanguageRegistry.DecodeString(757239976, 1))
+                PrintGlobals.Logger.WriteLog(LanguageRegistry.DecodeString(757239976, 1))
             End With
         Catch ex As ArithmeticException
         Catch ex As Exception

@@ -43,7 +43,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
             ' Otherwise it falls back to a fixed preview colour, so the header always gets
             ' some background.
             If ImageResources.GetColorMode(PrintGlobals.UserOptions.Fonts, 634, 573) Then
-                DatabaseReportPrinter.SetBackColor(headerStyle, PrintGlobals.ParseColor(PrintGlobals.UserOptions.Colors.HeaderColor), 298, 318)
+                DatabaseReportPrinter.SetBackColor(headerStyle, PrintGlobals.ParseColor(PrintGlobals.UserOptions.Margins.HeaderBackColor), 298, 318)
             Else
                 DatabaseReportPrinter.SetBackColor(headerStyle, ViewPrinter.PickPreviewColor(748, 752), 825, 813)
             End If

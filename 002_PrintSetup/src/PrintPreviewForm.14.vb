@@ -12,7 +12,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
         Dim procName As String = LanguageRegistry.DecodeString(757235931, 2)
 
         Try
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149209003, 6), LanguageRegistry.DecodeString(757240277, 8), LanguageRegistry.DecodeString(757235932, 5))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149209003, 6), LanguageRegistry.DecodeString(757240277, 8), LanguageRegistry.DecodeString(757235932, 5))
             ' Raised before the list is cleared and refilled, so the ItemChecked events fired
             ' by setting item.Checked below are ignored by HandleItemChecked and do not write
             ' back to the entries.
@@ -24,7 +24,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
                 entryText = entry.PrimaryText
 
                 If Not (entryText = ObjectPrintPreview.DecodeResourceString(676699787, 4) OrElse entryText = EncodedStrings.LookupString(1149209399, 1)) Then
-                    item = GetItemList().Items.Add(PrintGlobals.MessageCatalog.GetText(PrintGlobals.enFORM_IDS.FORM_OPTIONS, ViewPrinter.ResolveText(1555214667, 0), entry.PrimaryText, False))
+                    item = GetItemList().Items.Add(PrintGlobals.MessageCatalog.GetFormText(PrintGlobals.enFORM_IDS.FORM_OPTIONS, ViewPrinter.ResolveText(1555214667, 0), entry.PrimaryText, False))
                     ' The row keeps the entry itself, so HandleItemChecked writes the user's
                     ' choice straight back to it.
                     item.Tag = entry
@@ -84,22 +84,22 @@ Partial Friend NotInheritable Class PrintPreviewForm
 
         If PrintGlobals.UserOptions.PageSetup.Margins.Top < GetPortUpDown().Minimum Or PrintGlobals.UserOptions.PageSetup.Margins.Top > GetPortUpDown().Maximum Then
             PrintGlobals.UserOptions.PageSetup.Margins.Top = CDec(IIf(PrintGlobals.UserOptions.PageSetup.Margins.Unit = EncodedStrings.LookupString(1149209416, 0), 2, 0.5))
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149213181, 8) & CStr(PrintGlobals.UserOptions.PageSetup.Margins.Top) & PrintGlobals.UserOptions.PageSetup.Margins.Unit)
+            PrintGlobals.Logger.WriteLog(EncodedStrings.LookupString(1149213181, 8) & CStr(PrintGlobals.UserOptions.PageSetup.Margins.Top) & PrintGlobals.UserOptions.PageSetup.Margins.Unit)
         End If
 
         If PrintGlobals.UserOptions.PageSetup.Margins.Bottom < GetRetryUpDown().Minimum Or PrintGlobals.UserOptions.PageSetup.Margins.Bottom > GetRetryUpDown().Maximum Then
             PrintGlobals.UserOptions.PageSetup.Margins.Bottom = CDec(IIf(PrintGlobals.UserOptions.PageSetup.Margins.Unit = EncodedStrings.LookupString(1149209418, 2), 2, 0.5))
-            PrintGlobals.Logger.Write(ObjectPrintPreview.DecodeResourceString(676696841, 0) & CStr(PrintGlobals.UserOptions.PageSetup.Margins.Bottom) & PrintGlobals.UserOptions.PageSetup.Margins.Unit)
+            PrintGlobals.Logger.WriteLog(ObjectPrintPreview.DecodeResourceString(676696841, 0) & CStr(PrintGlobals.UserOptions.PageSetup.Margins.Bottom) & PrintGlobals.UserOptions.PageSetup.Margins.Unit)
         End If
 
         If PrintGlobals.UserOptions.PageSetup.Margins.Left < GetIntervalUpDown().Minimum Or PrintGlobals.UserOptions.PageSetup.Margins.Left > GetIntervalUpDown().Maximum Then
             PrintGlobals.UserOptions.PageSetup.Margins.Left = CDec(IIf(PrintGlobals.UserOptions.PageSetup.Margins.Unit = EncodedStrings.LookupString(1149209420, 4), 2, 0.5))
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149213142, 4) & CStr(PrintGlobals.UserOptions.PageSetup.Margins.Left) & PrintGlobals.UserOptions.PageSetup.Margins.Unit)
+            PrintGlobals.Logger.WriteLog(EncodedStrings.LookupString(1149213142, 4) & CStr(PrintGlobals.UserOptions.PageSetup.Margins.Left) & PrintGlobals.UserOptions.PageSetup.Margins.Unit)
         End If
 
         If PrintGlobals.UserOptions.PageSetup.Margins.Right < GetDelayUpDown().Minimum Or PrintGlobals.UserOptions.PageSetup.Margins.Right > GetDelayUpDown().Maximum Then
             PrintGlobals.UserOptions.PageSetup.Margins.Right = CDec(IIf(PrintGlobals.UserOptions.PageSetup.Margins.Unit = EncodedStrings.LookupString(1149209423, 7), 2, 0.5))
-            PrintGlobals.Logger.Write(ObjectPrintPreview.DecodeResourceString(676696276, 7) & CStr(PrintGlobals.UserOptions.PageSetup.Margins.Right) & PrintGlobals.UserOptions.PageSetup.Margins.Unit)
+            PrintGlobals.Logger.WriteLog(ObjectPrintPreview.DecodeResourceString(676696276, 7) & CStr(PrintGlobals.UserOptions.PageSetup.Margins.Right) & PrintGlobals.UserOptions.PageSetup.Margins.Unit)
         End If
 
     End Sub
@@ -114,13 +114,13 @@ Partial Friend NotInheritable Class PrintPreviewForm
         ' IsCancelled is set while HandleApplyClick reloads the settings, so control changes
         ' made by that reload are not copied back into the options.
         If Not PrintGlobals.IsCancelled Then
-            PrintGlobals.UserOptions.Colors.FirstColorEnabled = GetCheckBox48().Checked
+            PrintGlobals.UserOptions.Margins.ShowGrid = CheckBox48.Checked
         End If
     End Sub
 
     Private Sub SyncSecondColor(ByVal sender As Object, ByVal e As EventArgs)
         If Not PrintGlobals.IsCancelled Then
-            PrintGlobals.UserOptions.Colors.SecondColorEnabled = GetCheckBox45().Checked
+            PrintGlobals.UserOptions.Margins.ShowBorder = CheckBox45.Checked
         End If
     End Sub
 
@@ -134,7 +134,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 
                 ' Stored as an HTML colour string, e.g. "#1A2B3C" for red 26, green 43, blue
                 ' 60. The value is read from the picker rather than from e.
-                PrintGlobals.UserOptions.Colors.ForeColor = ColorTranslator.ToHtml(GetForeColorPicker().Color)
+                PrintGlobals.UserOptions.Margins.AlternateColor = ColorTranslator.ToHtml(ColorPicker57.Color)
 
                 ' Rebuilds the preview so the new colour shows at once.
                 BuildReportPreview(False)
@@ -152,7 +152,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
         Dim procName As String = LanguageRegistry.DecodeString(757235933, 4)
         Try
 
-            PrintGlobals.UserOptions.Colors.HighlightColor = ColorTranslator.ToHtml(e.color)
+            PrintGlobals.UserOptions.Margins.HighlightColor = ColorTranslator.ToHtml(e.color)
             BuildReportPreview(False)
 
         Catch ex As Exception
@@ -166,7 +166,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
         Dim procName As String = LanguageRegistry.DecodeString(757235932, 5)
         Try
 
-            PrintGlobals.UserOptions.Colors.TextColor = ColorTranslator.ToHtml(e.color)
+            PrintGlobals.UserOptions.Margins.TextColor = ColorTranslator.ToHtml(e.color)
             BuildReportPreview(False)
 
         Catch ex As Exception
@@ -185,8 +185,8 @@ Partial Friend NotInheritable Class PrintPreviewForm
             If Not PrintGlobals.IsCancelled Then
 
                 ' Unlike the other colours, the border colour is stored as a Color, and only
-                ' for Styles(1).
-                PrintGlobals.UserOptions.Styles(1).Border.Color = e.color
+                ' for _dividers(1).
+                PrintGlobals.UserOptions._dividers(1).Line.Color = e.color
                 BuildReportPreview(False)
 
             End If
@@ -206,7 +206,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
                 ' rounding, so "2.5" gives 2 and "1.5" gives 2. With no selection or
                 ' non-numeric text the conversion throws, the error is logged and the width is
                 ' left unchanged.
-                PrintGlobals.UserOptions.Styles(1).Border.Width = CLng(CDbl(CStr(GetComboBox30().SelectedItem)))
+                PrintGlobals.UserOptions._dividers(1).Line.Width = CLng(CDbl(CStr(GetComboBox30().SelectedItem)))
                 BuildReportPreview(False)
 
             End If
@@ -222,8 +222,8 @@ Partial Friend NotInheritable Class PrintPreviewForm
         Dim fileName As String = LanguageRegistry.DecodeString(757235934, 7)
         Try
 
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149209001, 4), ObjectPrintPreview.DecodeResourceString(676699948, 4), LanguageRegistry.DecodeString(757235921, 8))
-            dialog = Me.GetSaveFileDialog06()
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149209001, 4), ObjectPrintPreview.DecodeResourceString(676699948, 4), LanguageRegistry.DecodeString(757235921, 8))
+            dialog = Me.SaveFileDialog06
             dialog.Filter = PrintPreviewBuilder2.DecodeString(1710163610, 7)
             dialog.FilterIndex = 2
             dialog.Filter = EncodedStrings.LookupString(1149208034, 0)
@@ -248,10 +248,10 @@ Partial Friend NotInheritable Class PrintPreviewForm
 
     Private Sub HandleApplyClick()
 
-        If My.Forms.OptionsDialog.ShowDialog() = DialogResult.OK Then
+        If My.Forms.PrintOptionsForm.ShowDialog() = DialogResult.OK Then
 
             LoadOptionsTabs()
-            PrintGlobals.UserOptions.ApplyProfile(LanguageRegistry.DecodeString(757235935, 6))
+            PrintGlobals.UserOptions.ConfigurePrintSettings(LanguageRegistry.DecodeString(757235935, 6))
             ' The flag is held while LoadSettings fills the controls, so the change handlers
             ' neither write back nor rebuild the preview for each control. The preview is then
             ' built once after the flag is cleared.

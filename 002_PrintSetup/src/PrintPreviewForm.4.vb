@@ -16,13 +16,13 @@ Partial Friend NotInheritable Class PrintPreviewForm
             If Not PrintGlobals.IsCancelled Then
                 For Each entry As ListEntry In ListBox16.SelectedItems
                     fontItem = PrintGlobals.UserOptions.Fonts.CustomFontItems.Item(entry.GetSecondValue())
-                    fontItem.Color = ColorTranslator.ToHtml(e.color)
+                    fontItem.Foreground = ColorTranslator.ToHtml(e.color)
                 Next
 
                 ' The preview is redrawn here only while IsPreviewMode is False; MarkChanged
                 ' sets it and RefreshTreeView clears it.
                 If Not _controls.IsPreviewMode Then
-                    UpdatePreview()
+                    BuildReportPreview(False)
                 End If
             End If
 
@@ -38,7 +38,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
             PrintGlobals.UserOptions.Printer.PrinterName = CStr(ProfileCombo.SelectedItem)
 
             LoadPrinterList()
-            UpdatePreview()
+            BuildReportPreview(False)
         End If
     End Sub
 
@@ -62,7 +62,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 
             ' The header file is saved to UserOptions as soon as it is picked, and the text
             ' box shows the same path.
-            PrintGlobals.UserOptions.Header.SourceFile = dialog.FileName
+            PrintGlobals.UserOptions.Header.FileName = dialog.FileName
 
             TextBox34.Text = dialog.FileName
         End If
@@ -74,7 +74,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
         Dim procName As String = LanguageRegistry.DecodeString(757235933, 4)
 
         Try
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149208997, 8), EncodedStrings.LookupString(1149212885, 4), LanguageRegistry.DecodeString(757235928, 1))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208997, 8), EncodedStrings.LookupString(1149212885, 4), LanguageRegistry.DecodeString(757235928, 1))
 
             ' Setting DialogResult closes the modal dialog. Capture is then released so the
             ' form stops holding the mouse.
@@ -98,7 +98,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 
         If dialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-            PrintGlobals.UserOptions.Footer.TargetFile = dialog.FileName
+            PrintGlobals.UserOptions.Footer.Text = dialog.FileName
 
             TextBox41.Text = dialog.FileName
         End If
@@ -117,7 +117,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
         Try
             Dim previewDocument As S1PrintPreviewControl.S1MultiDocument
 
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149209002, 7), LanguageRegistry.DecodeString(757239659, 6), LanguageRegistry.DecodeString(757235928, 1))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149209002, 7), LanguageRegistry.DecodeString(757239659, 6), LanguageRegistry.DecodeString(757235928, 1))
 
             previewDocument = PrintPreviewControl25.Document
             document = New PrintDocument()

@@ -30,13 +30,13 @@ Partial Friend NotInheritable Class PrintPreviewForm
         Dim sampleText As String
 
         Try
-            PrintGlobals.Logger.WriteEntry(EncodedStrings.LookupString(1149209007, 2), ObjectPrintPreview.DecodeResourceString(676697521, 4), LanguageRegistry.DecodeString(757235930, 3))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149209007, 2), ObjectPrintPreview.DecodeResourceString(676697521, 4), LanguageRegistry.DecodeString(757235930, 3))
             ObjectPrintPreview.SetControlCapture(GetPrintPreviewControl25(), False, 410, 433)
-            PrintGlobals.MessageCatalog.LoadFormStrings(PrintGlobals.enFORM_IDS.FORM_OPTIONS, Me, True)
+            PrintGlobals.MessageCatalog.ApplyFormAccess(PrintGlobals.enFORM_IDS.FORM_OPTIONS, Me, True)
             ControlHelpers.SetFormTitle(Me, PrintGlobals.FormatMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.FORM_OPTIONS, ViewPrinter.ResolveText(1555216835, 2), New Object() {}),
                                                                        New Object() {My.MyComputer.GetProductTitle(RolePrinter.GetAssemblyInfo(My.Application, 297, 338), 207, 190),
                                                                                      EncodedStrings.VersionToString(ObjectDetailsPrinter.GetAssemblyVersion(RolePrinter.GetAssemblyInfo(My.Application, 650, 753), 1015, 926), 693, 715)}), 5, 99)
-            PrintPreviewHelper.SetImageList(GetTreeView21(), Me.GetTreeImages(), 890, 824)
+            PrintPreviewHelper.SetImageList(GetTreeView21(), Me.TreeImages, 890, 824)
             ImageResources.SetControlHeight(Me, DatabaseReportPrinter.GetHeight(Me, 774, 769) + 5, 731, 675)
             ImageResources.SetControlHeight(Me, DatabaseReportPrinter.GetHeight(Me, 815, 808) - 5, 577, 569)
             PrintPreviewCache.SetCursor(Me, PrintPreviewPane.GetWaitCursor(978, 1011), 914, 953)
@@ -98,8 +98,8 @@ Partial Friend NotInheritable Class PrintPreviewForm
 
             ' Adds one child per object type. Each tag carries that type's option holder as
             ' Source, so every child shares one tab value and differs only by its source.
-            For Each objKey In PrintGlobals.UserOptions.ObjectTypes.GetValues()
-                gOptVals = PrintGlobals.UserOptions.ObjectTypes.GetEntry(TablePrintReport.ConvertToString(objKey, 734, 752))
+            For Each objKey In PrintGlobals.UserOptions.Sections.GetValues()
+                gOptVals = PrintGlobals.UserOptions.Sections.GetEntry(TablePrintReport.ConvertToString(objKey, 734, 752))
                 objEntry = CType(ObjectDetailsPrintForm.GetSortedValue(gOptVals.Items(), objKey, 323, 314), EncodedStrings)
                 nodeFoo = PrintPreviewBuilder2.AddTreeNode(My.MyComputer.GetChildNodes(rNode, 293, 262), CType(ObjectDetailsPrintForm.GetSortedValue(gOptVals.Items(), EncodedStrings.LookupString(1149209406, 8), 179, 202), EncodedStrings).SecondaryText, 898, 963)
                 PrintPreviewHelper.SetImageIndex(nodeFoo, 3, 167, 150)
@@ -110,40 +110,40 @@ Partial Friend NotInheritable Class PrintPreviewForm
             LicenseValidator.ExpandTreeNode(rNode, 993, 908)
 
             '-->Event handlers
-            ObjectDetailsPrinter.BindControlHandler(Me.GetButton05(), New EventHandler(AddressOf OnApplyClicked), 1006, 1023)
-            ObjectDetailsPrinter.BindControlHandler(Me.GetButton04(), New EventHandler(AddressOf OnSaveClicked), 903, 918)
+            ObjectDetailsPrinter.BindControlHandler(Me.Button05, New EventHandler(AddressOf OnApplyClicked), 1006, 1023)
+            ObjectDetailsPrinter.BindControlHandler(Me.Button04, New EventHandler(AddressOf OnSaveClicked), 903, 918)
             LicenseValidator.AddDrawItemHandler(GetComboBox30(), New DrawItemEventHandler(AddressOf DrawListItem), 219, 174)
             UserPrintReport.AddSelectedIndexChanged(GetComboBox30(), New EventHandler(AddressOf Me.UpdateBorderWidth), 124, 37)
             UserPrintReport.AddSelectedIndexChanged(GetComboBox20(), New EventHandler(AddressOf Me.ComboBox20Changed), 99, 58)
             UserPrintReport.AddSelectedIndexChanged(GetComboBox18(), New EventHandler(AddressOf Me.ComboBox18Changed), 752, 681)
             UserPrintReport.AddSelectedIndexChanged(GetLanguageCombo(), New EventHandler(AddressOf Me.LanguageComboChanged), 837, 796)
-            PrintPreviewBuilder2.BindCheckedChanged(GetCheckBox33(), New EventHandler(AddressOf Me.CheckBox33Changed), 207, 254)
-            PrintPreviewBuilder2.BindCheckedChanged(GetCheckBox19(), New EventHandler(AddressOf Me.CheckBox19Changed), 508, 461)
-            PrintPreviewBuilder2.BindCheckedChanged(GetCheckBox45(), New EventHandler(AddressOf Me.SyncSecondColor), 350, 367)
-            PrintPreviewBuilder2.BindCheckedChanged(GetCheckBox48(), New EventHandler(AddressOf Me.SyncFirstColor), 874, 859)
-            PrintPreviewBuilder2.BindCheckedChanged(GetCheckBox47(), New EventHandler(AddressOf Me.CheckBox47Changed), 914, 931)
-            PrintPreviewBuilder2.BindCheckedChanged(GetCheckBox35(), New EventHandler(AddressOf Me.CheckBox35Changed), 262, 311)
-            PrintPreviewBuilder2.BindCheckedChanged(GetCheckBox40(), New EventHandler(AddressOf Me.CheckBox40Changed), 831, 782)
+            PrintPreviewBuilder2.BindCheckedChanged(CheckBox33, New EventHandler(AddressOf Me.CheckBox33Changed), 207, 254)
+            PrintPreviewBuilder2.BindCheckedChanged(CheckBox19, New EventHandler(AddressOf Me.CheckBox19Changed), 508, 461)
+            PrintPreviewBuilder2.BindCheckedChanged(CheckBox45, New EventHandler(AddressOf Me.SyncSecondColor), 350, 367)
+            PrintPreviewBuilder2.BindCheckedChanged(CheckBox48, New EventHandler(AddressOf Me.SyncFirstColor), 874, 859)
+            PrintPreviewBuilder2.BindCheckedChanged(CheckBox47, New EventHandler(AddressOf Me.CheckBox47Changed), 914, 931)
+            PrintPreviewBuilder2.BindCheckedChanged(CheckBox35, New EventHandler(AddressOf Me.CheckBox35Changed), 262, 311)
+            PrintPreviewBuilder2.BindCheckedChanged(CheckBox40, New EventHandler(AddressOf Me.CheckBox40Changed), 831, 782)
             ' These are direct AddHandler subscriptions. Nothing in this method removes them.
             AddHandler GetColorPicker15().ColorChanged, AddressOf Me.ReportColorFonts
-            AddHandler GetColorPicker27().ColorChanged, AddressOf Me.HandleBorderColorChanged
-            AddHandler GetForeColorPicker().ColorChanged, AddressOf Me.HandleForeColorChanged
-            AddHandler GetHighlightPicker().ColorChanged, AddressOf Me.HandleHighlightChanged
-            AddHandler GetTextColorPicker().ColorChanged, AddressOf Me.HandleTextColorChanged
-            UserPrintReport.AddSelectedIndexChanged(GetProfileCombo(), New EventHandler(AddressOf InitializeSettings), 785, 840)
+            AddHandler ColorPicker27.ColorChanged, AddressOf Me.HandleBorderColorChanged
+            AddHandler ColorPicker57.ColorChanged, AddressOf Me.HandleForeColorChanged
+            AddHandler ColorPicker55.ColorChanged, AddressOf Me.HandleHighlightChanged
+            AddHandler ColorPicker58.ColorChanged, AddressOf Me.HandleTextColorChanged
+            UserPrintReport.AddSelectedIndexChanged(ProfileCombo, New EventHandler(AddressOf InitializeSettings), 785, 840)
             ' Scale, font and size all go to ApplyFormSettings. Colour, alignment and border
             ' all go to ApplyPreviewSettings.
-            ObjectDetailsPrinter.BindControlHandler(GetScaleCombo(), New EventHandler(AddressOf Me.ApplyFormSettings), 568, 555)
-            ObjectDetailsPrinter.BindControlHandler(Me.GetFontCombo(), New EventHandler(AddressOf Me.ApplyFormSettings), 294, 309)
-            ObjectDetailsPrinter.BindControlHandler(GetSizeCombo(), New EventHandler(AddressOf Me.ApplyFormSettings), 103, 116)
-            ObjectDetailsPrinter.BindControlHandler(Me.GetColorCombo(), New EventHandler(AddressOf ApplyPreviewSettings), 947, 928)
-            ObjectDetailsPrinter.BindControlHandler(Me.GetAlignCombo(), New EventHandler(AddressOf ApplyPreviewSettings), 988, 975)
-            ObjectDetailsPrinter.BindControlHandler(Me.GetBorderCombo(), New EventHandler(AddressOf ApplyPreviewSettings), 288, 307)
+            ObjectDetailsPrinter.BindControlHandler(ScaleCombo, New EventHandler(AddressOf Me.ApplyFormSettings), 568, 555)
+            ObjectDetailsPrinter.BindControlHandler(Me.FontCombo, New EventHandler(AddressOf Me.ApplyFormSettings), 294, 309)
+            ObjectDetailsPrinter.BindControlHandler(SizeCombo, New EventHandler(AddressOf Me.ApplyFormSettings), 103, 116)
+            ObjectDetailsPrinter.BindControlHandler(Me.ColorCombo, New EventHandler(AddressOf ApplyPreviewSettings), 947, 928)
+            ObjectDetailsPrinter.BindControlHandler(Me.AlignCombo, New EventHandler(AddressOf ApplyPreviewSettings), 988, 975)
+            ObjectDetailsPrinter.BindControlHandler(Me.BorderCombo, New EventHandler(AddressOf ApplyPreviewSettings), 288, 307)
             UserPrintReport.AddSelectedIndexChanged(Me.GetThemeCombo(), New EventHandler(AddressOf Me.ThemeComboChanged), 476, 389)
-            ObjectDetailsPrinter.BindControlHandler(GetCancelButton(), New EventHandler(AddressOf Me.OnCancelClicked), 898, 915)
-            ObjectDetailsPrinter.BindControlHandler(GetButton37(), New EventHandler(AddressOf Me.BrowseSourceFile), 898, 915)
-            ObjectDetailsPrinter.BindControlHandler(GetOkButton(), New EventHandler(AddressOf Me.OnOkClicked), 854, 839)
-            ObjectDetailsPrinter.BindControlHandler(GetButton42(), New EventHandler(AddressOf BrowseTargetFile), 923, 906)
+            ObjectDetailsPrinter.BindControlHandler(Button62, New EventHandler(AddressOf Me.OnCancelClicked), 898, 915)
+            ObjectDetailsPrinter.BindControlHandler(Button37, New EventHandler(AddressOf Me.BrowseSourceFile), 898, 915)
+            ObjectDetailsPrinter.BindControlHandler(Button63, New EventHandler(AddressOf Me.OnOkClicked), 854, 839)
+            ObjectDetailsPrinter.BindControlHandler(Button42, New EventHandler(AddressOf BrowseTargetFile), 923, 906)
             EncodedStrings.AddSelectionHandler(GetListBox16(), New EventHandler(AddressOf UpdateOptionsState), 906, 993)
             SchemaPrintReport.AddItemCheckedHandler(GetItemList(), New ItemCheckedEventHandler(AddressOf Me.HandleItemChecked), 714, 665)
             ' Both radio buttons share one handler, so the handler must read which button is
@@ -156,7 +156,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
             TypeResolver.AddNodeMouseClickHandler(GetTreeView21(), New TreeNodeMouseClickEventHandler(AddressOf Me.HandleTreeNodeClick), 808, 794)
             ObjectDetailsPrintForm.AddValidatingHandler(Me.GetRetryUpDown(), New System.ComponentModel.CancelEventHandler(AddressOf ValidateLeftMargin), 939, 940)
             LanguageRegistry.SetValueChangedHandler(Me.GetRetryUpDown(), New EventHandler(AddressOf ApplyLeftMargin), 395, 475)
-            RolePrinter.AddResizeHandler(GetTextBox34(), New EventHandler(AddressOf ApplyTopMargin), 37, 120)
+            RolePrinter.AddResizeHandler(TextBox34, New EventHandler(AddressOf ApplyTopMargin), 37, 120)
             ObjectDetailsPrintForm.AddValidatingHandler(Me.GetIntervalUpDown(), New System.ComponentModel.CancelEventHandler(AddressOf ValidateTopMargin), 344, 351)
             LanguageRegistry.SetValueChangedHandler(Me.GetIntervalUpDown(), New EventHandler(AddressOf ApplyRightMargin), 293, 373)
             ObjectDetailsPrintForm.AddValidatingHandler(GetNumericUpDown46(), New System.ComponentModel.CancelEventHandler(AddressOf ValidateRightMargin), 199, 192)
@@ -164,7 +164,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
             LanguageRegistry.SetValueChangedHandler(Me.GetDelayUpDown(), New EventHandler(AddressOf ApplyBottomMargin), 548, 628)
             ObjectDetailsPrintForm.AddValidatingHandler(GetPortUpDown(), New System.ComponentModel.CancelEventHandler(AddressOf ValidateLineWidth), 374, 369)
             LanguageRegistry.SetValueChangedHandler(GetPortUpDown(), New EventHandler(AddressOf ApplyLineWidth), 626, 546)
-            RolePrinter.AddResizeHandler(GetTextBox41(), New EventHandler(AddressOf ApplyFontFamily), 391, 474)
+            RolePrinter.AddResizeHandler(TextBox41, New EventHandler(AddressOf ApplyFontFamily), 391, 474)
 
             combo = GetComboBox30()
             ' This call and the matching one after the last Add bracket the refill. Keep them
@@ -182,7 +182,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 
             ' This one string list fills the section map and the five combos that follow. Each
             ' combo shows the value text and keeps the key in its ListEntry.
-            cfgOptions = PrintGlobals.MessageCatalog.GetStringList(PrintGlobals.enFORM_IDS.FORM_OPTIONS, ObjectPrintPreview.DecodeResourceString(676697465, 4))
+            cfgOptions = PrintGlobals.MessageCatalog.GetMessageList(PrintGlobals.enFORM_IDS.FORM_OPTIONS, ObjectPrintPreview.DecodeResourceString(676697465, 4))
 
             ' SectionMap is shared and is rebuilt from scratch. Each entry is added with the
             ' value first and the key second, the reverse of cfgOptions, so a lookup goes from
@@ -193,31 +193,31 @@ Partial Friend NotInheritable Class PrintPreviewForm
                 ObjectPrintPreview.AddSorted(sectionMap, ObjectDetailsPrintForm.GetSortedValue(cfgOptions, objKey, 906, 1011), objKey, 93, 36)
             Next
 
-            combo = Me.GetAlignCombo()
+            combo = Me.AlignCombo
             UserPrintReport.GetComboItems(combo, 558, 595).Clear()
             For Each objKey In UserPrintReport.GetKeys(cfgOptions, 752, 742)
                 UserPrintReport.GetComboItems(combo, 980, 937).Add(New ListEntry(TablePrintReport.ConvertToString(ObjectDetailsPrintForm.GetSortedValue(cfgOptions, objKey, 453, 444), 655, 673), TablePrintReport.ConvertToString(objKey, 754, 732)))
             Next
 
-            combo = Me.GetColorCombo()
+            combo = Me.ColorCombo
             UserPrintReport.GetComboItems(combo, 565, 584).Clear()
             For Each objKey In UserPrintReport.GetKeys(cfgOptions, 383, 361)
                 UserPrintReport.GetComboItems(combo, 623, 530).Add(New ListEntry(TablePrintReport.ConvertToString(ObjectDetailsPrintForm.GetSortedValue(cfgOptions, objKey, 217, 160), 157, 179), TablePrintReport.ConvertToString(objKey, 369, 351)))
             Next
 
-            combo = Me.GetBorderCombo()
+            combo = Me.BorderCombo
             UserPrintReport.GetComboItems(combo, 960, 957).Clear()
             For Each objKey In UserPrintReport.GetKeys(cfgOptions, 758, 736)
                 UserPrintReport.GetComboItems(combo, 263, 378).Add(New ListEntry(TablePrintReport.ConvertToString(ObjectDetailsPrintForm.GetSortedValue(cfgOptions, objKey, 505, 384), 882, 860), TablePrintReport.ConvertToString(objKey, 200, 230)))
             Next
 
-            combo = Me.GetFontCombo()
+            combo = Me.FontCombo
             UserPrintReport.GetComboItems(combo, 492, 401).Clear()
             For Each objKey In UserPrintReport.GetKeys(cfgOptions, 425, 447)
                 UserPrintReport.GetComboItems(combo, 866, 799).Add(New ListEntry(TablePrintReport.ConvertToString(ObjectDetailsPrintForm.GetSortedValue(cfgOptions, objKey, 970, 947), 666, 692), TablePrintReport.ConvertToString(objKey, 327, 361)))
             Next
 
-            combo = GetScaleCombo()
+            combo = ScaleCombo
             UserPrintReport.GetComboItems(combo, 352, 285).Clear()
             For Each objKey In UserPrintReport.GetKeys(cfgOptions, 298, 316)
                 UserPrintReport.GetComboItems(combo, 518, 635).Add(New ListEntry(TablePrintReport.ConvertToString(ObjectDetailsPrintForm.GetSortedValue(cfgOptions, objKey, 174, 215), 595, 637), TablePrintReport.ConvertToString(objKey, 340, 378)))
@@ -225,7 +225,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 
             ' cfgOptions is a SortedList, so items appear in key order, not in the order of
             ' their shown text.
-            With GetSizeCombo()
+            With SizeCombo
                 .Items.Clear()
                 For Each objKey In cfgOptions.Keys
                     .Items.Add(New ListEntry(CStr(cfgOptions(objKey)), CStr(objKey)))
@@ -247,7 +247,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
             customFonts = New SortedList()
             With GetListBox16()
                 .Items.Clear()
-                objListEnum = DirectCast(PrintGlobals.UserOptions.LayoutOptions.CustomFontItems, DictionaryBase).GetEnumerator()
+                objListEnum = DirectCast(PrintGlobals.UserOptions.Fonts.CustomFontItems, DictionaryBase).GetEnumerator()
 
                 ' The loop bound is read once. Removing item 1 that many times empties a
                 ' 1-based collection, even though the count shrinks as it goes.
@@ -282,7 +282,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
                 .Items.Clear()
                 ' Reuses cfgOptions for the language list. The earlier option list is not
                 ' needed after this point.
-                cfgOptions = PrintGlobals.MessageCatalog.GetStringList(PrintGlobals.enFORM_IDS.FORM_OPTIONS, ObjectPrintPreview.DecodeResourceString(676700002, 2))
+                cfgOptions = PrintGlobals.MessageCatalog.GetMessageList(PrintGlobals.enFORM_IDS.FORM_OPTIONS, ObjectPrintPreview.DecodeResourceString(676700002, 2))
                 For Each objKey In cfgOptions.Keys
                     .Items.Add(New ListEntry(CStr(cfgOptions(objKey)), CStr(objKey)))
                 Next
@@ -324,8 +324,8 @@ Partial Friend NotInheritable Class PrintPreviewForm
                 .ShowNavigationPanel = False
                 ' Restores the saved zoom mode and factor, so the preview opens as it was last
                 ' left.
-                .ZoomMode = PrintGlobals.UserOptions.PreviewOptions.ZoomMode
-                .ZoomFactor = PrintGlobals.UserOptions.PreviewOptions.ZoomFactor
+                .ZoomMode = PrintGlobals.UserOptions.PreviewSettings.ZoomMode
+                .ZoomFactor = PrintGlobals.UserOptions.PreviewSettings.ZoomFactor
             End With
 
             PrintGlobals.InitializeSettings()

@@ -2,7 +2,7 @@ Partial Friend Class PrintPreviewForm
 	Inherits System.Windows.Forms.Form
 
 	Private Sub PrintDocumentText(ByVal text As String)
-		My.MyComputer.SetControlText(GetProfileCombo(), text, 475, 396)
+		My.MyComputer.SetControlText(ProfileCombo, text, 475, 396)
 	End Sub
 
 	''' <summary>
@@ -39,7 +39,7 @@ Partial Friend Class PrintPreviewForm
 		Dim rect As System.Drawing.Rectangle = bounds
 		Dim lineWidth As Integer = ObjectPrintPreview.ToInt(UserPrintReport.GetComboItems(GetComboBox30(), 488, 405)(LanguageRegistry.GetItemIndex(e, 674, 678)), 533, 545)
 		Dim selectionPen As New System.Drawing.Pen(EncodedStrings.GetSystemColor(536, 513))
-		Dim linePen As New System.Drawing.Pen(GetColorPicker27().Color, lineWidth)
+		Dim linePen As New System.Drawing.Pen(ColorPicker27.Color, lineWidth)
 		Dim x1 As Integer = ObjectDetailsPrinter.GetRectangleX(bounds, 619, 537) + 5
 		Dim x2 As Integer = ObjectDetailsPrinter.GetRectangleX(bounds, 741, 663) + PrintPreviewPane.GetRectangleExtent(bounds, 415, 443) - 5
 		Dim y1 As Integer = CInt(PrintPreviewPane.RoundValue(PrintPreviewBuilder.GetRectangleY(bounds, 663, 726) + RolePrinter.GetHeight(bounds, 116, 110) / 2, 785, 875))
@@ -77,39 +77,39 @@ Partial Friend Class PrintPreviewForm
 		' Every node handled here must carry an OptionsTabState in its tag, or the cast fails.
 		Dim tabState As PrintGlobals.OptionsTabState = CType(PrintPreviewBuilder2.GetNodeTag(node, 831, 785), PrintGlobals.OptionsTabState)
 		Try
-			Select Case tabState.TabKind
-				Case PrintGlobals.enOptionsTabs.changeSize
-					My.MyComputer.SetSelectedIndex(GetMainTabs(), ViewPrinter.GetTabPages(GetMainTabs(), 978, 998).IndexOf(GetTabPage08()), 60, 71)
+			Select Case tabState.Tab
+				Case PrintGlobals.enOptionsTabs.TBMAIN_FONTS
+					My.MyComputer.SetSelectedIndex(GetMainTabs(), ViewPrinter.GetTabPages(GetMainTabs(), 978, 998).IndexOf(TabPage08), 60, 71)
 					If ApplicationRolePrinter.GetSelectedItems(GetListBox16(), 380, 300).Count >= 1 Then
 						Dim entry As ListEntry = DirectCast(LanguageRegistry.GetSelectedItem(GetListBox16(), 170, 242), ListEntry)
 						ApplyFontChoice(entry.GetSecondValue(), True)
 					End If
 
-				Case PrintGlobals.enOptionsTabs.autoFit
-					My.MyComputer.SetSelectedIndex(GetMainTabs(), ViewPrinter.GetTabPages(GetMainTabs(), 711, 755).IndexOf(GetGeneralTab()), 654, 757)
+				Case PrintGlobals.enOptionsTabs.TBMAIN_PAGE_LAYOUT
+					My.MyComputer.SetSelectedIndex(GetMainTabs(), ViewPrinter.GetTabPages(GetMainTabs(), 711, 755).IndexOf(GeneralTab), 654, 757)
 
-				Case PrintGlobals.enOptionsTabs.shrinkString
-					My.MyComputer.SetSelectedIndex(GetMainTabs(), ViewPrinter.GetTabPages(GetMainTabs(), 520, 572).IndexOf(GetNetworkTab()), 159, 228)
+				Case PrintGlobals.enOptionsTabs.TBMAIN_HEADER_FOOTER
+					My.MyComputer.SetSelectedIndex(GetMainTabs(), ViewPrinter.GetTabPages(GetMainTabs(), 520, 572).IndexOf(NetworkTab), 159, 228)
 
-				Case PrintGlobals.enOptionsTabs.expand
-					My.MyComputer.SetSelectedIndex(GetMainTabs(), ViewPrinter.GetTabPages(GetMainTabs(), 1009, 965).IndexOf(GetTabPage31()), 359, 284)
+				Case PrintGlobals.enOptionsTabs.TBMAIN_COVERSHEET
+					My.MyComputer.SetSelectedIndex(GetMainTabs(), ViewPrinter.GetTabPages(GetMainTabs(), 1009, 965).IndexOf(TabPage31), 359, 284)
 
-				Case PrintGlobals.enOptionsTabs.pageScale
-					My.MyComputer.SetSelectedIndex(GetMainTabs(), ViewPrinter.GetTabPages(GetMainTabs(), 483, 471).IndexOf(GetTabPage38()), 127, 4)
+				Case PrintGlobals.enOptionsTabs.TBMAIN_WATERMARK
+					My.MyComputer.SetSelectedIndex(GetMainTabs(), ViewPrinter.GetTabPages(GetMainTabs(), 483, 471).IndexOf(TabPage38), 127, 4)
 
-				Case PrintGlobals.enOptionsTabs.copies
-					My.MyComputer.SetSelectedIndex(GetMainTabs(), ViewPrinter.GetTabPages(GetMainTabs(), 583, 627).IndexOf(GetAdvancedTab()), 706, 697)
+				Case PrintGlobals.enOptionsTabs.TBMAIN_GENERAL
+					My.MyComputer.SetSelectedIndex(GetMainTabs(), ViewPrinter.GetTabPages(GetMainTabs(), 583, 627).IndexOf(AdvancedTab), 706, 697)
 
-				Case PrintGlobals.enOptionsTabs.combine
-					My.MyComputer.SetSelectedIndex(GetMainTabs(), ViewPrinter.GetTabPages(GetMainTabs(), 392, 444).IndexOf(GetLoggingTab()), 646, 765)
+				Case PrintGlobals.enOptionsTabs.TBMAIN_SCHEMA_OBJECTS
+					My.MyComputer.SetSelectedIndex(GetMainTabs(), ViewPrinter.GetTabPages(GetMainTabs(), 392, 444).IndexOf(LoggingTab), 646, 765)
 					' For combine, the options come from the first child node's tag, not this
 					' node's. combineDetails below uses its own tag.
 					tabState = CType(PrintPreviewBuilder2.GetNodeTag(UserPrintReport.GetFirstNode(node, 955, 934), 593, 639), PrintGlobals.OptionsTabState)
-					PopulateListView(CType(tabState.Options, PrintGlobals.SortedListHolder))
+					PopulateListView(CType(tabState.Source, PrintGlobals.SortedListHolder))
 
-				Case PrintGlobals.enOptionsTabs.combineDetails
-					GetMainTabs().SelectedIndex = GetMainTabs().TabPages.IndexOf(GetLoggingTab())
-					PopulateListView(CType(tabState.Options, PrintGlobals.SortedListHolder))
+				Case PrintGlobals.enOptionsTabs.TBMAIN_SCHEMA_OBJECT
+					GetMainTabs().SelectedIndex = GetMainTabs().TabPages.IndexOf(LoggingTab)
+					PopulateListView(CType(tabState.Source, PrintGlobals.SortedListHolder))
 			End Select
 		Catch ex As Exception
 			Debugger.Break()
@@ -132,16 +132,16 @@ Partial Friend Class PrintPreviewForm
 			If sender Is Me.GetFirstRadio() Then
 				If ObjectPrintPreview.IsChecked(Me.GetFirstRadio(), 14, 99) Then
 					PrintGlobals.UserOptions.PageSetup.Orientation = PrintGlobals.PageOrientationSettings.orPortrait
-					ObjectPrintPreview.SetControlCapture(Me.GetPreviewPicture(), False, 1004, 967)
-					ObjectPrintPreview.SetControlCapture(Me.GetLogoPicture(), True, 75, 96)
-					RefreshPreview()
+					ObjectPrintPreview.SetControlCapture(Me.PreviewPicture, False, 1004, 967)
+					ObjectPrintPreview.SetControlCapture(Me.LogoPicture, True, 75, 96)
+					BuildReportPreview(False)
 				End If
 			ElseIf sender Is Me.GetSecondRadio() Then
 				If ObjectPrintPreview.IsChecked(Me.GetSecondRadio(), 241, 156) Then
 					PrintGlobals.UserOptions.PageSetup.Orientation = PrintGlobals.PageOrientationSettings.orLandscape
-					ObjectPrintPreview.SetControlCapture(Me.GetPreviewPicture(), True, 890, 849)
-					Me.GetLogoPicture().Visible = False
-					RefreshPreview()
+					ObjectPrintPreview.SetControlCapture(Me.PreviewPicture, True, 890, 849)
+					Me.LogoPicture.Visible = False
+					BuildReportPreview(False)
 				End If
 			End If
 		End If

@@ -2,7 +2,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
     Inherits Form
 
     Private Sub SaveLayoutSettings()
-        Dim Paper As String = PrintGlobals.UserOptions.Page.Layout.Unit
+        Dim Paper As String = PrintGlobals.UserOptions.PageSetup.Margins.Unit
         Dim IsA4 As Boolean = (Paper = "A4")
 
         If (IsA4) Then
@@ -70,10 +70,10 @@ Partial Friend NotInheritable Class PrintPreviewForm
 
         ' The margins are stored in the unit just converted to, not in the unit shown before.
         With PrintGlobals.UserOptions
-            .Page.Layout.Left = GetPortUpDown().Value
-            .Page.Layout.Top = GetRetryUpDown().Value
-            .Page.Layout.Right = GetIntervalUpDown().Value
-            .Page.Layout.Bottom = GetDelayUpDown().Value
+            .PageSetup.Margins.Left = GetPortUpDown().Value
+            .PageSetup.Margins.Top = GetRetryUpDown().Value
+            .PageSetup.Margins.Right = GetIntervalUpDown().Value
+            .PageSetup.Margins.Bottom = GetDelayUpDown().Value
         End With
     End Sub
 
@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
                 SQLServerPrint.ColorEventArgs.SetControlTop(GetSecondColorCaption(), ApplicationRolePrinter.GetControlMetric(GetFirstColorCaption(), 601, 528), 491, 409)
                 PrintPreviewBuilder3.SetLeft(GetSecondColorPicker(), ApplicationRolePrinter.GetControlMetric(GetFirstColorPicker(), 38, 110), 925, 1017)
                 SQLServerPrint.ColorEventArgs.SetControlTop(GetSecondColorPicker(), ApplicationRolePrinter.GetControlMetric(GetFirstColorPicker(), 452, 397), 239, 157)
-                ObjectPrintPreview.SetControlCapture(GetLabel17(), GetColorPicker15().Visible, 126, 85)
+                ObjectPrintPreview.SetControlCapture(Label17, GetColorPicker15().Visible, 126, 85)
 
                 GetColorPicker15().Color = PrintGlobals.ParseColor(PrintPreviewCache.GetForeground(fontItem, 118, 53))
 
@@ -186,10 +186,10 @@ Partial Friend NotInheritable Class PrintPreviewForm
                 End If
 
                 ' The label is shown only together with its colour picker.
-                GetLabel17().Visible = GetColorPicker15().Visible
+                Label17.Visible = GetColorPicker15().Visible
                 _controls.IsPreviewMode = False
 
-                RefreshPreview()
+                BuildReportPreview(False)
             End If
 
         Catch ex As Exception

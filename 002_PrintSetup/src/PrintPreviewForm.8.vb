@@ -36,81 +36,81 @@ Partial Friend NotInheritable Class PrintPreviewForm
                 .Value = 0.01D
             End With
             With PrintGlobals.UserOptions
-                SelectListItemByName(.Page.PageMargins.UnitName)
+                SelectListItemByName(.PageSetup.Margins.Unit)
                 ' A saved margin outside the 0..20 range is reset to the minimum and written
                 ' back to the options, so the control and the options agree.
-                If PrintGlobals.UserOptions.Page.PageMargins.Left < GetPortUpDown().Minimum Or PrintGlobals.UserOptions.Page.PageMargins.Left > GetPortUpDown().Maximum Then
-                    PrintGlobals.UserOptions.Page.PageMargins.Left = GetPortUpDown().Minimum
-                    GetPortUpDown().Value = PrintGlobals.UserOptions.Page.PageMargins.Left
+                If PrintGlobals.UserOptions.PageSetup.Margins.Left < GetPortUpDown().Minimum Or PrintGlobals.UserOptions.PageSetup.Margins.Left > GetPortUpDown().Maximum Then
+                    PrintGlobals.UserOptions.PageSetup.Margins.Left = GetPortUpDown().Minimum
+                    GetPortUpDown().Value = PrintGlobals.UserOptions.PageSetup.Margins.Left
                 Else
-                    GetPortUpDown().Value = PrintGlobals.UserOptions.Page.PageMargins.Left
+                    GetPortUpDown().Value = PrintGlobals.UserOptions.PageSetup.Margins.Left
                 End If
-                If PrintGlobals.UserOptions.Page.PageMargins.Top < GetRetryUpDown().Minimum Or PrintGlobals.UserOptions.Page.PageMargins.Top > GetRetryUpDown().Maximum Then
-                    PrintGlobals.UserOptions.Page.PageMargins.Top = GetRetryUpDown().Minimum
-                    GetRetryUpDown().Value = PrintGlobals.UserOptions.Page.PageMargins.Top
+                If PrintGlobals.UserOptions.PageSetup.Margins.Top < GetRetryUpDown().Minimum Or PrintGlobals.UserOptions.PageSetup.Margins.Top > GetRetryUpDown().Maximum Then
+                    PrintGlobals.UserOptions.PageSetup.Margins.Top = GetRetryUpDown().Minimum
+                    GetRetryUpDown().Value = PrintGlobals.UserOptions.PageSetup.Margins.Top
                 Else
-                    GetRetryUpDown().Value = PrintGlobals.UserOptions.Page.PageMargins.Top
+                    GetRetryUpDown().Value = PrintGlobals.UserOptions.PageSetup.Margins.Top
                 End If
-                If PrintGlobals.UserOptions.Page.PageMargins.Right < GetIntervalUpDown().Minimum Or PrintGlobals.UserOptions.Page.PageMargins.Right > GetIntervalUpDown().Maximum Then
-                    PrintGlobals.UserOptions.Page.PageMargins.Right = GetIntervalUpDown().Minimum
-                    GetIntervalUpDown().Value = PrintGlobals.UserOptions.Page.PageMargins.Right
+                If PrintGlobals.UserOptions.PageSetup.Margins.Right < GetIntervalUpDown().Minimum Or PrintGlobals.UserOptions.PageSetup.Margins.Right > GetIntervalUpDown().Maximum Then
+                    PrintGlobals.UserOptions.PageSetup.Margins.Right = GetIntervalUpDown().Minimum
+                    GetIntervalUpDown().Value = PrintGlobals.UserOptions.PageSetup.Margins.Right
                 Else
-                    GetIntervalUpDown().Value = PrintGlobals.UserOptions.Page.PageMargins.Right
+                    GetIntervalUpDown().Value = PrintGlobals.UserOptions.PageSetup.Margins.Right
                 End If
-                If PrintGlobals.UserOptions.Page.PageMargins.Bottom < GetDelayUpDown().Minimum Or PrintGlobals.UserOptions.Page.PageMargins.Bottom > GetDelayUpDown().Maximum Then
-                    PrintGlobals.UserOptions.Page.PageMargins.Bottom = GetDelayUpDown().Minimum
-                    GetDelayUpDown().Value = PrintGlobals.UserOptions.Page.PageMargins.Bottom
+                If PrintGlobals.UserOptions.PageSetup.Margins.Bottom < GetDelayUpDown().Minimum Or PrintGlobals.UserOptions.PageSetup.Margins.Bottom > GetDelayUpDown().Maximum Then
+                    PrintGlobals.UserOptions.PageSetup.Margins.Bottom = GetDelayUpDown().Minimum
+                    GetDelayUpDown().Value = PrintGlobals.UserOptions.PageSetup.Margins.Bottom
                 Else
-                    GetDelayUpDown().Value = PrintGlobals.UserOptions.Page.PageMargins.Bottom
+                    GetDelayUpDown().Value = PrintGlobals.UserOptions.PageSetup.Margins.Bottom
                 End If
-                If .Page.Orientation = PrintGlobals.PageOrientationSettings.orLandscape Then
+                If .PageSetup.Orientation = PrintGlobals.PageOrientationSettings.orLandscape Then
                     GetSecondRadio().Checked = True
                 Else
                     GetFirstRadio().Checked = True
                 End If
                 ' The printer list is filled before the saved printer name is applied.
                 LoadPrinterList()
-                PrintDocumentText(SQLServerPrint.clsMessages.ResolveString(PrintGlobals.UserOptions.Printer.Name, 916, 934))
-                SelectPaperKind(PrintGlobals.UserOptions.Page.PaperKind)
-                With PrintGlobals.UserOptions.Style.Schema
-                    GetAlignCombo().Text = .Alignment
-                    GetColorCombo().Text = .Color
-                    GetBorderCombo().Text = .Border
+                PrintDocumentText(SQLServerPrint.clsMessages.ResolveString(PrintGlobals.UserOptions.Printer.PrinterName, 916, 934))
+                SelectPaperKind(PrintGlobals.UserOptions.PageSetup.PaperKind)
+                With PrintGlobals.UserOptions.Style.TableStyle
+                    AlignCombo.Text = .Alignment
+                    ColorCombo.Text = .Color
+                    BorderCombo.Text = .Size
                 End With
-                With PrintGlobals.UserOptions.Style.Objects
-                    GetFontCombo().Text = .FontName
-                    GetScaleCombo().Text = .ScaleName
-                    GetSizeCombo().Text = .SizeName
+                With PrintGlobals.UserOptions.Style.TextStyle
+                    FontCombo.Text = .FontName
+                    ScaleCombo.Text = .Scale
+                    SizeCombo.Text = .Size
                 End With
                 ShowDivider(PrintGlobals.enDividers.OBJECTS)
-                GetCheckBox47().Checked = .Scale.Enabled
+                CheckBox47.Checked = .Scale.Enabled
                 ' Adds 0.0001 to the stored scale, so a scale of 75 gives 75.0001. A stored
                 ' scale outside 1..100 raises an exception, which Catch logs, so the controls
                 ' set after this line keep their current values.
                 GetNumericUpDown46().Value = CDec(Decimal.Parse(CStr(.Scale.Value)) + 0.0001)
                 ' The scale box is editable only while its check box is ticked.
-                GetNumericUpDown46().Enabled = GetCheckBox47().Checked
-                GetCheckBox48().Checked = .Margins.ShowGrid
-                GetCheckBox45().Checked = .Margins.ShowBorder
+                GetNumericUpDown46().Enabled = CheckBox47.Checked
+                CheckBox48.Checked = .Margins.ShowGrid
+                CheckBox45.Checked = .Margins.ShowBorder
                 ' Applies the first font entry only when the list has any entries.
                 If GetListBox16().Items.Count > 0 Then
                     Dim item As ListEntry = CType(GetListBox16().Items(0), ListEntry)
                     ApplyFontChoice(item.GetSecondValue(), True)
                 End If
                 ' The check box shows the inverse of ColorMode.
-                GetCheckBox19().Checked = Not PrintGlobals.UserOptions.Fonts.ColorMode
+                CheckBox19.Checked = Not PrintGlobals.UserOptions.Fonts.ColorMode
                 ' Expects at least one root node. Selecting it runs HandleTreeNodeSelected,
                 ' which moves the selection down to a leaf.
                 ApplyNodeOptions(GetTreeView21().Nodes(0))
                 GetTreeView21().SelectedNode = GetTreeView21().Nodes(0)
-                GetCheckBox35().Checked = PrintGlobals.UserOptions.Header.Enabled
-                GetCheckBox40().Checked = PrintGlobals.UserOptions.Footer.Enabled
-                GetTextBox41().Text = PrintGlobals.UserOptions.Footer.Text
-                GetTextBox34().Text = PrintGlobals.UserOptions.Header.Text
+                CheckBox35.Checked = PrintGlobals.UserOptions.Header.Enabled
+                CheckBox40.Checked = PrintGlobals.UserOptions.Footer.Enabled
+                TextBox41.Text = PrintGlobals.UserOptions.Footer.Text
+                TextBox34.Text = PrintGlobals.UserOptions.Header.FileName
             End With
-            GetTextColorPicker().Color = PrintGlobals.ParseColor(PrintGlobals.UserOptions.Margins.TextColor)
-            GetHighlightColorPicker().Color = PrintGlobals.ParseColor(PrintGlobals.UserOptions.Margins.HighlightColor)
-            GetBorderColorPicker().Color = PrintGlobals.ParseColor(PrintGlobals.UserOptions.Margins.BorderColor)
+            ColorPicker58.Color = PrintGlobals.ParseColor(PrintGlobals.UserOptions.Margins.TextColor)
+            ColorPicker55.Color = PrintGlobals.ParseColor(PrintGlobals.UserOptions.Margins.HighlightColor)
+            ColorPicker27.Color = PrintGlobals.ParseColor(PrintGlobals.UserOptions.Margins.BorderColor)
             Me.Cursor = Cursors.Default
         Catch ex As Exception
             ' The cursor is restored on this path as well, because the reset in Try is skipped

@@ -81,7 +81,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
     ''' preview.
     ''' </summary>
     Private Sub ApplyTopMargin(sender As Object, e As EventArgs)
-        If PrintGlobals.IsCancelled = False Then PrintGlobals.UserOptions.Header.Caption = GetTextBox34().Text
+        If PrintGlobals.IsCancelled = False Then PrintGlobals.UserOptions.Header.FileName = TextBox34.Text
 
     End Sub
     Private Sub ValidateTopMargin(sender As System.Object, e As System.ComponentModel.CancelEventArgs)
@@ -154,7 +154,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
         Dim nValue As Decimal
         If PrintGlobals.IsCancelled = False Then
             nValue = GetPortUpDown().Value
-            PrintGlobals.UserOptions.PageSetup.Margins.LineWidth = nValue
+            PrintGlobals.UserOptions.PageSetup.Margins.Top = nValue
             BuildReportPreview(False)
         End If
 
@@ -164,7 +164,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
     ''' The font family is stored without rebuilding the preview.
     ''' </summary>
     Private Sub ApplyFontFamily(sender As Object, e As System.EventArgs)
-        If PrintGlobals.IsCancelled = False Then PrintGlobals.UserOptions.Fonts.FamilyName = GetTextBox41().Text
+        If PrintGlobals.IsCancelled = False Then PrintGlobals.UserOptions.Fonts.FamilyName = TextBox41.Text
     End Sub
 
 #End Region
@@ -187,7 +187,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
         Dim oFont As Style
 
         Try
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149209003, 6), ObjectPrintPreview.DecodeResourceString(676699265, 2), LanguageRegistry.DecodeString(757235921, 8))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149209003, 6), ObjectPrintPreview.DecodeResourceString(676699265, 2), LanguageRegistry.DecodeString(757235921, 8))
 
             oTable = New RenderTable
 
@@ -197,7 +197,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
             With oTable
                 ' The border width comes from a string cast to Unit. The colour comes from the
                 ' stored line colour option.
-                .Style.Borders.Bottom = New LineDef(CType(LanguageRegistry.DecodeString(757235807, 3), Unit), PrintGlobals.ParseColor(PrintGlobals.UserOptions.Colors.LineColor))
+                .Style.Borders.Bottom = New LineDef(CType(LanguageRegistry.DecodeString(757235807, 3), Unit), PrintGlobals.ParseColor(PrintGlobals.UserOptions.Margins.BorderColor))
 
                 With oCell
                     ' The cell inherits from the header style through both Parent and
@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
                     .Style.AmbientParent = _controls.StyleHeader
                     .Style.FontSize = oFont.FontSize
                     .Style.FontBold = False
-                    .Text = PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.frmPrintPreview, ObjectPrintPreview.DecodeString(273804369, 8), sDataBaseName, sDate)
+                    .Text = PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.FORM_PREVIEW, ObjectPrintPreview.DecodeString(273804369, 8), sDataBaseName, sDate)
                 End With
             End With
 
@@ -282,7 +282,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
         Dim oFont As Style
         Dim sFunction As String = LanguageRegistry.DecodeString(757235930, 3)
         Try
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149208997, 8), EncodedStrings.LookupString(1149209915, 3), LanguageRegistry.DecodeString(757235921, 8))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208997, 8), EncodedStrings.LookupString(1149209915, 3), LanguageRegistry.DecodeString(757235921, 8))
             oFont = _controls.PrintDocumentMain.getStyle(enFonts.Regular)
             ReportPreviewBuilder.AddParagraph(_controls.RenderAreaMain, sText, oFont, _
                  CType(ObjectPrintPreview.DecodeString(273804353, 2), Unit), _
@@ -301,7 +301,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
         Dim oFont As Style
         Dim sFunction As String = LanguageRegistry.DecodeString(757235934, 7)
         Try
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149208997, 8), LanguageRegistry.DecodeString(757240050, 1), LanguageRegistry.DecodeString(757235932, 5))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149208997, 8), LanguageRegistry.DecodeString(757240050, 1), LanguageRegistry.DecodeString(757235932, 5))
             oFont = _controls.PrintDocumentMain.getStyle(enFonts.Bold)
             ReportPreviewBuilder.AddParagraph(_controls.RenderAreaMain, sText, oFont, _
                  CType(ObjectPrintPreview.DecodeString(273804359, 4), Unit), _

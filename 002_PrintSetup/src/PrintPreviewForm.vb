@@ -4,8 +4,14 @@ Imports Microsoft.SqlServer.Management.Common
 Partial Friend NotInheritable Class PrintPreviewForm
     Inherits Form
 
-    Private _components As ComponentSet
+    Private _components As System.ComponentModel.IContainer
     Private _controls As SchemaPrintReport.FormControls
+
+    Friend Sub New()
+        InitializeComponent()
+        ' A structure field cannot carry an initializer, so the font key list is created here.
+        _controls.FontKeys = New Collection()
+    End Sub
 
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
         Dim hasComponents As Boolean

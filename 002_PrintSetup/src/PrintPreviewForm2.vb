@@ -9,9 +9,9 @@ Friend NotInheritable Class PrintPreviewForm2
     Private Sub PrintPreviewForm2_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Saved as Left-Top-Height-Width; the load code reads the parts back in this same order,
         ' so both must change together.
-        PrintGlobals.UserOptions.oSysini.PreviewBounds = Me.Left & "-" & Me.Top & "-" & Me.Height & "-" & Me.Width
-        PrintGlobals.UserOptions.oSysini.ZoomMode = Me.PreviewControl.ZoomMode
-        PrintGlobals.UserOptions.GetSaveSysini("Preview")
+        PrintGlobals.UserOptions.PreviewSettings.PreviewBounds = Me.Left & "-" & Me.Top & "-" & Me.Height & "-" & Me.Width
+        PrintGlobals.UserOptions.PreviewSettings.ZoomMode = Me.PreviewControl.ZoomMode
+        PrintGlobals.UserOptions.SaveToFile(PrintGlobals.GetDataPath())
 
         Me.PreviewControl.Document = Nothing
     End Sub
@@ -19,7 +19,7 @@ Friend NotInheritable Class PrintPreviewForm2
     Private Sub PrintPreviewForm2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim procName As String = "PrintPreviewForm2_Load"
         Try
-            PrintGlobals.Logger.WriteEntry("PrintPreviewForm2", "Load", "Start")
+            PrintGlobals.Logger.Record("PrintPreviewForm2", "Load", "Start")
 
             Me.Text = PrintGlobals.FormatMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.FORM_PREVIEW, "TITLE", New Object() {}), New Object() {My.Application.Info.AssemblyName, My.Application.Info.Version.ToString()})
 
@@ -28,7 +28,7 @@ Friend NotInheritable Class PrintPreviewForm2
 
             ' The trailing dash means an empty saved value splits into only two parts, so the
             ' guard below skips restoring and the designer size stays.
-            Dim aBounds As String() = Split(PrintGlobals.UserOptions.oSysini.PreviewBounds & "-", "-")
+            Dim aBounds As String() = Split(PrintGlobals.UserOptions.PreviewSettings.PreviewBounds & "-", "-")
             If aBounds.Length > 3 Then
                 With Me
                     .Left = CInt(aBounds(0))

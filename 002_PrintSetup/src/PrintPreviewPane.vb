@@ -47,7 +47,7 @@ Friend NotInheritable Class PrintPreviewPane
         ' Any exception is logged under the method name and not rethrown, so the caller cannot
         ' tell a partial page from a complete one.
         Try
-            Call PrintGlobals.Logger.WriteLog(EncodedStrings.LookupString(1149206936, 7), ObjectPrintPreview.DecodeString(273804311, 1), LanguageRegistry.DecodeString(757235928, 1))
+            Call PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149206936, 7), ObjectPrintPreview.DecodeString(273804311, 1), LanguageRegistry.DecodeString(757235928, 1))
 
             '*** STEP 1 initialization ***
             Dim oTagValues As PrintGlobals.SortedListHolder
@@ -157,7 +157,7 @@ Friend NotInheritable Class PrintPreviewPane
         'the name of this method
         Dim sMethodName As String = LanguageRegistry.DecodeString(757235935, 6)
         Try
-            Call PrintGlobals.Logger.WriteLog(EncodedStrings.LookupString(1149206936, 7), EncodedStrings.LookupString(1149207150, 2), LanguageRegistry.DecodeString(757235932, 5))
+            Call PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149206936, 7), EncodedStrings.LookupString(1149207150, 2), LanguageRegistry.DecodeString(757235932, 5))
 
             '*** STEP 1 initialization ***
             Dim retVal As String = LanguageRegistry.DecodeString(757235933, 4)
@@ -187,7 +187,7 @@ Friend NotInheritable Class PrintPreviewPane
         'the name of this method
         Dim sMethodName As String = LanguageRegistry.DecodeString(757235934, 7)
         Try
-            Call PrintGlobals.Logger.WriteLog(EncodedStrings.LookupString(1149206940, 3), PrintPreviewBuilder2.DecodeString(1710165796, 3), LanguageRegistry.DecodeString(757235933, 4))
+            Call PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149206940, 3), PrintPreviewBuilder2.DecodeString(1710165796, 3), LanguageRegistry.DecodeString(757235933, 4))
 
             'Initial settings for this object
             Dim fontText As clsFontItem
@@ -271,7 +271,7 @@ Friend NotInheritable Class PrintPreviewPane
         'the name of this method
         Dim sMethodName As String = LanguageRegistry.DecodeString(757235934, 7)
         Try
-            Call PrintGlobals.Logger.WriteLog(EncodedStrings.LookupString(1149206943, 0), LanguageRegistry.DecodeString(757238114, 0), LanguageRegistry.DecodeString(757235935, 6))
+            Call PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149206943, 0), LanguageRegistry.DecodeString(757238114, 0), LanguageRegistry.DecodeString(757235935, 6))
 
             'Initial settings for this object
             Dim fontText As clsFontItem

@@ -55,7 +55,7 @@ Friend Class ProductKeyForm
 
                 With PrintGlobals.UserOptions
                     .Connection.SerialNumber = strText
-                    .Connection.EndUser = strEndUser
+                    .Connection.UserName = strEndUser
                     .Connection.IsRegistered = True
                     .Connection.RegisteredVersion = "2012"
                 End With
@@ -72,7 +72,7 @@ Friend Class ProductKeyForm
 
                     With PrintGlobals.UserOptions
                         .Connection.SerialNumber = strText
-                        .Connection.EndUser = strEndUser
+                        .Connection.UserName = strEndUser
                         .Connection.IsRegistered = True
                         .Connection.RegisteredVersion = strPrevious
                     End With
@@ -184,7 +184,7 @@ Friend Class ProductKeyForm
         Dim objLicense As New LicenseValidator()
 
         ReportOwner = New DocumentModel()
-        ReportOwner.CheckKey(strEndUser, strSerial)
+        ReportOwner.Validate(strEndUser, strSerial)
 
         ReportOwner = Nothing
     End Sub

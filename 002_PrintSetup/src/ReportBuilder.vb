@@ -44,7 +44,7 @@ Friend Class ReportBuilder
         ' RenderTreeNode, so changes here reach all of those cells.
         With m_HeaderStyle
             If ImageResources.GetColorMode(PrintGlobals.UserOptions.Fonts, 155, 220) Then
-                .BackColor = PrintGlobals.ParseColor(PrintGlobals.UserOptions.Layout.HeaderColor)
+                .BackColor = PrintGlobals.ParseColor(PrintGlobals.UserOptions.Margins.HeaderBackColor)
             Else
                 .BackColor = ViewPrinter.PickPreviewColor(90, 70)
             End If
@@ -53,15 +53,15 @@ Friend Class ReportBuilder
         m_BodyStyle = m_Document.getStyle(CType(191, S1PrintPreviewControl.enFonts))
         m_CaptionStyle = m_Document.getStyle(CType(29, S1PrintPreviewControl.enFonts))
 
-        productCode = CType(Me.CheckProductCode(PrintGlobals.UserOptions.Registration.Code, PrintGlobals.UserOptions.Registration.Key), PrintGlobals.PRODUCT_CODES)
+        productCode = CType(Me.CheckProductCode(PrintGlobals.UserOptions.Connection.UserName, PrintGlobals.UserOptions.Connection.SerialNumber), PrintGlobals.PRODUCT_CODES)
         ' Only these two product codes count as registered. Every other value clears the flag,
         ' including the 0 returned for a blocked code, a missing version or a version
         ' mismatch.
         If productCode = PrintGlobals.PRODUCT_CODES.PRODUCT_CODE_SQLServerPrint2012 Or _
            productCode = PrintGlobals.PRODUCT_CODES.PRODUCT_CODE_SQLServerPrint2012_UPGRADE Then
-            PrintGlobals.UserOptions.Registration.IsRegistered = True
+            PrintGlobals.UserOptions.Connection.IsRegistered = True
         Else
-            PrintGlobals.UserOptions.Registration.IsRegistered = False
+            PrintGlobals.UserOptions.Connection.IsRegistered = False
         End If
     End Sub
 
@@ -155,15 +155,15 @@ Friend Class ReportBuilder
         m_SerialText = serial.ToString()
     End Sub
 
-    Private Sub OnMessage(ByRef owner As String) Handles m_Model.Message
+    Private Sub OnMessage(ByRef owner As String) Handles m_Model.MessageReceived
         m_OwnerText = owner
     End Sub
 
-    Private Sub OnRefresh(ByRef productCode As PrintGlobals.PRODUCT_CODES) Handles m_Model.Refresh
+    Private Sub OnRefresh(ByRef productCode As PrintGlobals.PRODUCT_CODES) Handles m_Model.RefreshRequested
         m_ProductCode = CInt(productCode)
     End Sub
 
-    Private Sub OnErrorReported(ByRef version As String) Handles m_Model.ErrorReported
+    Private Sub OnErrorReported(ByRef version As String) Handles m_Model.ErrorOccurred
         m_VersionText = version
     End Sub
 
@@ -301,7 +301,7 @@ Friend Class ReportBuilder
             End If
 
             With table
-                .Style.Borders.Bottom = New C1.C1Preview.LineDef(CType(LanguageRegistry.DecodeString(757235806, 2), C1.C1Preview.Unit), PrintGlobals.ParseColor(PrintGlobals.UserOptions.Layout.BorderColor))
+                .Style.Borders.Bottom = New C1.C1Preview.LineDef(CType(LanguageRegistry.DecodeString(757235806, 2), C1.C1Preview.Unit), PrintGlobals.ParseColor(PrintGlobals.UserOptions.Margins.BorderColor))
                 .Style.Padding.Bottom = CType(ObjectPrintPreview.DecodeResourceString(676699220, 4), C1.C1Preview.Unit)
             End With
 
@@ -365,7 +365,7 @@ Friend Class ReportBuilder
             ' header.
             m_IndexBuilder.AddIndexEntry(CStr(CallByName(item, PrintPreviewBuilder2.DecodeString(1710164161, 8), CallType.Get)), table)
 
-            If PrintGlobals.UserOptions.Layout.AddBookmarks Then
+            If PrintGlobals.UserOptions.Margins.AddBookmarks Then
                 ' node.Tag must hold AnchorSettings when bookmarks are on. Any other value
                 ' makes the CType throw after the table is already added; the outer handler
                 ' then logs it.
@@ -636,8 +636,8 @@ Friend Class ReportBuilder
             ' Always uses the entry at index 1 of Lines. The width becomes a Unit by appending
             ' a unit suffix to its text, and Double.ToString follows the current culture, so
             ' the text can contain a decimal comma.
-            lineWidth = PrintGlobals.UserOptions.Lines(1).Border.Width
-            lineColor = PrintGlobals.UserOptions.Lines(1).Border.Color
+            lineWidth = PrintGlobals.UserOptions._dividers(1).Line.Width
+            lineColor = PrintGlobals.UserOptions._dividers(1).Line.Color
             ObjectDetailsPrintForm.RenderLine(m_Area, lineColor, CType(lineWidth.ToString() & PrintPreviewBuilder2.DecodeString(1710164245, 5), C1.C1Preview.Unit), CType(ViewPrinter.ResolveText(1555218409, 4), C1.C1Preview.Unit), CType(ViewPrinter.ResolveText(1555218411, 6), C1.C1Preview.Unit), 607, 582)
         Catch ex As System.Exception
             PrintGlobals.LogError(ex, errorContext)
@@ -702,7 +702,7 @@ Friend Class ReportBuilder
             sourceCode = m_SourceCode
             lineNumberStyle = m_Document.getStyle(CType(2, S1PrintPreviewControl.enFonts))
             ApplicationRolePrinter.SetOutputLineNumbers(sourceCode, True, 716, 716)
-            ReportPreviewBuilder.SetLineNumberIncrement(sourceCode, PrintGlobals.UserOptions.Editor.LineNumberIncrement, 452, 476)
+            ReportPreviewBuilder.SetLineNumberIncrement(sourceCode, PrintGlobals.UserOptions.Printing.LineNumberIncrement, 452, 476)
             LanguageRegistry.GetLineNumberStyle(sourceCode, 891, 774).Parent = lineNumberStyle
             LanguageRegistry.GetLineNumberStyle(sourceCode, 153, 228).AmbientParent = lineNumberStyle
             PrintPreviewBuilder.SetDrawConnectingLines(sourceCode, False, 338, 344)
@@ -1056,7 +1056,7 @@ Friend Class ReportBuilder
                 Return
             End If
             Me.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, ViewPrinter.ResolveText(1555218199, 1)))
-            filter = PrintGlobals.UserOptions.PropertyFilters.GetFilter(TypeName(item))
+            filter = PrintGlobals.UserOptions.Sections.GetEntry(TypeName(item))
             grid = PrintGlobals.CreateRenderGrid(m_Area)
             With grid
                 LicenseValidator.SetGridColumn(grid, PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, ViewPrinter.ResolveText(1555218229, 7)), 700, 647)

@@ -52,7 +52,7 @@ Friend NotInheritable Class ReportPreviewBuilder : Inherits ReportBuilder
 
         Try
 
-            PrintGlobals.Logger.Ⴗ("PrintDIMObj", "Imprimiendo objeto", LanguageRegistry.DecodeString(757235930, 3))
+            PrintGlobals.Logger.Record("PrintDIMObj", "Imprimiendo objeto", LanguageRegistry.DecodeString(757235930, 3))
 
             ' Inicio el arreglo de propiedades a imprimir
             aInfoToPrint = New System.Collections.ArrayList
@@ -68,7 +68,7 @@ Friend NotInheritable Class ReportPreviewBuilder : Inherits ReportBuilder
 
             PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS
             ' Obtengo el item para este objeto
-            cItem = PrintGlobals.UserOptions.ci.Ⴍ(TypeName(oAssembly))
+            cItem = PrintGlobals.UserOptions.Sections.GetEntry(TypeName(oAssembly))
 
             ' Seteo la base de datos actual
             PrintGlobals.CurrentDatabase = oAssembly.Parent
@@ -142,4 +142,126 @@ Friend NotInheritable Class ReportPreviewBuilder : Inherits ReportBuilder
         Exit Sub
 
     End Sub
+
+    Friend Shared Function AddParagraph(ByVal area As S1RenderArea, ByVal text As String, ByVal textStyle As Style, ByVal paddingTop As Unit, ByVal paddingBottom As Unit, ByVal key1 As Integer, ByVal key2 As Integer) As RenderObject
+        Do Until (key2 Xor key1) = 6
+        Loop
+        Return area.Paragraph(text, textStyle, paddingTop, paddingBottom)
+    End Function
+
+    Friend Shared Sub AppendNewLine(ByVal code As S1RenderSourceCode, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 68
+        Loop
+        code.NewLine()
+    End Sub
+
+    Friend Shared Function GetAttributes(ByVal node As System.Xml.XmlNode, ByVal key1 As Integer, ByVal key2 As Integer) As System.Xml.XmlAttributeCollection
+        Do Until (key2 Xor key1) = 85
+        Loop
+        Return node.Attributes
+    End Function
+
+    Friend Shared Function GetChecked(ByVal node As TreeNode, ByVal key1 As Integer, ByVal key2 As Integer) As Boolean
+        Do Until (key2 Xor key1) = 119
+        Loop
+        Return node.Checked
+    End Function
+
+    Friend Shared Function GetColumns(ByVal table As Table, ByVal key1 As Integer, ByVal key2 As Integer) As ColumnCollection
+        Do Until (key2 Xor key1) = 15
+        Loop
+        Return table.Columns
+    End Function
+
+    Friend Shared Function GetContextMenuStrip(ByVal target As Control, ByVal key1 As Integer, ByVal key2 As Integer) As ContextMenuStrip
+        Do Until (key2 Xor key1) = 60
+        Loop
+        Return target.ContextMenuStrip
+    End Function
+
+    Friend Shared Function GetDatabaseMappings(ByVal login As Login, ByVal key1 As Integer, ByVal key2 As Integer) As DatabaseMapping()
+        Do Until (key2 Xor key1) = 83
+        Loop
+        Return login.EnumDatabaseMappings()
+    End Function
+
+    Friend Shared Function GetNodeText(ByVal node As TreeNode, ByVal key1 As Integer, ByVal key2 As Integer) As String
+        Do Until (key2 Xor key1) = 102
+        Loop
+        Return node.Text
+    End Function
+
+    Friend Shared Function GetPadding(ByVal source As Style, ByVal key1 As Integer, ByVal key2 As Integer) As Offsets
+        Do Until (key2 Xor key1) = 99
+        Loop
+        Return source.Padding
+    End Function
+
+    Friend Shared Function GetProperties(ByVal options As DatabaseOptions, ByVal key1 As Integer, ByVal key2 As Integer) As SqlPropertyCollection
+        Do Until (key2 Xor key1) = 78
+        Loop
+        Return options.Properties
+    End Function
+
+    ''' <summary>
+    ''' Overloads the inherited instance property GetStyle with the keyed Shared form the
+    ''' report classes call.
+    ''' </summary>
+    Friend Shared Overloads Function GetStyle(ByVal target As RenderObject, ByVal key1 As Integer, ByVal key2 As Integer) As Style
+        Do Until (key2 Xor key1) = 64
+        Loop
+        Return target.Style
+    End Function
+
+    Friend Shared Function GetTextColor(ByVal source As Style, ByVal key1 As Integer, ByVal key2 As Integer) As Color
+        Do Until (key2 Xor key1) = 116
+        Loop
+        Return source.TextColor
+    End Function
+
+    Friend Shared Function GetUpperBound(ByVal items As Array, ByVal rank As Integer, ByVal key1 As Integer, ByVal key2 As Integer) As Integer
+        Do Until (key2 Xor key1) = 82
+        Loop
+        Return UBound(items, rank)
+    End Function
+
+    ''' <summary>
+    ''' key2 Xor key1 picks the setting: 38 sets AllowPrint and 39 Landscape.
+    ''' </summary>
+    Friend Shared Sub SetAllowPrint(ByVal preview As S1PrintPreviewControl.S1PrintPreviewControl, ByVal value As Boolean, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do
+            Select Case key2 Xor key1
+                Case 38
+                    preview.AllowPrint = value
+                    Return
+                Case 39
+                    preview.Landscape = value
+                    Return
+            End Select
+        Loop
+    End Sub
+
+    Friend Shared Sub SetLineNumberIncrement(ByVal code As S1RenderSourceCode, ByVal value As Decimal, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 24
+        Loop
+        code.LineNumberIncrement = value
+    End Sub
+
+    Friend Shared Sub SetNavigationPanel(ByVal preview As S1PrintPreviewControl.S1PrintPreviewControl, ByVal value As Boolean, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 19
+        Loop
+        preview.NavigationPanel = value
+    End Sub
+
+    Friend Shared Sub SetPaperKind(ByVal preview As S1PrintPreviewControl.S1PrintPreviewControl, ByVal value As PaperKind, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 39
+        Loop
+        preview.PaperKInd = value
+    End Sub
+
+    Friend Shared Function ShowDialogResult(ByVal dialog As Form, ByVal key1 As Integer, ByVal key2 As Integer) As DialogResult
+        Do Until (key2 Xor key1) = 97
+        Loop
+        Return dialog.ShowDialog()
+    End Function
 End Class

@@ -23,7 +23,7 @@ Friend NotInheritable Class ReportSettings
     Friend Scale As PrintGlobals.ZoomSettings
     Friend Dimensions As PrintGlobals.MarginSettings
     Friend Sections As PrintPreviewCache
-    Friend Page As PrintGlobals.PageSettings
+    Friend PageSetup As PrintGlobals.PageSettings
     Friend PreviewSettings As PrintGlobals.ZoomState
     Friend ThumbnailSettings As PrintGlobals.ZoomState
     Friend Printer As PrintGlobals.PrinterSettings2
@@ -48,6 +48,9 @@ Friend NotInheritable Class ReportSettings
 
         Fonts = New S1PrintPreviewControl.clsFonts
         _isDirty = False
+        ' No setting file holds the line-number step; 1 numbers every line, as the source-code
+        ' object does by default (a step of 0 would divide by zero there).
+        Printing.LineNumberIncrement = 1D
     End Sub
 
     Private Sub Owner_ErrorOccurred(ByRef value As String) Handles Owner.ErrorOccurred
@@ -57,11 +60,11 @@ Friend NotInheritable Class ReportSettings
     ''' <summary>
     ''' Stores the product code that GetProductCode returns.
     ''' </summary>
-    Private Sub Owner_Refresh(ByRef value As PrintGlobals.PRODUCT_CODES) Handles Owner.Refresh
+    Private Sub Owner_Refresh(ByRef value As PrintGlobals.PRODUCT_CODES) Handles Owner.RefreshRequested
         Index = CInt(value)
     End Sub
 
-    Private Sub Owner_Message(ByRef value As String) Handles Owner.Message
+    Private Sub Owner_Message(ByRef value As String) Handles Owner.MessageReceived
         Password = value
     End Sub
 
@@ -436,7 +439,7 @@ Friend NotInheritable Class ReportSettings
 
                 sectionName = EncodedStrings.LookupString(1149209291, 6)
                 Printing.Server = CStr(ReadSettingValue(sectionName, ObjectPrintPreview.DecodeString(273804610, 2), LanguageRegistry.DecodeString(757236366, 5)))
-                Printing.Database = CStr(ReadSettingValue(sectionName, ObjectPrintPreview.DecodeResourceString(676700148, 2), PrintPreviewBuilder2.DecodeString(1710164800, 8)))
+                Printing.DatabaseName = CStr(ReadSettingValue(sectionName, ObjectPrintPreview.DecodeResourceString(676700148, 2), PrintPreviewBuilder2.DecodeString(1710164800, 8)))
                 Printing.Login = CStr(ReadSettingValue(sectionName, ViewPrinter.ResolveText(1555218095, 1), LanguageRegistry.DecodeString(757235929, 0)))
                 Printing.Timeout = CInt(ReadSettingValue(sectionName, ObjectPrintPreview.DecodeString(273804631, 6), LanguageRegistry.DecodeString(757236336, 2)))
                 Printing.Provider = CStr(ReadSettingValue(sectionName, ObjectPrintPreview.DecodeResourceString(676700157, 6), LanguageRegistry.DecodeString(757235807, 7)))
@@ -448,15 +451,15 @@ Friend NotInheritable Class ReportSettings
 
                 With PrintGlobals.UserOptions
                     sectionName = ObjectPrintPreview.DecodeResourceString(676700033, 0)
-                    .Header.Show = CBool(ReadSettingValue(sectionName, EncodedStrings.LookupString(1149209140, 7), False))
-                    .Header.Text = CStr(ReadSettingValue(sectionName, LanguageRegistry.DecodeString(757236331, 2), LanguageRegistry.DecodeString(757235935, 6)))
+                    .Header.Enabled = CBool(ReadSettingValue(sectionName, EncodedStrings.LookupString(1149209140, 7), False))
+                    .Header.FileName = CStr(ReadSettingValue(sectionName, LanguageRegistry.DecodeString(757236331, 2), LanguageRegistry.DecodeString(757235935, 6)))
                     .Header.ShowDate = CBool(ReadSettingValue(sectionName, PrintPreviewBuilder2.DecodeString(1710164962, 6), False))
                     .Header.ShowPageNumbers = CBool(ReadSettingValue(sectionName, PrintPreviewBuilder2.DecodeString(1710164976, 4), False))
                 End With
 
                 With PrintGlobals.UserOptions
                     sectionName = ObjectPrintPreview.DecodeString(273804653, 8)
-                    .Footer.Show = CBool(ReadSettingValue(sectionName, EncodedStrings.LookupString(1149209137, 2), False))
+                    .Footer.Enabled = CBool(ReadSettingValue(sectionName, EncodedStrings.LookupString(1149209137, 2), False))
                     .Footer.Text = CStr(ReadSettingValue(sectionName, LanguageRegistry.DecodeString(757236321, 8), LanguageRegistry.DecodeString(757235932, 5)))
                 End With
 
@@ -469,16 +472,16 @@ Friend NotInheritable Class ReportSettings
 
                 With PrintGlobals.UserOptions
                     sectionName = LanguageRegistry.DecodeString(757236326, 4)
-                    .Style.Schemas.Title = CStr(ReadSettingValue(sectionName, EncodedStrings.LookupString(1149209277, 4), LanguageRegistry.DecodeString(757235884, 5)))
-                    .Style.Schemas.Caption = CStr(ReadSettingValue(sectionName, ViewPrinter.ResolveText(1555218170, 2), PrintPreviewBuilder2.DecodeString(1710164660, 8)))
-                    .Style.Schemas.Detail = CStr(ReadSettingValue(sectionName, LanguageRegistry.DecodeString(757236295, 2), ObjectPrintPreview.DecodeString(273805167, 6)))
+                    .Style.Footer.LeftText = CStr(ReadSettingValue(sectionName, EncodedStrings.LookupString(1149209277, 4), LanguageRegistry.DecodeString(757235884, 5)))
+                    .Style.Footer.CenterText = CStr(ReadSettingValue(sectionName, ViewPrinter.ResolveText(1555218170, 2), PrintPreviewBuilder2.DecodeString(1710164660, 8)))
+                    .Style.Footer.RightText = CStr(ReadSettingValue(sectionName, LanguageRegistry.DecodeString(757236295, 2), ObjectPrintPreview.DecodeString(273805167, 6)))
                 End With
 
                 With PrintGlobals.UserOptions
                     sectionName = ObjectPrintPreview.DecodeString(273804704, 4)
-                    .Style.Objects.Title = CStr(ReadSettingValue(sectionName, EncodedStrings.LookupString(1149209279, 6), EncodedStrings.LookupString(1149208594, 4)))
-                    .Style.Objects.Caption = CStr(ReadSettingValue(sectionName, ViewPrinter.ResolveText(1555218170, 2), PrintPreviewBuilder2.DecodeString(1710164612, 8)))
-                    .Style.Objects.Detail = CStr(ReadSettingValue(sectionName, LanguageRegistry.DecodeString(757236291, 6), ObjectPrintPreview.DecodeString(273805164, 5)))
+                    .Style.Header.LeftText = CStr(ReadSettingValue(sectionName, EncodedStrings.LookupString(1149209279, 6), EncodedStrings.LookupString(1149208594, 4)))
+                    .Style.Header.CenterText = CStr(ReadSettingValue(sectionName, ViewPrinter.ResolveText(1555218170, 2), PrintPreviewBuilder2.DecodeString(1710164612, 8)))
+                    .Style.Header.RightText = CStr(ReadSettingValue(sectionName, LanguageRegistry.DecodeString(757236291, 6), ObjectPrintPreview.DecodeString(273805164, 5)))
                 End With
 
                 sectionName = PrintPreviewBuilder2.DecodeString(1710164006, 7)
@@ -488,7 +491,7 @@ Friend NotInheritable Class ReportSettings
                 ' for example, 1920 x 1040 gives 1248 x 676.
                 Dimensions.Width = CInt(ReadSettingValue(sectionName, ViewPrinter.ResolveText(1555218150, 7), Screen.PrimaryScreen.WorkingArea.Width * 0.65))
                 Dimensions.Height = CInt(ReadSettingValue(sectionName, LanguageRegistry.DecodeString(757236287, 2), Screen.PrimaryScreen.WorkingArea.Height * 0.65))
-                Dimensions.SplitterLeft = CInt(ReadSettingValue(sectionName, EncodedStrings.LookupString(1149209228, 6), 200))
+                Dimensions.SplitterDistance = CInt(ReadSettingValue(sectionName, EncodedStrings.LookupString(1149209228, 6), 200))
                 Dimensions.SplitterTop = CInt(ReadSettingValue(sectionName, ObjectPrintPreview.DecodeResourceString(676700074, 2), 200))
                 Dimensions.WindowState = CStr(ReadSettingValue(sectionName, EncodedStrings.LookupString(1149209244, 2), ObjectPrintPreview.DecodeResourceString(676699998, 2)))
 
@@ -508,19 +511,19 @@ Friend NotInheritable Class ReportSettings
                     ' branch. A stored 50 is kept, and 150 or 0 gives 1. A fractional text
                     ' such as 37.5 passes IsNumeric but fails Integer.Parse, so the default is
                     ' used.
-                    .Scale.Percent = CDec(ReadSettingValue(sectionName, ViewPrinter.ResolveText(1555218145, 8), 1, 1, 100))
-                    .Scale.FitToPage = CBool(ReadSettingValue(sectionName, EncodedStrings.LookupString(1149209136, 3), True))
+                    .Scale.Value = CDec(ReadSettingValue(sectionName, ViewPrinter.ResolveText(1555218145, 8), 1, 1, 100))
+                    .Scale.Enabled = CBool(ReadSettingValue(sectionName, EncodedStrings.LookupString(1149209136, 3), True))
                 End With
 
                 With PrintGlobals.UserOptions
                     sectionName = ObjectPrintPreview.DecodeResourceString(676700021, 2)
-                    .Page.Paper = CType(ReadSettingValue(sectionName, LanguageRegistry.DecodeString(757236273, 5), PaperKind.A4, 0, 255), PaperKind)
+                    .PageSetup.PaperKind = CType(ReadSettingValue(sectionName, LanguageRegistry.DecodeString(757236273, 5), PaperKind.A4, 0, 255), PaperKind)
                     orientation = CInt(ReadSettingValue(sectionName, EncodedStrings.LookupString(1149209451, 8), PrintGlobals.PageOrientationSettings.orPortrait, 0, 1))
                     ' Any stored value other than 0 selects landscape.
                     If orientation = 0 Then
-                        .Page.Orientation = PrintGlobals.PageOrientationSettings.orPortrait
+                        .PageSetup.Orientation = PrintGlobals.PageOrientationSettings.orPortrait
                     Else
-                        .Page.Orientation = PrintGlobals.PageOrientationSettings.orLandscape
+                        .PageSetup.Orientation = PrintGlobals.PageOrientationSettings.orLandscape
                     End If
                 End With
 
@@ -528,18 +531,18 @@ Friend NotInheritable Class ReportSettings
                     sectionName = EncodedStrings.LookupString(1149209459, 6)
                     ' The default and minimum margins depend on the unit already held in
                     ' memory. The unit itself is read from the file only on the next line.
-                    If .Page.PaperMargins.Unit = EncodedStrings.LookupString(1149209422, 6) Then
+                    If .PageSetup.Margins.Unit = EncodedStrings.LookupString(1149209422, 6) Then
                         defaultMargin = 1D
                         minMargin = 5D
                     Else
                         defaultMargin = 0.5D
                         minMargin = 3D
                     End If
-                    .Page.PaperMargins.Unit = CStr(ReadSettingValue(sectionName, ObjectPrintPreview.DecodeResourceString(676700002, 2), EncodedStrings.LookupString(1149209435, 8)))
-                    .Page.PaperMargins.Left = CDec(ReadSettingValue(sectionName, PrintPreviewBuilder2.DecodeString(1710164023, 3), defaultMargin, CLng(minMargin)))
-                    .Page.PaperMargins.Right = CDec(ReadSettingValue(sectionName, ViewPrinter.ResolveText(1555218172, 4), defaultMargin, CLng(minMargin)))
-                    .Page.PaperMargins.Top = CDec(ReadSettingValue(sectionName, EncodedStrings.LookupString(1149209220, 4), defaultMargin, CLng(minMargin)))
-                    .Page.PaperMargins.Bottom = CDec(ReadSettingValue(sectionName, LanguageRegistry.DecodeString(757236294, 3), defaultMargin, CLng(minMargin)))
+                    .PageSetup.Margins.Unit = CStr(ReadSettingValue(sectionName, ObjectPrintPreview.DecodeResourceString(676700002, 2), EncodedStrings.LookupString(1149209435, 8)))
+                    .PageSetup.Margins.Left = CDec(ReadSettingValue(sectionName, PrintPreviewBuilder2.DecodeString(1710164023, 3), defaultMargin, CLng(minMargin)))
+                    .PageSetup.Margins.Right = CDec(ReadSettingValue(sectionName, ViewPrinter.ResolveText(1555218172, 4), defaultMargin, CLng(minMargin)))
+                    .PageSetup.Margins.Top = CDec(ReadSettingValue(sectionName, EncodedStrings.LookupString(1149209220, 4), defaultMargin, CLng(minMargin)))
+                    .PageSetup.Margins.Bottom = CDec(ReadSettingValue(sectionName, LanguageRegistry.DecodeString(757236294, 3), defaultMargin, CLng(minMargin)))
                 End With
 
                 With PrintGlobals.UserOptions
@@ -781,8 +784,8 @@ Friend NotInheritable Class ReportSettings
                 With fontItem
                     WriteAttribute(sectionName, EncodedStrings.LookupString(1149209247, 1), .Name)
                     WriteAttribute(sectionName, LanguageRegistry.DecodeString(757236688, 2), .Size)
-                    WriteAttribute(sectionName, EncodedStrings.LookupString(1149209353, 3), .ForeColor)
-                    WriteAttribute(sectionName, LanguageRegistry.DecodeString(757236687, 0), .BackColor)
+                    WriteAttribute(sectionName, EncodedStrings.LookupString(1149209353, 3), .Foreground)
+                    WriteAttribute(sectionName, LanguageRegistry.DecodeString(757236687, 0), .Background)
                     WriteAttribute(sectionName, ObjectPrintPreview.DecodeResourceString(676699952, 2), .Bold)
                     WriteAttribute(sectionName, ViewPrinter.ResolveText(1555218116, 0), .Italic)
                     WriteAttribute(sectionName, EncodedStrings.LookupString(1149209375, 2), .Underline)
@@ -897,15 +900,15 @@ Friend NotInheritable Class ReportSettings
 
             With PrintGlobals.UserOptions
                 sectionName = ObjectPrintPreview.DecodeResourceString(676700035, 2)
-                WriteAttribute(sectionName, EncodedStrings.LookupString(1149209141, 6), .Header.Show)
-                WriteAttribute(sectionName, LanguageRegistry.DecodeString(757236334, 7), .Header.Text)
+                WriteAttribute(sectionName, EncodedStrings.LookupString(1149209141, 6), .Header.Enabled)
+                WriteAttribute(sectionName, LanguageRegistry.DecodeString(757236334, 7), .Header.FileName)
                 WriteAttribute(sectionName, PrintPreviewBuilder2.DecodeString(1710164963, 7), .Header.ShowDate)
                 WriteAttribute(sectionName, PrintPreviewBuilder2.DecodeString(1710164980, 0), .Header.ShowPageNumbers)
             End With
 
             With PrintGlobals.UserOptions
                 sectionName = ObjectPrintPreview.DecodeString(273804640, 5)
-                WriteAttribute(sectionName, EncodedStrings.LookupString(1149209141, 6), .Footer.Show)
+                WriteAttribute(sectionName, EncodedStrings.LookupString(1149209141, 6), .Footer.Enabled)
                 WriteAttribute(sectionName, LanguageRegistry.DecodeString(757236334, 7), .Footer.Text)
             End With
 
@@ -913,7 +916,7 @@ Friend NotInheritable Class ReportSettings
 
             sectionName = EncodedStrings.LookupString(1149209290, 7)
             WriteAttribute(sectionName, ObjectPrintPreview.DecodeString(273804609, 1), Printing.Server)
-            WriteAttribute(sectionName, ObjectPrintPreview.DecodeResourceString(676700150, 0), Printing.Database)
+            WriteAttribute(sectionName, ObjectPrintPreview.DecodeResourceString(676700150, 0), Printing.DatabaseName)
             WriteAttribute(sectionName, ViewPrinter.ResolveText(1555218093, 3), Printing.Login)
             WriteAttribute(sectionName, ObjectPrintPreview.DecodeString(273804625, 0), Printing.Timeout)
             WriteAttribute(sectionName, ObjectPrintPreview.DecodeResourceString(676700153, 2), Printing.Provider)
@@ -934,22 +937,22 @@ Friend NotInheritable Class ReportSettings
 
             sectionName = LanguageRegistry.DecodeString(757236326, 4)
             With PrintGlobals.UserOptions
-                WriteAttribute(sectionName, EncodedStrings.LookupString(1149209273, 0), .Style.Schemas.Title)
-                WriteAttribute(sectionName, ViewPrinter.ResolveText(1555218173, 5), .Style.Schemas.Caption)
-                WriteAttribute(sectionName, LanguageRegistry.DecodeString(757236288, 5), .Style.Schemas.Detail)
+                WriteAttribute(sectionName, EncodedStrings.LookupString(1149209273, 0), .Style.Footer.LeftText)
+                WriteAttribute(sectionName, ViewPrinter.ResolveText(1555218173, 5), .Style.Footer.CenterText)
+                WriteAttribute(sectionName, LanguageRegistry.DecodeString(757236288, 5), .Style.Footer.RightText)
             End With
 
             sectionName = ObjectPrintPreview.DecodeString(273804707, 7)
             With PrintGlobals.UserOptions
-                WriteAttribute(sectionName, EncodedStrings.LookupString(1149209276, 5), .Style.Objects.Title)
-                WriteAttribute(sectionName, ViewPrinter.ResolveText(1555218169, 1), .Style.Objects.Caption)
-                WriteAttribute(sectionName, LanguageRegistry.DecodeString(757236289, 4), .Style.Objects.Detail)
+                WriteAttribute(sectionName, EncodedStrings.LookupString(1149209276, 5), .Style.Header.LeftText)
+                WriteAttribute(sectionName, ViewPrinter.ResolveText(1555218169, 1), .Style.Header.CenterText)
+                WriteAttribute(sectionName, LanguageRegistry.DecodeString(757236289, 4), .Style.Header.RightText)
             End With
 
             With PrintGlobals.UserOptions
                 sectionName = ObjectPrintPreview.DecodeString(273804739, 6)
-                WriteAttribute(sectionName, ViewPrinter.ResolveText(1555218158, 7), .Scale.Percent)
-                WriteAttribute(sectionName, EncodedStrings.LookupString(1149209147, 8), .Scale.FitToPage)
+                WriteAttribute(sectionName, ViewPrinter.ResolveText(1555218158, 7), .Scale.Value)
+                WriteAttribute(sectionName, EncodedStrings.LookupString(1149209147, 8), .Scale.Enabled)
             End With
 
             sectionName = PrintPreviewBuilder2.DecodeString(1710164007, 6)
@@ -957,24 +960,24 @@ Friend NotInheritable Class ReportSettings
             WriteAttribute(sectionName, ViewPrinter.ResolveText(1555218151, 6), Dimensions.Width)
             WriteAttribute(sectionName, ViewPrinter.ResolveText(1555218170, 2), Dimensions.Top)
             WriteAttribute(sectionName, LanguageRegistry.DecodeString(757236280, 5), Dimensions.Height)
-            WriteAttribute(sectionName, EncodedStrings.LookupString(1149209226, 0), Dimensions.SplitterLeft)
+            WriteAttribute(sectionName, EncodedStrings.LookupString(1149209226, 0), Dimensions.SplitterDistance)
             WriteAttribute(sectionName, ObjectPrintPreview.DecodeResourceString(676700072, 0), Dimensions.SplitterTop)
             WriteAttribute(sectionName, EncodedStrings.LookupString(1149209238, 8), Dimensions.WindowState)
 
             With PrintGlobals.UserOptions
                 sectionName = ObjectPrintPreview.DecodeResourceString(676700019, 4)
-                WriteAttribute(sectionName, ObjectPrintPreview.DecodeString(273804314, 2), .Page.Copies)
-                WriteAttribute(sectionName, EncodedStrings.LookupString(1149209446, 5), .Page.Orientation)
-                WriteAttribute(sectionName, LanguageRegistry.DecodeString(757236284, 8), .Page.Paper)
+                WriteAttribute(sectionName, ObjectPrintPreview.DecodeString(273804314, 2), .PageSetup.Copies)
+                WriteAttribute(sectionName, EncodedStrings.LookupString(1149209446, 5), .PageSetup.Orientation)
+                WriteAttribute(sectionName, LanguageRegistry.DecodeString(757236284, 8), .PageSetup.PaperKind)
             End With
 
             With PrintGlobals.UserOptions
                 sectionName = EncodedStrings.LookupString(1149209457, 4)
-                WriteAttribute(sectionName, ObjectPrintPreview.DecodeResourceString(676700005, 5), .Page.PaperMargins.Unit)
-                WriteAttribute(sectionName, PrintPreviewBuilder2.DecodeString(1710164019, 7), .Page.PaperMargins.Left)
-                WriteAttribute(sectionName, ViewPrinter.ResolveText(1555218172, 4), .Page.PaperMargins.Right)
-                WriteAttribute(sectionName, LanguageRegistry.DecodeString(757236289, 4), .Page.PaperMargins.Bottom)
-                WriteAttribute(sectionName, EncodedStrings.LookupString(1149209221, 5), .Page.PaperMargins.Top)
+                WriteAttribute(sectionName, ObjectPrintPreview.DecodeResourceString(676700005, 5), .PageSetup.Margins.Unit)
+                WriteAttribute(sectionName, PrintPreviewBuilder2.DecodeString(1710164019, 7), .PageSetup.Margins.Left)
+                WriteAttribute(sectionName, ViewPrinter.ResolveText(1555218172, 4), .PageSetup.Margins.Right)
+                WriteAttribute(sectionName, LanguageRegistry.DecodeString(757236289, 4), .PageSetup.Margins.Bottom)
+                WriteAttribute(sectionName, EncodedStrings.LookupString(1149209221, 5), .PageSetup.Margins.Top)
             End With
 
             With PrintGlobals.UserOptions

@@ -54,11 +54,11 @@ Friend NotInheritable Class ReportWriter
         Dim sTitle As String
 
         Try
-            PrintGlobals.Logger.WriteLog(EncodedStrings.LookupString(1149207099, 5), ObjectPrintPreview.DecodeString(273804307, 5), LanguageRegistry.DecodeString(757235930, 3))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207099, 5), ObjectPrintPreview.DecodeString(273804307, 5), LanguageRegistry.DecodeString(757235930, 3))
             oList = New ArrayList()
             sTitle = LanguageRegistry.DecodeString(757235933, 4)
             PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS
-            oOptions = PrintGlobals.UserOptions.ObjectOptions.GetOptions(PrintPreviewHelper.GetTypeName(oLogin, 112, 62))
+            oOptions = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(oLogin, 112, 62))
 
             PrintGlobals.CurrentDatabase = Nothing
             PrintGlobals.CurrentObject = oLogin
@@ -124,7 +124,7 @@ Friend NotInheritable Class ReportWriter
         Dim oRenderObject As RenderObject
 
         Try
-            PrintGlobals.Logger.WriteLog(EncodedStrings.LookupString(1149207096, 6), EncodedStrings.LookupString(1149207054, 3), LanguageRegistry.DecodeString(757235929, 0))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207096, 6), EncodedStrings.LookupString(1149207054, 3), LanguageRegistry.DecodeString(757235929, 0))
             oRoles = New SortedList()
             If PrintGlobals.IsConnected Then Exit Sub
 
@@ -172,7 +172,7 @@ Friend NotInheritable Class ReportWriter
         Dim oRenderObject As RenderObject
 
         Try
-            PrintGlobals.Logger.WriteLog(EncodedStrings.LookupString(1149207094, 8), PrintPreviewBuilder2.DecodeString(1710165877, 0), LanguageRegistry.DecodeString(757235928, 1))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207094, 8), PrintPreviewBuilder2.DecodeString(1710165877, 0), LanguageRegistry.DecodeString(757235928, 1))
             ' The style is fetched before the IsConnected check, so it is read even when the
             ' method exits early.
             oStyle = PrintPreviewPane.GetFontStyle(ObjectAccessors.GetPrintDocument(renderHolder.RenderArea, 61, 112), CType(29, enFonts), 939, 1021)
@@ -219,12 +219,12 @@ Friend NotInheritable Class ReportWriter
         Dim oOptions As PrintGlobals.SortedListHolder
 
         Try
-            PrintGlobals.Logger.WriteLog(EncodedStrings.LookupString(1149207094, 8), LanguageRegistry.DecodeString(757238086, 7), LanguageRegistry.DecodeString(757235930, 3))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207094, 8), LanguageRegistry.DecodeString(757238086, 7), LanguageRegistry.DecodeString(757235930, 3))
             oSortedMappings = New SortedList()
             If PrintGlobals.IsConnected Then Exit Sub
 
             RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, ViewPrinter.ResolveText(1555216671, 5)))
-            oOptions = PrintGlobals.UserOptions.ObjectOptions.GetOptions(PrintPreviewHelper.GetTypeName(oLogin, 503, 441))
+            oOptions = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(oLogin, 503, 441))
 
             oMappings = ReportPreviewBuilder.GetDatabaseMappings(oLogin, 223, 140)
             ' A missing array and an empty array are treated alike, and both print only the

@@ -52,7 +52,7 @@ Friend NotInheritable Class RolePrintPreview
         Try
 
             '   Store details of this operation for messaging purposes
-            PrintGlobals.Logger.StageMessage(EncodedStrings.LookupString(1149207068, 5), ObjectPrintPreview.DecodeString(273804309, 3), LanguageRegistry.DecodeString(757235933, 4))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207068, 5), ObjectPrintPreview.DecodeString(273804309, 3), LanguageRegistry.DecodeString(757235933, 4))
 
             '   Initialise
             colItems = New ArrayList
@@ -66,7 +66,7 @@ Friend NotInheritable Class RolePrintPreview
             End If
 
             PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS
-            objDetails = PrintGlobals.UserOptions.DetailLevels.GetDetailLevel(PrintPreviewHelper.GetTypeName(R, 396, 450))
+            objDetails = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(R, 396, 450))
 
             ' CurrentDatabase must be set here, before PrintOwnedSchemas runs, because that
             ' routine enumerates schemas from it rather than from the role.
@@ -162,7 +162,7 @@ Friend NotInheritable Class RolePrintPreview
         Try
 
             '   Store details of this operation for messaging purposes
-            PrintGlobals.Logger.StageMessage(EncodedStrings.LookupString(1149207070, 7), EncodedStrings.LookupString(1149209489, 0), LanguageRegistry.DecodeString(757235930, 3))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207070, 7), EncodedStrings.LookupString(1149209489, 0), LanguageRegistry.DecodeString(757235930, 3))
 
             '   Initialise
             colSchemas = New Collection
@@ -225,7 +225,7 @@ Friend NotInheritable Class RolePrintPreview
         Try
 
             '   Store details of this operation for messaging purposes
-            PrintGlobals.Logger.StageMessage(EncodedStrings.LookupString(1149207069, 4), PrintPreviewBuilder2.DecodeString(1710165945, 2), LanguageRegistry.DecodeString(757235921, 8))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207069, 4), PrintPreviewBuilder2.DecodeString(1710165945, 2), LanguageRegistry.DecodeString(757235921, 8))
 
             If PrintGlobals.IsConnected Then
                 Exit Sub

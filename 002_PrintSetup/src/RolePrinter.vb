@@ -58,14 +58,14 @@ Friend NotInheritable Class RolePrinter
         Dim strTitle As String
 
         Try
-            PrintGlobals.Logger.WriteEntry(EncodedStrings.LookupString(1149207277, 4), ObjectPrintPreview.DecodeString(273804309, 3), LanguageRegistry.DecodeString(757235929, 0))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207277, 4), ObjectPrintPreview.DecodeString(273804309, 3), LanguageRegistry.DecodeString(757235929, 0))
             Dim htSLpermisos As New ArrayList
 
             strTitle = LanguageRegistry.DecodeString(757235921, 8)
             PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS
 
             'Obtener los parámetros del informe
-            paramsDetails = PrintGlobals.UserOptions.ObjectDetails.GetDetails(PrintPreviewHelper.GetTypeName(dbSLRole, 1013, 955))
+            paramsDetails = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(dbSLRole, 1013, 955))
 
             PrintGlobals.CurrentDatabase = Nothing
             PrintGlobals.CurrentObject = dbSLRole
@@ -122,7 +122,7 @@ Friend NotInheritable Class RolePrinter
         Dim SourceProc As String = LanguageRegistry.DecodeString(757235928, 1)
 
         Try
-            PrintGlobals.Logger.WriteEntry(EncodedStrings.LookupString(1149207275, 2), PrintPreviewBuilder2.DecodeString(1710165944, 3), LanguageRegistry.DecodeString(757235933, 4))
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207275, 2), PrintPreviewBuilder2.DecodeString(1710165944, 3), LanguageRegistry.DecodeString(757235933, 4))
             If PrintGlobals.IsConnected Then Exit Sub
 
             Call RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, LanguageRegistry.DecodeString(757238067, 6), New Object() {}))
@@ -152,4 +152,187 @@ Friend NotInheritable Class RolePrinter
             PrintGlobals.LogError(ex, SourceProc)
         End Try
     End Sub
+
+    Friend Shared Sub AddResizeHandler(ByVal box As TextBox, ByVal handler As EventHandler, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 93
+        Loop
+        AddHandler box.TextChanged, handler
+    End Sub
+
+    Friend Shared Function AddTreeNode(ByVal nodes As TreeNodeCollection, ByVal key As String, ByVal text As String, ByVal imageIndex As Integer, ByVal selectedImageIndex As Integer, ByVal key1 As Integer, ByVal key2 As Integer) As TreeNode
+        Do Until (key2 Xor key1) = 27
+        Loop
+        Return nodes.Add(key, text, imageIndex, selectedImageIndex)
+    End Function
+
+    Friend Shared Function EnumerateOwnedObjects(ByVal owner As Schema, ByVal key1 As Integer, ByVal key2 As Integer) As Microsoft.SqlServer.Management.Sdk.Sfc.Urn()
+        Do Until (key2 Xor key1) = 72
+        Loop
+        Return owner.EnumOwnedObjects()
+    End Function
+
+    Friend Shared Function GetAssemblyInfo(ByVal application As Microsoft.VisualBasic.ApplicationServices.ApplicationBase, ByVal key1 As Integer, ByVal key2 As Integer) As Microsoft.VisualBasic.ApplicationServices.AssemblyInfo
+        Do Until (key2 Xor key1) = 123
+        Loop
+        Return application.Info
+    End Function
+
+    ''' <summary>
+    ''' key2 Xor key1 picks the flag: 57 reads Computed and 58 RowGuidCol.
+    ''' </summary>
+    Friend Shared Function GetColumnFlag(ByVal column As Column, ByVal key1 As Integer, ByVal key2 As Integer) As Boolean
+        Do
+            Select Case key2 Xor key1
+                Case 57
+                    Return column.Computed
+                Case 58
+                    Return column.RowGuidCol
+            End Select
+        Loop
+    End Function
+
+    ''' <summary>
+    ''' key2 Xor key1 picks the permission, 23 through 27 in the order below.
+    ''' </summary>
+    Friend Shared Function GetDatabasePermission(ByVal permissions As DatabasePermissionSet, ByVal key1 As Integer, ByVal key2 As Integer) As Boolean
+        Do
+            Select Case key2 Xor key1
+                Case 23
+                    Return permissions.AlterAnyDataspace
+                Case 24
+                    Return permissions.AlterAnyRoute
+                Case 25
+                    Return permissions.AlterAnySchema
+                Case 26
+                    Return permissions.CreateAggregate
+                Case 27
+                    Return permissions.CreateRemoteServiceBinding
+            End Select
+        Loop
+    End Function
+
+    ''' <summary>
+    ''' key2 Xor key1 picks the path: 112 is the program file and 113 a new temporary file.
+    ''' </summary>
+    Friend Shared Function GetExecutableOrTempPath(ByVal key1 As Integer, ByVal key2 As Integer) As String
+        Do
+            Select Case key2 Xor key1
+                Case 112
+                    Return Application.ExecutablePath
+                Case 113
+                    Return System.IO.Path.GetTempFileName()
+            End Select
+        Loop
+    End Function
+
+    ''' <summary>
+    ''' key2 Xor key1 picks the flag: 29 reads IsChecked and 30 IsEnabled.
+    ''' </summary>
+    Friend Shared Function GetForeignKeyFlag(ByVal tableKey As ForeignKey, ByVal key1 As Integer, ByVal key2 As Integer) As Boolean
+        Do
+            Select Case key2 Xor key1
+                Case 29
+                    Return tableKey.IsChecked
+                Case 30
+                    Return tableKey.IsEnabled
+            End Select
+        Loop
+    End Function
+
+    Friend Shared Function GetHeight(ByVal bounds As System.Drawing.Rectangle, ByVal key1 As Integer, ByVal key2 As Integer) As Integer
+        Do Until (key2 Xor key1) = 26
+        Loop
+        Return bounds.Height
+    End Function
+
+    Friend Shared Function GetHoverNode(ByVal e As TreeNodeMouseHoverEventArgs, ByVal key1 As Integer, ByVal key2 As Integer) As TreeNode
+        Do Until (key2 Xor key1) = 15
+        Loop
+        Return e.Node
+    End Function
+
+    Friend Shared Function GetLength(ByVal text As String, ByVal key1 As Integer, ByVal key2 As Integer) As Integer
+        Do Until (key2 Xor key1) = 40
+        Loop
+        Return text.Length
+    End Function
+
+    Friend Shared Function GetParentDatabase(ByVal source As Rule, ByVal key1 As Integer, ByVal key2 As Integer) As Database
+        Do Until (key2 Xor key1) = 44
+        Loop
+        Return source.Parent
+    End Function
+
+    Friend Shared Function GetSchemas(ByVal source As Database, ByVal key1 As Integer, ByVal key2 As Integer) As SchemaCollection
+        Do Until (key2 Xor key1) = 112
+        Loop
+        Return source.Schemas
+    End Function
+
+    ''' <summary>
+    ''' key2 Xor key1 picks the permission, 11 through 13 in the order below.
+    ''' </summary>
+    Friend Shared Function GetServerPermission(ByVal permissions As ServerPermissionSet, ByVal key1 As Integer, ByVal key2 As Integer) As Boolean
+        Do
+            Select Case key2 Xor key1
+                Case 11
+                    Return permissions.AlterAnyConnection
+                Case 12
+                    Return permissions.CreateDdlEventNotification
+                Case 13
+                    Return permissions.ExternalAccessAssembly
+            End Select
+        Loop
+    End Function
+
+    Friend Shared Function HasXmlAttribute(ByVal element As System.Xml.XmlElement, ByVal name As String, ByVal key1 As Integer, ByVal key2 As Integer) As Boolean
+        Do Until (key2 Xor key1) = 67
+        Loop
+        Return element.HasAttribute(name)
+    End Function
+
+    Friend Shared Function SelectRows(ByVal table As DataTable, ByVal filter As String, ByVal key1 As Integer, ByVal key2 As Integer) As DataRow()
+        Do Until (key2 Xor key1) = 116
+        Loop
+        Return table.Select(filter)
+    End Function
+
+    Friend Shared Sub SetPageLayout(ByVal newPage As LayoutChangeNewPage, ByVal layout As PageLayout, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 91
+        Loop
+        newPage.PageLayout = layout
+    End Sub
+
+    Friend Shared Sub SetResetLineNumber(ByVal code As S1RenderSourceCode, ByVal value As Boolean, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 46
+        Loop
+        code.ResetLineNumber = value
+    End Sub
+
+    Friend Shared Sub SetTag(ByVal node As TreeNode, ByVal value As Object, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 63
+        Loop
+        node.Tag = value
+    End Sub
+
+    Friend Shared Sub SetTextColor(ByVal target As Style, ByVal value As System.Drawing.Color, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 65
+        Loop
+        target.TextColor = value
+    End Sub
+
+    ''' <summary>
+    ''' key2 Xor key1 picks the result: 37 gives the length of the text and 38 its value as an
+    ''' Integer.
+    ''' </summary>
+    Friend Shared Function ToIntegerOrLength(ByVal text As String, ByVal key1 As Integer, ByVal key2 As Integer) As Integer
+        Do
+            Select Case key2 Xor key1
+                Case 37
+                    Return Len(text)
+                Case 38
+                    Return CInt(text)
+            End Select
+        Loop
+    End Function
 End Class

@@ -521,7 +521,7 @@ Friend NotInheritable Class SchemaPrintReport
         Friend ButtonApply As Button
         Friend ButtonReset As Button
         Friend TreeNodeRoot As TreeNode
-        Friend CollectionPages As Collection
+        Friend FontKeys As Collection
         Friend IsLoaded As Boolean
         Friend IsDirty As Boolean
         Friend IsPreviewMode As Boolean

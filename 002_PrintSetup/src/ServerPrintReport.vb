@@ -45,7 +45,7 @@ Friend NotInheritable Class ServerPrintReport
 
             sNodeText = LanguageRegistry.DecodeString(757235933, 4)
             PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS
-            oOptions = PrintGlobals.UserOptions.DetailSettings.GetItem(PrintPreviewHelper.GetTypeName(oServer, 1019, 949))
+            oOptions = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(oServer, 1019, 949))
 
             ' A server is not inside any database, so the current database is cleared before
             ' the current object is set to the server.
@@ -362,7 +362,7 @@ Friend NotInheritable Class ServerPrintReport
             End If
 
             Me.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, ObjectPrintPreview.DecodeString(273803902, 5), New Object() {}))
-            oOptions = PrintGlobals.UserOptions.DetailSettings.GetItem(PrintPreviewHelper.GetTypeName(oServer, 1017, 951))
+            oOptions = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(oServer, 1017, 951))
 
             oGrid = PrintGlobals.CreateRenderGrid(m_oRender.RenderArea)
             With oGrid
@@ -428,7 +428,7 @@ Friend NotInheritable Class ServerPrintReport
             End If
 
             Me.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, EncodedStrings.LookupString(1149207220, 4), New Object() {}))
-            oOptions = PrintGlobals.UserOptions.DetailSettings.GetItem(PrintPreviewHelper.GetTypeName(oServer, 726, 664))
+            oOptions = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(oServer, 726, 664))
 
             'Sort the options by name
             For Each oConfig In LicenseValidator.GetConfigProperties(oServer.Configuration, 300, 364)
@@ -522,7 +522,7 @@ Friend NotInheritable Class ServerPrintReport
             End If
 
             Me.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, PrintPreviewBuilder2.DecodeString(1710165104, 7), New Object() {}))
-            oOptions = PrintGlobals.UserOptions.DetailSettings.GetItem(PrintPreviewHelper.GetTypeName(oServer, 450, 396))
+            oOptions = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(oServer, 450, 396))
 
             oGrid = PrintGlobals.CreateRenderGrid(m_oRender.RenderArea)
             With oGrid
@@ -581,7 +581,7 @@ Friend NotInheritable Class ServerPrintReport
             End If
 
             Me.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, LanguageRegistry.DecodeString(757238027, 4), New Object() {}))
-            oOptions = PrintGlobals.UserOptions.DetailSettings.GetItem(PrintPreviewHelper.GetTypeName(oServer, 29, 83))
+            oOptions = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(oServer, 29, 83))
 
             oGrid = PrintGlobals.CreateRenderGrid(m_oRender.RenderArea)
             With oGrid
@@ -635,7 +635,7 @@ Friend NotInheritable Class ServerPrintReport
             End If
 
             Me.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, LanguageRegistry.DecodeString(757238524, 1), New Object() {}))
-            oOptions = PrintGlobals.UserOptions.DetailSettings.GetItem(PrintPreviewHelper.GetTypeName(oServer, 294, 360))
+            oOptions = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(oServer, 294, 360))
 
             oTable = RolePrintPreview.GetServerProcesses(oServer, 482, 480)
             If My.MyComputer.GetRowCount(PrintPreviewBuilder.GetRows(oTable, 877, 892), 306, 356) = 0 Then

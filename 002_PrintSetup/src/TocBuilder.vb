@@ -58,7 +58,7 @@ Friend NotInheritable Class TocBuilder
         ' Any failure below is logged under procName and swallowed. The contents may then be
         ' missing or only partly filled.
         Try
-            PrintGlobals.Logger.Write(dt.ReportTitle, ObjectPrintPreview.DecodeString(273804318, 8), LanguageRegistry.DecodeString(757235929, 0))
+            PrintGlobals.Logger.Record(dt.ReportTitle, ObjectPrintPreview.DecodeString(273804318, 8), LanguageRegistry.DecodeString(757235929, 0))
             tocStyle = PrintPreviewPane.GetFontStyle(ObjectAccessors.GetPrintDocument(area, 939, 998), S1PrintPreviewControl.enFonts.BodyText, 731, 653)
             dt.PrintDocument = ObjectAccessors.GetPrintDocument(area, 205, 128)
             Dim headerTemplate As String = EncodedStrings.LookupString(1149207583, 1)

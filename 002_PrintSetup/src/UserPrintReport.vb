@@ -71,7 +71,7 @@ Friend NotInheritable Class UserPrintReport
 
         Try
 
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149207745, 7), _
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207745, 7), _
                                       ObjectPrintPreview.DecodeString(273804311, 1), _
                                       LanguageRegistry.DecodeString(757235921, 8))
 
@@ -80,7 +80,7 @@ Friend NotInheritable Class UserPrintReport
             strTitle = LanguageRegistry.DecodeString(757235931, 2)
             PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS
 
-            objdlSetting = PrintGlobals.UserOptions.Sections.GetSection(PrintPreviewHelper.GetTypeName(o_usrThis, 653, 707))
+            objdlSetting = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(o_usrThis, 653, 707))
 
 
             ' The current database and object are stored globally before any rendering, so the
@@ -150,7 +150,7 @@ Friend NotInheritable Class UserPrintReport
 
         Try
 
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149207750, 0), _
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207750, 0), _
                                       PrintPreviewBuilder2.DecodeString(1710165885, 8), _
                                       LanguageRegistry.DecodeString(757235935, 6))
 
@@ -202,7 +202,7 @@ Friend NotInheritable Class UserPrintReport
 
         Try
 
-            PrintGlobals.Logger.Write(EncodedStrings.LookupString(1149207749, 3), _
+            PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207749, 3), _
                                       EncodedStrings.LookupString(1149209489, 0), _
                                       LanguageRegistry.DecodeString(757235929, 0))
 
@@ -243,4 +243,177 @@ Friend NotInheritable Class UserPrintReport
 
     End Sub
 
+    '*****************************************************************************
+    'Description: Keyword tables of one language, by key, URN, parent and type,
+    '             and the entry found by the last lookup
+    '*****************************************************************************
+    Friend Structure PrintCache
+        Friend cacheByKey As Hashtable
+        Friend cacheByUrn As Hashtable
+        Friend cacheByParent As Hashtable
+        Friend cacheByType As Hashtable
+        Friend renderer As ControlHelpers
+    End Structure
+
+    Friend Shared Function AddParagraph(ByVal p_Area As S1PrintPreviewControl.S1RenderArea, ByVal p_Text As String, ByVal p_PaddingLeft As C1.C1Preview.Unit, ByVal p_PaddingTop As C1.C1Preview.Unit, ByVal p_PaddingBottom As C1.C1Preview.Unit, ByVal key1 As Integer, ByVal key2 As Integer) As C1.C1Preview.RenderObject
+        Do Until (key2 Xor key1) = 68
+        Loop
+        Return p_Area.Paragraph(p_Text, p_PaddingLeft, p_PaddingTop, p_PaddingBottom)
+    End Function
+
+    Friend Shared Sub AddSelectedIndexChanged(ByVal p_Combo As ComboBox, ByVal p_Handler As EventHandler, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 89
+        Loop
+        AddHandler p_Combo.SelectedIndexChanged, p_Handler
+    End Sub
+
+    Friend Shared Sub ConnectSession(ByVal p_Connection As ServerConnection, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 124
+        Loop
+        p_Connection.Connect()
+    End Sub
+
+    Friend Shared Function CountItems(ByVal p_Items As Collection, ByVal key1 As Integer, ByVal key2 As Integer) As Integer
+        Do Until (key2 Xor key1) = 8
+        Loop
+        Return p_Items.Count
+    End Function
+
+    Friend Shared Function EndsWithText(ByVal p_Text As String, ByVal p_Suffix As String, ByVal key1 As Integer, ByVal key2 As Integer) As Boolean
+        Do Until (key2 Xor key1) = 1
+        Loop
+        Return p_Text.EndsWith(p_Suffix)
+    End Function
+
+    Friend Shared Function EnumServerPermissionList(ByVal p_Server As Server, ByVal key1 As Integer, ByVal key2 As Integer) As ServerPermissionInfo()
+        Do Until (key2 Xor key1) = 90
+        Loop
+        Return p_Server.EnumServerPermissions()
+    End Function
+
+    Friend Shared Function GetAttributeNode(ByVal p_Attributes As System.Xml.XmlAttributeCollection, ByVal p_Name As String, ByVal key1 As Integer, ByVal key2 As Integer) As System.Xml.XmlAttribute
+        Do Until (key2 Xor key1) = 20
+        Loop
+        Return p_Attributes(p_Name)
+    End Function
+
+    Friend Shared Function GetCheckName(ByVal p_Check As Check, ByVal key1 As Integer, ByVal key2 As Integer) As String
+        Do Until (key2 Xor key1) = 76
+        Loop
+        Return p_Check.Name
+    End Function
+
+    Friend Shared Function GetComboItems(ByVal p_Combo As ComboBox, ByVal key1 As Integer, ByVal key2 As Integer) As ComboBox.ObjectCollection
+        Do Until (key2 Xor key1) = 125
+        Loop
+        Return p_Combo.Items
+    End Function
+
+    Friend Shared Function GetFirstNode(ByVal p_Node As TreeNode, ByVal key1 As Integer, ByVal key2 As Integer) As TreeNode
+        Do Until (key2 Xor key1) = 29
+        Loop
+        Return p_Node.FirstNode
+    End Function
+
+    Friend Shared Function GetGrowthType(ByVal p_File As DataFile, ByVal key1 As Integer, ByVal key2 As Integer) As FileGrowthType
+        Do Until (key2 Xor key1) = 39
+        Loop
+        Return p_File.GrowthType
+    End Function
+
+    Friend Shared Function GetHeadingStyle(ByVal p_Index As C1.C1Preview.RenderIndex, ByVal key1 As Integer, ByVal key2 As Integer) As C1.C1Preview.Style
+        Do Until (key2 Xor key1) = 46
+        Loop
+        Return p_Index.HeadingStyle
+    End Function
+
+    Friend Shared Function GetKeys(ByVal p_List As SortedList, ByVal key1 As Integer, ByVal key2 As Integer) As ICollection
+        Do Until (key2 Xor key1) = 22
+        Loop
+        Return p_List.Keys
+    End Function
+
+    Friend Shared Function GetNumericScale(ByVal p_Type As DataType, ByVal key1 As Integer, ByVal key2 As Integer) As Integer
+        Do Until (key2 Xor key1) = 60
+        Loop
+        Return p_Type.NumericScale
+    End Function
+
+    '*****************************************************************************
+    'Description: key2 Xor key1 picks the permission, 43 through 50 in the order
+    '             below
+    '*****************************************************************************
+    Friend Shared Function GetPermissionFlag(ByVal p_Set As DatabasePermissionSet, ByVal key1 As Integer, ByVal key2 As Integer) As Boolean
+        Do
+            Select Case key2 Xor key1
+                Case 43
+                    Return p_Set.AlterAnyRole
+                Case 44
+                    Return p_Set.BackupDatabase
+                Case 45
+                    Return p_Set.Control
+                Case 46
+                    Return p_Set.CreateCertificate
+                Case 47
+                    Return p_Set.CreateFunction
+                Case 48
+                    Return p_Set.CreateRule
+                Case 49
+                    Return p_Set.CreateService
+                Case 50
+                    Return p_Set.CreateTable
+            End Select
+        Loop
+    End Function
+
+    Friend Shared Function GetRequestingAssembly(ByVal p_Args As ResolveEventArgs, ByVal key1 As Integer, ByVal key2 As Integer) As System.Reflection.Assembly
+        Do Until (key2 Xor key1) = 25
+        Loop
+        Return p_Args.RequestingAssembly
+    End Function
+
+    Friend Shared Function GetToolStripItems(ByVal p_Combo As ToolStripComboBox, ByVal key1 As Integer, ByVal key2 As Integer) As ComboBox.ObjectCollection
+        Do Until (key2 Xor key1) = 89
+        Loop
+        Return p_Combo.Items
+    End Function
+
+    Friend Shared Function ListLoginMembers(ByVal p_Login As Login, ByVal key1 As Integer, ByVal key2 As Integer) As StringCollection
+        Do Until (key2 Xor key1) = 34
+        Loop
+        Return p_Login.ListMembers()
+    End Function
+
+    '*****************************************************************************
+    'Description: key2 Xor key1 picks the colour: 34 gives the control colour
+    '             and 35 the window colour
+    '*****************************************************************************
+    Friend Shared Function PickColor(ByVal key1 As Integer, ByVal key2 As Integer) As Color
+        Do
+            Select Case key2 Xor key1
+                Case 34
+                    Return SystemColors.Control
+                Case 35
+                    Return SystemColors.Window
+            End Select
+        Loop
+    End Function
+
+    Friend Shared Sub RefreshDatabase(ByVal p_Database As Database, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 121
+        Loop
+        p_Database.Refresh()
+    End Sub
+
+    Friend Shared Function SelectNodeList(ByVal p_Node As System.Xml.XmlNode, ByVal p_XPath As String, ByVal key1 As Integer, ByVal key2 As Integer) As System.Xml.XmlNodeList
+        Do Until (key2 Xor key1) = 6
+        Loop
+        Return p_Node.SelectNodes(p_XPath)
+    End Function
+
+    Friend Shared Sub SetConnectingLinesColor(ByVal p_Code As S1PrintPreviewControl.S1RenderSourceCode, ByVal p_Color As Color, ByVal key1 As Integer, ByVal key2 As Integer)
+        Do Until (key2 Xor key1) = 57
+        Loop
+        p_Code.ConnectingLinesColor = p_Color
+    End Sub
 End Class

@@ -12,6 +12,8 @@ Partial Friend NotInheritable Class WeakObjectTracker
 #Region "Function Tool"
     Private documents As DatabaseReportPrinter.XmlDocumentPair
 
+    Friend Delegate Sub ChangeHandler(ByVal part1 As String, ByVal part2 As String, ByVal part3 As String, ByVal part4 As String)
+
     Friend Event Changed As ChangeHandler
 
     Private Function SelectNode(document As XmlDocument, xpath As String) As XmlNode
@@ -26,8 +28,8 @@ Partial Friend NotInheritable Class WeakObjectTracker
         Dim methodName As String = LanguageRegistry.DecodeString(757235934, 7)
         Try
             PrintGlobals.Logger.Record(Me.documents.label, ObjectPrintPreview.DecodeString(273803664, 7), LanguageRegistry.DecodeString(757235931, 2))
-            PrintGlobals.UserOptions.cs = True
-            PrintGlobals.UserOptions.cu(path)
+            PrintGlobals.UserOptions._isDirty = True
+            PrintGlobals.UserOptions.ConfigurePrintSettings(path)
         Catch ex As Exception
             PrintGlobals.LogError(ex, methodName)
         End Try

@@ -68,6 +68,7 @@ Namespace C1.C1Preview
         Public Event LongOperation As LongOperationEventHandler
 
         Public Property DoEvents As Boolean
+        Public Property Storage As StorageType
         Public ReadOnly Property Items As New C1MultiDocumentItemCollection
 
         Public ReadOnly Property BusyState As BusyStateEnum
@@ -119,6 +120,7 @@ Namespace C1.C1Preview
         Public Property Author As String
         Public Property Creator As String
         Public Property Title As String
+        Public Property Subject As String
 
         Friend Sub New()
         End Sub

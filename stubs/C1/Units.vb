@@ -60,6 +60,7 @@ Namespace C1.C1Preview
 
     Public Enum StorageType
         Memory = 0
+        TempFile = 1
     End Enum
 
     ''' <summary>

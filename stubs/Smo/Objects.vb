@@ -85,6 +85,8 @@ Namespace Microsoft.SqlServer.Management.Smo
         Public Property Identity As Boolean
         Public Property NotForReplication As Boolean
         Public Property IsPersisted As Boolean
+        Public Property Computed As Boolean
+        Public Property RowGuidCol As Boolean
         ' Names of the bound default and rule.
         Public Property [Default] As String = ""
         Public Property Rule As String = ""
@@ -135,6 +137,8 @@ Namespace Microsoft.SqlServer.Management.Smo
         Public Property Parent As Table
         Public Property ReferencedTable As String
         Public Property ReferencedKey As String
+        Public Property IsChecked As Boolean = True
+        Public Property IsEnabled As Boolean = True
         Public ReadOnly Property Columns As New ForeignKeyColumnCollection
     End Class
 

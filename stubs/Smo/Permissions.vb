@@ -93,6 +93,13 @@ Namespace Microsoft.SqlServer.Management.Smo
         End Sub
 
         Public Property AdministerBulkOperations As Boolean
+        Public Property AlterAnyConnection As Boolean
+        Public Property AlterAnyDatabase As Boolean
+        Public Property AlterAnyEndpoint As Boolean
+        Public Property AlterSettings As Boolean
+        Public Property AlterTrace As Boolean
+        Public Property AuthenticateServer As Boolean
+        Public Property ControlServer As Boolean
         Public Property AlterAnyCredential As Boolean
         Public Property AlterAnyEventNotification As Boolean
         Public Property AlterAnyLinkedServer As Boolean
@@ -119,6 +126,19 @@ Namespace Microsoft.SqlServer.Management.Smo
 
         Public Property Alter As Boolean
         Public Property AlterAnyApplicationRole As Boolean
+        Public Property AlterAnyDataspace As Boolean
+        Public Property AlterAnyRole As Boolean
+        Public Property AlterAnyRoute As Boolean
+        Public Property AlterAnySchema As Boolean
+        Public Property BackupDatabase As Boolean
+        Public Property Control As Boolean
+        Public Property CreateAggregate As Boolean
+        Public Property CreateCertificate As Boolean
+        Public Property CreateFunction As Boolean
+        Public Property CreateRemoteServiceBinding As Boolean
+        Public Property CreateRule As Boolean
+        Public Property CreateService As Boolean
+        Public Property CreateTable As Boolean
         Public Property AlterAnyAssembly As Boolean
         Public Property AlterAnyAsymmetricKey As Boolean
         Public Property AlterAnyCertificate As Boolean

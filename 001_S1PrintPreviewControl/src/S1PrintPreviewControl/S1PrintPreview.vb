@@ -89,5 +89,16 @@ Public Enum enFonts
     TOKEN_SUB_HEADER = 191
     TOKEN_COLUMN_HEADER = 192
     TOKEN_CUSTOM_01 = 200
+    BodyText = 201
+    Bold = 202
+    Normal = 203
+    Regular = 204
+    Size10Regular = 205
+    Size12Regular = 206
+    Size15Bold = 207
+    ParamLabels = 208
+    Custom = 209
+    Roboto_Black = 210
+    Roboto_Light = 211
 End Enum
 End Namespace

@@ -83,6 +83,9 @@ Public Class clsFontItem
     Public Underline As Boolean
     Public isCodeFont As Boolean
 
+    Public Sub New()
+    End Sub
+
     Public Sub New(ByVal FontFor As String, ByVal ID As Integer, ByVal DisplayName As String, ByVal FontName As String, ByVal FontSize As Integer, ByVal FontForeground As String, ByVal FontBackground As String, ByVal FontBold As Boolean, ByVal FontItalic As Boolean, ByVal FontUnderlined As Boolean, ByVal isCodeFont As Boolean, ByVal AllowColorMaintenance As Boolean, ByVal ShowDisabled As Boolean)
         Me.FontFor = FontFor
         Me.ID = ID

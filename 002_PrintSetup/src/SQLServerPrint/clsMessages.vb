@@ -34,7 +34,7 @@ Namespace Global.SQLServerPrint
         ''' Always looks in the COMMON form's section, whatever form is calling.
         ''' </summary>
         Friend Function GetMessage(ByVal sKey As String) As String
-            GetMessage = GetMessageText(GetTypeForForm(PrintGlobals.enFORM_IDS.COMMON), sKey)
+            GetMessage = GetMessageText(GetTypeForForm(PrintGlobals.enFORM_IDS.FORM_COMMON), sKey)
         End Function
 
         Friend Function GetFormText(ByVal form_id As PrintGlobals.enFORM_IDS, ByVal sKey As String, ByVal sDefaultMessage As String, ByVal bMessageOnError As Boolean) As String
@@ -296,7 +296,7 @@ Namespace Global.SQLServerPrint
             Try
                 ' If sFile is a rooted path, Path.Combine returns it unchanged and the application
                 ' directory is dropped.
-                sPath = IO.Path.Combine(My.Application.Info.DirectoryPath & ObjectPrintPreview.DecodeString(273805041, 7), sFile & ViewPrinter.ResolveText(1555217697, 5))
+                sPath = IO.Path.Combine(PrintSetup.My.Application.Info.DirectoryPath & ObjectPrintPreview.DecodeString(273805041, 7), sFile & ViewPrinter.ResolveText(1555217697, 5))
                 ' A missing file leaves the target document as it was and returns False. The call
                 ' returns True only after Load completes.
                 If IO.File.Exists(sPath) Then
@@ -317,5 +317,65 @@ Namespace Global.SQLServerPrint
             Return True
         End Function
 
+
+        Friend Shared Function ResolveString(ByVal text As String, ByVal key1 As Integer, ByVal key2 As Integer) As String
+            Do
+                Select Case key2 Xor key1
+                    Case 50
+                        ' Trim gives "" for Nothing, so unset settings compare equal to "".
+                        Return Trim(text)
+                    Case 51
+                        Return PrintGlobals.ReplaceDateTokens(text)
+                End Select
+            Loop
+        End Function
+
+        Friend Shared Function SplitString(ByVal text As String, ByVal separators As Char(), ByVal key1 As Integer, ByVal key2 As Integer) As String()
+            Do Until (key2 Xor key1) = 65
+            Loop
+            Return text.Split(separators)
+        End Function
+
+        Friend Shared Function GetColumnAt(ByVal columns As Microsoft.SqlServer.Management.Smo.ColumnCollection, ByVal index As Integer, ByVal key1 As Integer, ByVal key2 As Integer) As Microsoft.SqlServer.Management.Smo.Column
+            Do Until (key2 Xor key1) = 51
+            Loop
+            Return columns(index)
+        End Function
+
+        Friend Shared Function GetCompletion(ByVal e As C1.C1Preview.LongOperationEventArgs, ByVal key1 As Integer, ByVal key2 As Integer) As Double
+            Do Until (key2 Xor key1) = 117
+            Loop
+            Return e.Complete
+        End Function
+
+        Friend Shared Function GetDataTypeName(ByVal dataType As Microsoft.SqlServer.Management.Smo.DataType, ByVal key1 As Integer, ByVal key2 As Integer) As String
+            Do Until (key2 Xor key1) = 34
+            Loop
+            Return dataType.Name
+        End Function
+
+        Friend Shared Function GetSelectedText(ByVal rtb As RichTextBox, ByVal key1 As Integer, ByVal key2 As Integer) As String
+            Do Until (key2 Xor key1) = 38
+            Loop
+            Return rtb.SelectedText
+        End Function
+
+        Friend Shared Function PadLeftString(ByVal text As String, ByVal totalWidth As Integer, ByVal key1 As Integer, ByVal key2 As Integer) As String
+            Do Until (key2 Xor key1) = 101
+            Loop
+            Return text.PadLeft(totalWidth)
+        End Function
+
+        Friend Shared Sub SetPageHeader(ByVal layout As C1.C1Preview.PageLayout, ByVal header As C1.C1Preview.RenderObject, ByVal key1 As Integer, ByVal key2 As Integer)
+            Do Until (key2 Xor key1) = 79
+            Loop
+            layout.PageHeader = header
+        End Sub
+
+        Friend Shared Function SortedListContains(ByVal list As Collections.SortedList, ByVal key As String, ByVal key1 As Integer, ByVal key2 As Integer) As Boolean
+            Do Until (key2 Xor key1) = 67
+            Loop
+            Return list.ContainsKey(key)
+        End Function
     End Class
 End Namespace
