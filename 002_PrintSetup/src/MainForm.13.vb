@@ -8,7 +8,7 @@ Partial Friend Class MainForm
     ''' <summary>
     ''' The dialog is modal, so this handler returns only after the product-key form is closed.
     ''' </summary>
-    Private Sub OpenSettingsForm(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OpenSettingsForm(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionsMenu.Click
         Dim frmKey As New ProductKeyForm
 
         frmKey.ShowDialog()

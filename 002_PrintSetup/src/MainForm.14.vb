@@ -76,7 +76,7 @@ Partial Friend Class MainForm
     ''' <summary>
     ''' Only top-level nodes are reset; their descendants keep their check state and tags.
     ''' </summary>
-    Private Sub PopulateNodeTags(sender As Object, e As EventArgs)
+    Private Sub PopulateNodeTags(sender As Object, e As EventArgs) Handles ToolButton3.Click
         Dim index As Integer
         Dim settings As PrintGlobals.AnchorSettings
 
@@ -176,7 +176,7 @@ Partial Friend Class MainForm
 
 #Region " Event Handlers "
 
-    Private Sub SyncFormState(sender As Object, e As EventArgs)
+    Private Sub SyncFormState(sender As Object, e As EventArgs) Handles SplitContainer.SplitterMoved
         ' The splitter position is saved to the user options only while _formState.isPrinting is
         ' set.
         If _formState.isPrinting Then
@@ -184,7 +184,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub RefreshTree(sender As Object, e As EventArgs)
+    Private Sub RefreshTree(sender As Object, e As EventArgs) Handles ButtonEighth.Click
         Dim procedureName As String = LanguageRegistry.DecodeString(757235930, 3)
 
         Try
@@ -196,7 +196,7 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Private Sub RunWithWaitCursor(sender As Object, e As EventArgs)
+    Private Sub RunWithWaitCursor(sender As Object, e As EventArgs) Handles ButtonFirst.Click
         Dim previousCursor As Cursor
         Dim procedureName As String
 
@@ -218,7 +218,7 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Private Sub ReloadDatabases(sender As Object, e As EventArgs)
+    Private Sub ReloadDatabases(sender As Object, e As EventArgs) Handles ButtonThird.Click
         Dim procedureName As String = LanguageRegistry.DecodeString(757235929, 0)
 
         Try
@@ -234,14 +234,14 @@ Partial Friend Class MainForm
         ShowStatusMessage()
     End Sub
 
-    Private Sub RefreshIfConnected(sender As Object, e As EventArgs)
+    Private Sub RefreshIfConnected(sender As Object, e As EventArgs) Handles ButtonNinth.Click
         ' Without a current server there is nothing to list, so the reload is skipped.
         If PrintGlobals.CurrentServer IsNot Nothing Then
             LoadDatabases()
         End If
     End Sub
 
-    Private Sub OnExportClick(sender As Object, e As EventArgs)
+    Private Sub OnExportClick(sender As Object, e As EventArgs) Handles FormatMenu.Click, ButtonSixth.Click
         Dim procedureName As String = LanguageRegistry.DecodeString(757235928, 1)
 
         Try
@@ -253,7 +253,7 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Private Sub OnSaveClick(sender As Object, e As EventArgs)
+    Private Sub OnSaveClick(sender As Object, e As EventArgs) Handles InsertMenu.Click, ButtonSecond.Click
         Dim procedureName As String = LanguageRegistry.DecodeString(757235935, 6)
 
         Try
@@ -277,11 +277,11 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Private Sub OnHelpClick(sender As Object, e As EventArgs)
+    Private Sub OnHelpClick(sender As Object, e As EventArgs) Handles ButtonFifth.Click
         PreviewReport()
     End Sub
 
-    Private Sub OnCloseClick(sender As Object, e As EventArgs)
+    Private Sub OnCloseClick(sender As Object, e As EventArgs) Handles ButtonFourth.Click
         Dim procedureName As String = LanguageRegistry.DecodeString(757235931, 2)
 
         Try
@@ -293,7 +293,7 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Private Sub OnRenameClick(sender As Object, e As EventArgs)
+    Private Sub OnRenameClick(sender As Object, e As EventArgs) Handles ButtonSeventh.Click
         Dim procedureName As String = LanguageRegistry.DecodeString(757235932, 5)
 
         Try

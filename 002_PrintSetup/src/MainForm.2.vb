@@ -72,7 +72,7 @@ Partial Class MainForm
         End If
     End Sub
 
-    Private Sub ShowNodeCount(ByVal sender As Object, ByVal e As TreeViewEventArgs)
+    Private Sub ShowNodeCount(ByVal sender As Object, ByVal e As TreeViewEventArgs) Handles TreeView.AfterSelect
         Dim errorSource As String = PrintPreviewBuilder2.DecodeString(1710163763, 2)
         ' Saved before the wait cursor is set so that Finally can restore it even after an
         ' error.

@@ -118,7 +118,7 @@ Partial Friend NotInheritable Class MainForm
         End Try
     End Sub
 
-    Private Sub InitializeFonts(sender As Object, e As EventArgs)
+    Private Sub InitializeFonts(sender As Object, e As EventArgs) Handles ComboBox1.SelectedIndexChanged
         Dim fontName As String
         Dim newFont As Font
 

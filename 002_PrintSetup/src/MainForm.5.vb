@@ -146,7 +146,7 @@ Partial Friend NotInheritable Class MainForm
         End Try
     End Sub
 
-    Private Sub OnFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+    Private Sub OnFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
         If PrintGlobals.UserOptions IsNot Nothing Then
             ' The window layout is stored only while isPrinting is set.
             If _formState.isPrinting Then

@@ -3,7 +3,7 @@ Option Compare Text
 Partial Friend NotInheritable Class MainForm
 	Inherits System.Windows.Forms.Form
 
-    Private Sub OnFormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnFormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim routineName As String = LanguageRegistry.DecodeString(757235932, 5)
         Dim productName As String = LanguageRegistry.DecodeString(757235933, 4)
@@ -120,7 +120,7 @@ Partial Friend NotInheritable Class MainForm
     End Sub
 
 
-    Private Sub CaptureWindowBounds(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CaptureWindowBounds(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.ResizeEnd
 
         ' UserOptions is Nothing until OnFormLoad creates it, and this event can fire before then.
         If Not PrintGlobals.UserOptions Is Nothing Then
@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class MainForm
 
     End Sub
 
-    Public Sub OnWindowResized(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub OnWindowResized(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Resize
 
         If Not PrintGlobals.UserOptions Is Nothing Then
             If _formState.isPrinting Then
@@ -157,7 +157,7 @@ Partial Friend NotInheritable Class MainForm
     ''' <summary>
     ''' Checks the registration, opens the query window and connects to the server.
     ''' </summary>
-    Private Sub InitializeSession(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub InitializeSession(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
 
         Dim productCode As PrintGlobals.PRODUCT_CODES
         Dim routineName As String = LanguageRegistry.DecodeString(757235931, 2)
@@ -216,7 +216,7 @@ Partial Friend NotInheritable Class MainForm
     End Sub
 
 
-    Private Sub OnWindowMoved(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnWindowMoved(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Move
 
         If Not PrintGlobals.UserOptions Is Nothing Then
             If _formState.isPrinting Then

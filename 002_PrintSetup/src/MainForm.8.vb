@@ -96,7 +96,7 @@ Partial Friend NotInheritable Class MainForm
 	End Sub
 	
 	
-	Private Sub RefreshTree()
+	Private Sub RefreshTree() Handles ButtonEighth.Click
 		Dim methodName As String = LanguageRegistry.DecodeString(757235933, 4)
 		
 		Try
@@ -111,7 +111,7 @@ Partial Friend NotInheritable Class MainForm
 	End Sub
 	
 	
-	Private Sub SetLoaded(ByVal loaded As Boolean)
+	Private Sub SetLoaded(ByVal loaded As Boolean) Handles ExportOptions.Cancelled
 		PrintGlobals.IsConnected = True
 	End Sub
 	
@@ -119,7 +119,7 @@ Partial Friend NotInheritable Class MainForm
 		RolePrintPreview.CloseForm(_formState.SettingsForm, 664, 700)
 	End Sub
 	
-	Private Sub OnLongOperationProgress(ByVal sender As Object, ByVal e As C1.C1Preview.LongOperationEventArgs)
+	Private Sub OnLongOperationProgress(ByVal sender As Object, ByVal e As C1.C1Preview.LongOperationEventArgs) Handles Document.LongOperation
 		
 		If GetExportOptions() IsNot Nothing Then
 			
@@ -133,11 +133,11 @@ Partial Friend NotInheritable Class MainForm
 		End If
 	End Sub
 	
-	Private Sub OnSaveClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub OnSaveClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboutMenu.Click
 		ShowAboutBox()
 	End Sub
 	
-	Private Sub OnRefreshRequested(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub OnRefreshRequested(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolButton1.Click
 		Dim methodName As String = LanguageRegistry.DecodeString(757235930, 3)
 		
 		Dim hasNodes As Boolean
@@ -154,7 +154,7 @@ Partial Friend NotInheritable Class MainForm
 		End Try
 	End Sub
 	
-	Private Sub OnValidateSelection(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub OnValidateSelection(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolButton2.Click
 		Dim methodName As String = LanguageRegistry.DecodeString(757235930, 3)
 		
 		Dim hasSelection As Boolean
@@ -171,47 +171,47 @@ Partial Friend NotInheritable Class MainForm
 		End Try
 	End Sub
 	
-	Private Sub OnCancelClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub OnCancelClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewMenu.Click
 		ConnectToServer()
 	End Sub
 	
-	Private Sub OnPrintClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub OnPrintClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
 		DisconnectFromServer()
 	End Sub
 	
-	Private Sub OnFormShown(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub OnFormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles TableMenu.Click
 		RolePrintPreview.CloseForm(Me, 218, 254)
 	End Sub
 	
-	Private Sub OnExportClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub OnExportClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolsMenu.Click
 		ExportData()
 	End Sub
 	
-	Private Sub OnZoomChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub OnZoomChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RecentMenu.Click
 		ShowStatusMessage()
 	End Sub
 	
-	Private Sub OnPageChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub OnPageChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewerMenu.Click
 		RunReport()
 	End Sub
 	
-	Private Sub OnNextPageClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub OnNextPageClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditMenu.Click
 		PreviewReport()
 	End Sub
 	
-	Private Sub OnPreviousPageClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub OnPreviousPageClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExportMenu.Click
 		PreviewReportAndExit()
 	End Sub
 	
-	Private Sub OnFirstPageClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub OnFirstPageClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles HelpMenu.Click
 		PrintReport()
 	End Sub
 	
-	Private Sub OnLastPageClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub OnLastPageClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImportMenu.Click
 		LoadDatabases()
 	End Sub
 	
-	Private Sub PrintAllPages(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub PrintAllPages(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem.Click
 		Dim index As Integer
 		
 		' Only top-level nodes are unchecked here; deeper nodes change only through whatever
@@ -222,7 +222,7 @@ Partial Friend NotInheritable Class MainForm
 		Next 
 	End Sub
 	
-	Private Sub OnTreeNodeChecked(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
+	Private Sub OnTreeNodeChecked(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView.AfterCheck
 		Dim methodName As String = PrintPreviewBuilder2.DecodeString(1710163762, 3)
 		
 		Dim node As System.Windows.Forms.TreeNode
@@ -251,7 +251,7 @@ Partial Friend NotInheritable Class MainForm
 		End Try
 	End Sub
 	
-	Public Sub OnTreeNodeAfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
+	Public Sub OnTreeNodeAfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView.AfterSelect
 		Dim methodName As String = LanguageRegistry.DecodeString(757235921, 8)
 		
 		Dim isChecked As Boolean
@@ -267,28 +267,28 @@ Partial Friend NotInheritable Class MainForm
 		End Try
 	End Sub
 	
-	Private Sub OnNodeHover(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseHoverEventArgs)
+	Private Sub OnNodeHover(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseHoverEventArgs) Handles TreeView.NodeMouseHover
 		StatusLabel1.Text = PrintPreviewBuilder.GetNodeFullPath(RolePrinter.GetHoverNode(e, 941, 930), 886, 884)
 	End Sub
 	
-	Private Sub SetSearchText(ByRef value As String)
+	Private Sub SetSearchText(ByRef value As String) Handles Model.MessageReceived
 		_formState.SearchText = value
 	End Sub
 	
-	Private Sub SetProductCode(ByRef value As PrintGlobals.PRODUCT_CODES)
+	Private Sub SetProductCode(ByRef value As PrintGlobals.PRODUCT_CODES) Handles Model.RefreshRequested
 		_formState.ProductCode = value
 	End Sub
 	
-	Private Sub SetFileName(ByRef value As String)
+	Private Sub SetFileName(ByRef value As String) Handles Model.ErrorOccurred
 		_formState.FileName = value
 	End Sub
 	
-	Private Sub SetPortNumber(ByRef value As Short)
+	Private Sub SetPortNumber(ByRef value As Short) Handles Model.PageRender
 		' The port is stored as text.
 		_formState.PortNumber = value.ToString
 	End Sub
 	
-	Private Sub OnTreeNodeBeforeExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs)
+	Private Sub OnTreeNodeBeforeExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles TreeView.BeforeExpand
 		Dim methodName As String = PrintPreviewBuilder2.DecodeString(1710163766, 7)
 		
 		Dim settings As PrintGlobals.AnchorSettings
