@@ -91,7 +91,13 @@ Friend Class ReportBuilder
         ' Only decrypted names whose length equals the code's length are compared, so the
         ' character loop never indexes past either array.
         For i As Integer = 0 To names.Length - 1
-            nameChars = ObjectAccessors.DecryptString(names(i), keyBytes, PrintGlobals.ProductTitle, PrintGlobals.ProductVersion).ToCharArray()
+            ' A name that stands here as a hidden string's placeholder cannot be decrypted, so it
+            ' names no blocked user.
+            Try
+                nameChars = ObjectAccessors.DecryptString(names(i), keyBytes, PrintGlobals.ProductTitle, PrintGlobals.ProductVersion).ToCharArray()
+            Catch ex As Exception When TypeOf ex Is FormatException OrElse TypeOf ex Is System.Security.Cryptography.CryptographicException
+                Continue For
+            End Try
             If nameChars.Length = code.Length Then
                 isBlocked = True
                 For j As Integer = 0 To nameChars.Length - 1
