@@ -2,6 +2,9 @@ Imports PrintSetup
 Imports S1PrintPreviewControl
 Imports Microsoft.SqlServer.Management.Smo
 
+' The program keeps its state in globals (PrintGlobals): one test at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The program's globals as its start sets them, unregistered, with a font entry for every style token
 ''' and the report colours (the settings that would hold them are read under hidden names), and the sample catalogue.
@@ -10,9 +13,13 @@ Friend Module ProgramSupport
     Friend ReadOnly SamplePath As String = System.IO.Path.GetFullPath(System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/servers/sample.xml"))
 
     Friend Sub StartProgram()
-        If PrintGlobals.UserOptions IsNot Nothing Then Return
-        ' Errors are logged, not shown in the modal error dialog, as while an output runs.
+        ' Errors are logged, not shown in the modal error dialog (ExecuteOutput clears the switch).
         PrintGlobals.LoggingDisabled = True
+        If PrintGlobals.UserOptions IsNot Nothing Then Return
+        ' The SQL keywords file that script listings read, as the program's build ships it beside
+        ' the program under the name it computes (LanguageRegistry.LoadLanguage).
+        Dim keywords As String = IO.Path.GetDirectoryName(GetType(ReportBuilder).Assembly.Location) & EncodedStrings.LookupString(1149208787, 0)
+        If Not IO.File.Exists(keywords) Then IO.File.WriteAllText(keywords, "<root />")
         PrintGlobals.Logger = New TraceLogger()
         PrintGlobals.UserOptions = New ReportSettings()
         PrintGlobals.MessageCatalog = New SQLServerPrint.clsMessages()

@@ -67,7 +67,9 @@ Partial Friend NotInheritable Class PrintPreviewForm
 			PrintGlobals.ErrorCount = 1
 			TypeResolver.SetStartLineNumber(_controls.RenderSourceCode, PrintGlobals.PageCount, 959, 1006)
 
-			While source <> LanguageRegistry.DecodeString(757235929, 0)
+			' It also stops when the text runs out: the end value compared here is hidden, and at the
+			' end TrimQuotes gives the line-break token, which would add lines forever.
+			While source <> LanguageRegistry.DecodeString(757235929, 0) And Len(source) > 0
 				PrintGlobals.InitializeSettings()
 				If PrintGlobals.IsConnected Then Exit While
 

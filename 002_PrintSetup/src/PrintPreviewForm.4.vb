@@ -203,7 +203,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
     ''' UserOptions while IsCancelled is True, so the loaded values are not written straight
     ''' back. Clearing IsPreviewMode afterwards lets colour changes redraw the preview again.
     ''' </summary>
-    Private Sub RefreshTreeView(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RefreshTreeView(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         PrintGlobals.IsCancelled = True
 
         LoadSettings()

@@ -138,7 +138,13 @@ Friend Class ProductKeyForm
         chrUser = strEndUser.ToCharArray()
 
         For intName As Integer = 0 To strNames.Length - 1
-            chrName = ObjectAccessors.DecryptString(strNames(intName), bytKey, PrintGlobals.ProductTitle, PrintGlobals.ProductVersion).ToCharArray()
+            ' A name that stands here as a hidden string's placeholder cannot be decrypted, so it
+            ' names no blocked user.
+            Try
+                chrName = ObjectAccessors.DecryptString(strNames(intName), bytKey, PrintGlobals.ProductTitle, PrintGlobals.ProductVersion).ToCharArray()
+            Catch ex As Exception When TypeOf ex Is FormatException OrElse TypeOf ex Is System.Security.Cryptography.CryptographicException
+                Continue For
+            End Try
 
             If chrName.Length = Len(strEndUser) Then
                 blnMatch = True

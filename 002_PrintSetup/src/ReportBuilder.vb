@@ -283,10 +283,10 @@ Friend Class ReportBuilder
         Dim anchor As C1.C1Preview.C1Anchor
         Dim errorContext As String = LanguageRegistry.DecodeString(757235932, 5)
 
-        ' This line runs before the Try, so a failure reading the property here is not logged
-        ' by this method's handler.
-        Me.AppendLine(PrintGlobals.GetMessage(PrintPreviewBuilder2.DecodeString(1710164218, 4), CallByName(item, PrintPreviewBuilder2.DecodeString(1710164173, 4), CallType.Get)))
         Try
+            ' Inside the Try: a member name that stands as a hidden string fails here, and the
+            ' handler logs it instead of ending the caller's report.
+            Me.AppendLine(PrintGlobals.GetMessage(PrintPreviewBuilder2.DecodeString(1710164218, 4), CallByName(item, PrintPreviewBuilder2.DecodeString(1710164173, 4), CallType.Get)))
             PrintGlobals.Logger.Record(PrintPreviewBuilder2.DecodeString(1710164126, 6), ObjectPrintPreview.DecodeResourceString(676699267, 0), LanguageRegistry.DecodeString(757235934, 7))
             table = New C1.C1Preview.RenderTable()
             titleCell = table.Cells(0, 0)
@@ -731,7 +731,9 @@ Friend Class ReportBuilder
 
             ' The loop also stops when IsConnected becomes true. Exit Do still reaches NewLine
             ' and FinaliseSourceCodeLines below, so a partly rendered script is still closed.
-            Do While Not (remaining = LanguageRegistry.DecodeString(757235921, 8))
+            ' It also stops when the text runs out: the end value compared here is hidden, and at
+            ' the end TrimQuotes gives the line-break token, which would add lines forever.
+            Do While Not (remaining = LanguageRegistry.DecodeString(757235921, 8)) And Len(remaining) > 0
                 PrintGlobals.InitializeSettings()
                 If PrintGlobals.IsConnected Then
                     Exit Do
@@ -802,7 +804,9 @@ Friend Class ReportBuilder
                     ' under Option Compare Text, ignore case.
                     Case ObjectPrintPreview.DecodeResourceString(676699171, 7), PrintPreviewBuilder2.DecodeString(1710164326, 0) To ObjectPrintPreview.DecodeString(273804046, 6), ObjectPrintPreview.DecodeString(273804047, 3) To ObjectPrintPreview.DecodeResourceString(676699171, 3), EncodedStrings.LookupString(1149209573, 4)
                         word = token
-                        Do While True
+                        ' Ends with the text too: at the end TrimQuotes gives the line-break token,
+                        ' which these hidden ranges can take in, so the loop would never end.
+                        Do While Len(remaining) > 0
                             token = PrintGlobals.TrimQuotes(remaining)
                             Select Case token
                                 Case PrintPreviewBuilder2.DecodeString(1710164327, 1) To ObjectPrintPreview.DecodeString(273804043, 3), ObjectPrintPreview.DecodeString(273804043, 7) To ObjectPrintPreview.DecodeResourceString(676699176, 8), ViewPrinter.ResolveText(1555217563, 2) To EncodedStrings.LookupString(1149210059, 2), EncodedStrings.LookupString(1149209574, 7), PrintPreviewBuilder2.DecodeString(1710164813, 5), EncodedStrings.LookupString(1149210077, 8)
@@ -838,7 +842,7 @@ Friend Class ReportBuilder
                             ' the ranges stays in token for the outer loop, and the joined
                             ' text is rendered in font 29.
                             word = token
-                            Do While True
+                            Do While Len(remaining) > 0
                                 token = PrintGlobals.TrimQuotes(remaining)
                                 Select Case token
                                     Case ViewPrinter.ResolveText(1555217567, 6) To EncodedStrings.LookupString(1149210063, 6), PrintPreviewBuilder2.DecodeString(1710164320, 6) To LanguageRegistry.DecodeString(757236862, 2), ObjectPrintPreview.DecodeString(273804046, 2) To EncodedStrings.LookupString(1149210071, 6), ObjectPrintPreview.DecodeResourceString(676699826, 0)

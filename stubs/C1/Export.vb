@@ -88,12 +88,20 @@ Namespace C1.C1Preview
         End Sub
 
         ''' <summary>
-        ''' Prints the lines: to settings.PrintFileName when PrintToFile is set, else on the printer,
-        ''' failing as .NET does when that printer is not there.
+        ''' Prints the lines: to settings.PrintFileName when PrintToFile is set (asked for, as the
+        ''' system asks, when it is empty), else on the printer, failing as .NET does when that
+        ''' printer is not there.
         ''' </summary>
         Friend Sub Print(ByVal lines As List(Of String), ByVal settings As PrinterSettings)
             If settings.PrintToFile Then
-                IO.File.WriteAllLines(settings.PrintFileName, lines)
+                Dim fileName As String = settings.PrintFileName
+                If String.IsNullOrEmpty(fileName) Then
+                    Using dialog As New SaveFileDialog
+                        If dialog.ShowDialog() <> DialogResult.OK Then Return
+                        fileName = dialog.FileName
+                    End Using
+                End If
+                IO.File.WriteAllLines(fileName, lines)
                 Return
             End If
             If Not settings.IsValid Then Throw New InvalidPrinterException(settings)

@@ -68,10 +68,12 @@ Namespace C1.Win.C1Preview
                 If AutoScrollMinSize.Height <> contentHeight Then AutoScrollMinSize = New Size(0, contentHeight)
                 Dim first As Integer = Math.Max(0, CInt(Math.Floor((-AutoScrollPosition.Y - TextMargin) / lineHeight)))
                 Dim y As Single = AutoScrollPosition.Y + TextMargin + first * lineHeight
-                Using brush As New SolidBrush(ForeColor)
+                ' Table cells are separated by tabs; a tab stop every 12 em lines them up.
+                Using brush As New SolidBrush(ForeColor), format As New StringFormat
+                    format.SetTabStops(0, New Single() {font.Size * 12})
                     For i As Integer = first To lines.Count - 1
                         If y > ClientSize.Height Then Exit For
-                        e.Graphics.DrawString(lines(i), font, brush, TextMargin, y)
+                        e.Graphics.DrawString(lines(i), font, brush, TextMargin, y, format)
                         y += lineHeight
                     Next
                 End Using
