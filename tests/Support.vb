@@ -5,11 +5,13 @@ Friend Module Support
     Friend Function DocumentText(ByVal document As Object) As String
         Dim file As String = System.IO.Path.GetTempFileName()
         Try
-            If TypeOf document Is C1MultiDocument Then
-                DirectCast(document, C1MultiDocument).Export(file)
-            Else
-                DirectCast(document, C1PrintDocument).Export(file)
+            Dim multi As C1MultiDocument = TryCast(document, C1MultiDocument)
+            If multi Is Nothing Then
+                Dim wrapper As New S1PrintPreviewControl.S1MultiDocument()
+                wrapper.AddDocument(DirectCast(document, S1PrintPreviewControl.S1PrintDocument), False)
+                multi = wrapper
             End If
+            multi.Export(file)
             Return System.IO.File.ReadAllText(file)
         Finally
             System.IO.File.Delete(file)

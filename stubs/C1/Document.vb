@@ -51,14 +51,6 @@ Namespace C1.C1Preview
             End Get
         End Property
 
-        ''' <summary>Writes the document's text lines to the file, in UTF-8.</summary>
-        Public Sub Export(ByVal fileName As String)
-            IO.File.WriteAllLines(fileName, DocumentText.Lines(Me))
-        End Sub
-
-        Public Sub Print(ByVal settings As PrinterSettings)
-            DocumentText.Print(DocumentText.Lines(Me), settings)
-        End Sub
     End Class
 
     ''' <summary>A sequence of documents shown and printed as one.</summary>
@@ -82,6 +74,7 @@ Namespace C1.C1Preview
             RaiseEvent LongOperation(Me, New LongOperationEventArgs(1.0))
         End Sub
 
+        ''' <summary>Writes the documents' text lines to the file, in UTF-8.</summary>
         Public Sub Export(ByVal fileName As String)
             IO.File.WriteAllLines(fileName, DocumentText.Lines(Me))
         End Sub
