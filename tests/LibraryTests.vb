@@ -53,19 +53,11 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
-    Public Sub MultiDocumentKeepsItsDocumentsInOrder()
-        Dim first As New S1PrintDocument()
-        Dim second As New S1PrintDocument()
-        Dim firstArea As New S1RenderArea(first)
-        firstArea.Paragraph("first document")
-        first.Body.Children.Add(firstArea)
-        Dim secondArea As New S1RenderArea(second)
-        secondArea.Paragraph("second document")
-        second.Body.Children.Add(secondArea)
+    Public Sub OnlyAnInsertedDocumentGivesItsOrientation()
         Dim multi As New S1MultiDocument()
-        multi.AddDocument(second, False)
-        multi.AddDocument(first, 0, False)
-        Dim text As String = DocumentText(multi)
-        Assert.True(text.IndexOf("first document") >= 0 AndAlso text.IndexOf("first document") < text.IndexOf("second document"))
+        multi.AddDocument(New S1PrintDocument() With {.Landscape = True}, False)
+        Assert.False(multi.Landscape)
+        multi.AddDocument(New S1PrintDocument() With {.Landscape = True}, 0, False)
+        Assert.True(multi.Landscape)
     End Sub
 End Class

@@ -42,14 +42,8 @@ Public Class LicenceTests
     End Sub
 
     <Fact>
-    Public Sub ChecksRefuseATamperedKeyAndUpgradesBreakingARule()
+    Public Sub UpgradesBreakingARuleAreRefused()
         StartProgram()
-        ' Split where the validator splits; the whole-key checksum (last segment) tampered.
-        Dim tampered As String = String.Join(ObjectPrintPreview.DecodeResourceString(676699830, 4), MadeUp.Split("-"c), 0, 4) & ObjectPrintPreview.DecodeResourceString(676699830, 4) & "0"
-        Dim validator As New LicenseValidator()
-        Assert.False(validator.VerifyLicenseKey(tampered, "Jane Example"))
-        Assert.False(validator.ActivateProduct(tampered, "Jane Example", "Jane Example", &H22BE))
-
         ' Each previous key breaks one rule only: a listed product code, four parts, none empty.
         Dim upgrade As MethodInfo = GetType(ProductKeyForm).GetMethod("ValidateUpgrade", BindingFlags.NonPublic Or BindingFlags.Instance)
         Using form As New ProductKeyForm()

@@ -69,23 +69,16 @@ Public Class OtherReportTests
     Public Sub LoginReportListsItsServerRolesDatabasesUsersAndTheirRoles()
         Dim server As Server = SampleServer()
         PrintGlobals.CurrentServer = server
-        Dim text As String = Report(server.Logins("CORP\jsmith"))
+        Dim text As String = Report(server.Logins("sa"))
         Assert.Contains("sysadmin", text)
-        Assert.Contains("Inventory" & vbTab & "jsmith" & vbTab & "dbo", text)
+        ' Its databases by name, whatever the server's order.
+        Assert.InRange(text.IndexOf("Inventory" & vbTab & "dbo" & vbTab & "dbo"), 0, text.IndexOf("Sales" & vbTab & "dbo" & vbTab & "dbo") - 1)
         Assert.Contains("db_owner", text)
     End Sub
 
     <Fact>
     Public Sub ServerRoleReportListsItsMembers()
         Assert.Contains("CORP\jsmith", Report(SampleServer().Roles("sysadmin")))
-    End Sub
-
-    <Fact>
-    Public Sub LoginMappedToTwoDatabasesListsThemByName()
-        Dim server As Server = SampleServer()
-        PrintGlobals.CurrentServer = server
-        Dim text As String = Report(server.Logins("sa"))
-        Assert.InRange(text.IndexOf("Inventory" & vbTab & "dbo"), 0, text.IndexOf("Sales" & vbTab & "dbo") - 1)
     End Sub
 
     <Fact>

@@ -87,7 +87,7 @@ Partial Friend Class MainForm
             ' and nothing here catches it.
             settings = CType(GetTreeView().Nodes(index).Tag, PrintGlobals.AnchorSettings)
             settings.Anchor = Nothing
-            ' The changed settings are written back to Tag, so the cleared Target reaches the node
+            ' The changed settings are written back to Tag, so the cleared Anchor reaches the node
             ' even if AnchorSettings is a value type.
             GetTreeView().Nodes(index).Tag = settings
         Next

@@ -168,7 +168,7 @@ Partial Friend NotInheritable Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Recursively sets the check state on the node and all its descendants, and clears Data on
+    ''' Recursively sets the check state on the node and all its descendants, and clears Anchor on
     ''' each node's tag.
     ''' </summary>
     Private Sub ApplyToChildNodes(ByVal node As TreeNode, ByVal isChecked As Boolean)
@@ -181,7 +181,7 @@ Partial Friend NotInheritable Class MainForm
                 ' node are not visited.
                 settings = CType(node.Tag, PrintGlobals.AnchorSettings)
                 settings.Anchor = Nothing
-                ' The settings are written back to the Tag so the cleared Data is kept on the
+                ' The settings are written back to the Tag so the cleared Anchor is kept on the
                 ' node.
                 node.Tag = settings
 

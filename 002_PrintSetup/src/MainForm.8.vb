@@ -96,7 +96,7 @@ Partial Friend NotInheritable Class MainForm
 	End Sub
 	
 	
-	Private Sub RefreshTree() Handles ButtonEighth.Click
+	Private Sub RefreshTree()
 		Dim methodName As String = LanguageRegistry.DecodeString(757235933, 4)
 		
 		Try

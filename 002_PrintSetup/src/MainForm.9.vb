@@ -237,14 +237,14 @@ Partial Friend NotInheritable Class MainForm
 
             Dim blnDB As Boolean
 
-            ' Database and server nodes are matched by their ObjectType text rather than by SMO
+            ' Database and server nodes are matched by their NodeType text rather than by SMO
             ' type. Because of Option Compare Text, this comparison ignores case.
             blnDB = settings.NodeType = LanguageRegistry.DecodeString(757240446, 7)
             If blnDB = True Then
 
 
                 With New DatabaseReportPrinter(_formState.printDocument, GetExportOptions(), _formState.IndexBuilder, _formState.TableOfContents)
-                    ' This cast assumes that an ObjectType match means SmoObject really is a
+                    ' This cast assumes that a NodeType match means SmoObject really is a
                     ' Database. If it is not, the cast throws and the exception is handled like
                     ' any other failure on this node.
                     .PrintDatabase(CType(settings.SmoObject, Microsoft.SqlServer.Management.Smo.Database), node)
@@ -262,7 +262,7 @@ Partial Friend NotInheritable Class MainForm
 
                 With New ServerPrintReport(_formState.printDocument, GetExportOptions(), _formState.IndexBuilder, _formState.TableOfContents)
                     ' Same assumption as the database branch: SmoObject must be a Server when the
-                    ' ObjectType text matches.
+                    ' NodeType text matches.
                     .PrintObjectDetails(CType(settings.SmoObject, Microsoft.SqlServer.Management.Smo.Server), node)
                 End With
 

@@ -688,7 +688,6 @@ Friend Module PrintGlobals
         Friend HighlightColor As String
         Friend AlternateColor As String
         Friend BorderColor As String
-        Friend ForeColor As String
     End Structure
 
     Friend Structure ObjectNames
@@ -878,7 +877,7 @@ Friend Module PrintGlobals
         Friend SmoObject As Object
         Friend Visited As Boolean
         Friend Anchor As C1Anchor
-        Friend IsSelectable As Boolean
+        Friend IsLinked As Boolean
     End Structure
 
     Friend Enum AdjustmentReason As Integer

@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class PrintOptionsForm
     Private WithEvents parentForm As WeakObjectTracker
 
     Private Sub frm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        ' Clearing this WithEvents field detaches the Change handler, so no log entries follow the
+        ' Clearing this WithEvents field detaches the Changed handler, so no log entries follow the
         ' close.
         Me.parentForm = Nothing
     End Sub

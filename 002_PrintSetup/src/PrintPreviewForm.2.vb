@@ -1041,7 +1041,7 @@ Partial Friend Class PrintPreviewForm
         Me.Label07.TabIndex = 2
         Me.Label07.Text = ObjectPrintPreview.DecodeString(273802989, 1)
         Me.LayoutPanel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.LayoutPanel.AutoSize = False
+        Me.LayoutPanel.AutoSize = True
         Me.LayoutPanel.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
         Me.LayoutPanel.ColumnCount = 2
         Me.LayoutPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())

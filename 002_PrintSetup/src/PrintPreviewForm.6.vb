@@ -102,8 +102,8 @@ Partial Friend Class PrintPreviewForm
 
 				Case PrintGlobals.enOptionsTabs.TBMAIN_SCHEMA_OBJECTS
 					My.MyComputer.SetSelectedIndex(GetMainTabs(), ViewPrinter.GetTabPages(GetMainTabs(), 392, 444).IndexOf(LoggingTab), 646, 765)
-					' For combine, the options come from the first child node's tag, not this
-					' node's. combineDetails below uses its own tag.
+					' For TBMAIN_SCHEMA_OBJECTS, the options come from the first child node's tag, not this
+					' node's. TBMAIN_SCHEMA_OBJECT below uses its own tag.
 					tabState = CType(PrintPreviewBuilder2.GetNodeTag(UserPrintReport.GetFirstNode(node, 955, 934), 593, 639), PrintGlobals.OptionsTabState)
 					PopulateListView(CType(tabState.Source, PrintGlobals.SortedListHolder))
 

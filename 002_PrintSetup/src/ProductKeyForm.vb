@@ -138,12 +138,12 @@ Friend Class ProductKeyForm
         chrUser = strEndUser.ToCharArray()
 
         For intName As Integer = 0 To strNames.Length - 1
-            ' A name that stands here as a hidden string's placeholder cannot be decrypted, so it
-            ' names no blocked user.
+            ' A name that cannot be decrypted (a hidden string's placeholder) counts as a blocked
+            ' name: the check answers 0, not valid.
             Try
                 chrName = ObjectAccessors.DecryptString(strNames(intName), bytKey, PrintGlobals.ProductTitle, PrintGlobals.ProductVersion).ToCharArray()
             Catch ex As Exception When TypeOf ex Is FormatException OrElse TypeOf ex Is System.Security.Cryptography.CryptographicException
-                Continue For
+                Return 0
             End Try
 
             If chrName.Length = Len(strEndUser) Then

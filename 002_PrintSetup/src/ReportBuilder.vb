@@ -76,7 +76,7 @@ Friend Class ReportBuilder
         Dim major As Integer
         Dim minor As Integer
 
-        ' Reset so that a code which raises no Refresh event yields 0, not the product code
+        ' Reset so that a code which raises no RefreshRequested event yields 0, not the product code
         ' from an earlier call. m_VersionText is not reset here, so a version text from an
         ' earlier call is still seen below.
         m_ProductCode = 0
@@ -91,12 +91,12 @@ Friend Class ReportBuilder
         ' Only decrypted names whose length equals the code's length are compared, so the
         ' character loop never indexes past either array.
         For i As Integer = 0 To names.Length - 1
-            ' A name that stands here as a hidden string's placeholder cannot be decrypted, so it
-            ' names no blocked user.
+            ' A name that cannot be decrypted (a hidden string's placeholder) counts as a blocked
+            ' name: the check answers 0, not valid.
             Try
                 nameChars = ObjectAccessors.DecryptString(names(i), keyBytes, PrintGlobals.ProductTitle, PrintGlobals.ProductVersion).ToCharArray()
             Catch ex As Exception When TypeOf ex Is FormatException OrElse TypeOf ex Is System.Security.Cryptography.CryptographicException
-                Continue For
+                Return 0
             End Try
             If nameChars.Length = code.Length Then
                 isBlocked = True
@@ -113,7 +113,7 @@ Friend Class ReportBuilder
             Return 0
         End If
 
-        ' Nothing means no ErrorReported event has supplied a version text, which counts as
+        ' Nothing means no ErrorOccurred event has supplied a version text, which counts as
         ' unregistered.
         If m_VersionText Is Nothing Then
             Return 0
@@ -639,7 +639,7 @@ Friend Class ReportBuilder
         Dim errorContext As String = LanguageRegistry.DecodeString(757235933, 4)
         Try
             PrintGlobals.Logger.Record(PrintPreviewBuilder2.DecodeString(1710164120, 0), LanguageRegistry.DecodeString(757235933, 4), LanguageRegistry.DecodeString(757235932, 5))
-            ' Always uses the entry at index 1 of Lines. The width becomes a Unit by appending
+            ' Always uses the entry at index 1 of _dividers. The width becomes a Unit by appending
             ' a unit suffix to its text, and Double.ToString follows the current culture, so
             ' the text can contain a decimal comma.
             lineWidth = PrintGlobals.UserOptions._dividers(1).Line.Width

@@ -87,7 +87,7 @@ Friend NotInheritable Class ReportSettings
     End Sub
 
     ''' <summary>
-    ''' Returns the product code reported through Owner's Refresh event during validation, or 0
+    ''' Returns the product code reported through Owner's RefreshRequested event during validation, or 0
     ''' when no such event is raised. The user name and serial come from
     ''' PrintGlobals.UserOptions.Connection, with the serial passed through ResolveString first.
     ''' </summary>

@@ -100,18 +100,6 @@ Namespace C1.C1Preview
             _owner = owner
         End Sub
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Items.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal index As Integer) As RenderObject
-            Get
-                Return Items(index)
-            End Get
-        End Property
-
         Public Function Add(ByVal item As RenderObject) As Integer
             Items.Add(item)
             item.Attach(_owner, Nothing, _owner.Style)

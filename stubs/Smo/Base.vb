@@ -172,12 +172,6 @@ Namespace Microsoft.SqlServer.Management.Smo
 
         Friend ReadOnly Items As New List(Of [Property])
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Items.Count
-            End Get
-        End Property
-
         Default Public ReadOnly Property Item(index As Integer) As [Property]
             Get
                 Return Items(index)

@@ -29,7 +29,6 @@ Namespace Microsoft.SqlServer.Management.Smo
     Public NotInheritable Class Database
         Inherits NamedSmoObject
 
-        Public Property Parent As Server
         Public Property Owner As String
         Public Property Version As Integer
         Public Property CompatibilityLevel As CompatibilityLevel
@@ -135,10 +134,10 @@ Namespace Microsoft.SqlServer.Management.Smo
 
     Public NotInheritable Class ApplicationRole : Inherits NamedSmoObject : Public Property Parent As Database : End Class
     Public NotInheritable Class SqlAssembly : Inherits NamedSmoObject : Public Property Parent As Database : End Class
-    Public NotInheritable Class FullTextCatalog : Inherits NamedSmoObject : Public Property Parent As Database : End Class
-    Public NotInheritable Class PartitionFunction : Inherits NamedSmoObject : Public Property Parent As Database : End Class
-    Public NotInheritable Class PartitionScheme : Inherits NamedSmoObject : Public Property Parent As Database : End Class
-    Public NotInheritable Class SymmetricKey : Inherits NamedSmoObject : Public Property Parent As Database : End Class
+    Public NotInheritable Class FullTextCatalog : Inherits NamedSmoObject : End Class
+    Public NotInheritable Class PartitionFunction : Inherits NamedSmoObject : End Class
+    Public NotInheritable Class PartitionScheme : Inherits NamedSmoObject : End Class
+    Public NotInheritable Class SymmetricKey : Inherits NamedSmoObject : End Class
 
     Public NotInheritable Class DatabaseDdlTrigger
         Inherits NamedSmoObject
@@ -150,14 +149,12 @@ Namespace Microsoft.SqlServer.Management.Smo
     Public NotInheritable Class ExtendedProperty
         Inherits NamedSmoObject
 
-        Public Property Parent As SqlSmoObject
         Public Property Value As Object
     End Class
 
     Public NotInheritable Class FileGroup
         Inherits NamedSmoObject
 
-        Public Property Parent As Database
         Public Property [ReadOnly] As Boolean
         Public Property IsDefault As Boolean
         Public ReadOnly Property Files As New DataFileCollection
@@ -171,7 +168,7 @@ Namespace Microsoft.SqlServer.Management.Smo
         Public Property GrowthType As FileGrowthType
     End Class
 
-    Public NotInheritable Class DataFile : Inherits DatabaseFile : Public Property Parent As FileGroup : End Class
-    Public NotInheritable Class LogFile : Inherits DatabaseFile : Public Property Parent As Database : End Class
+    Public NotInheritable Class DataFile : Inherits DatabaseFile : End Class
+    Public NotInheritable Class LogFile : Inherits DatabaseFile : End Class
 
 End Namespace

@@ -116,25 +116,22 @@ Namespace Microsoft.SqlServer.Management.Smo
     Public NotInheritable Class DefaultConstraint
         Inherits NamedSmoObject
 
-        Public Property Parent As Column
         Public Property Text As String
     End Class
 
     Public NotInheritable Class Index
         Inherits NamedSmoObject
 
-        Public Property Parent As SqlSmoObject
         Public Property IndexKeyType As IndexKeyType
         Public Property IsClustered As Boolean
         Public ReadOnly Property IndexedColumns As New IndexedColumnCollection
     End Class
 
-    Public NotInheritable Class IndexedColumn : Inherits NamedSmoObject : Public Property Parent As Index : End Class
+    Public NotInheritable Class IndexedColumn : Inherits NamedSmoObject : End Class
 
     Public NotInheritable Class ForeignKey
         Inherits NamedSmoObject
 
-        Public Property Parent As Table
         Public Property ReferencedTable As String
         Public Property ReferencedKey As String
         Public Property IsChecked As Boolean = True
@@ -142,12 +139,11 @@ Namespace Microsoft.SqlServer.Management.Smo
         Public ReadOnly Property Columns As New ForeignKeyColumnCollection
     End Class
 
-    Public NotInheritable Class ForeignKeyColumn : Inherits NamedSmoObject : Public Property Parent As ForeignKey : End Class
+    Public NotInheritable Class ForeignKeyColumn : Inherits NamedSmoObject : End Class
 
     Public NotInheritable Class Check
         Inherits NamedSmoObject
 
-        Public Property Parent As SqlSmoObject
         Public Property Text As String
         Public Property IsEnabled As Boolean
         Public Property IsChecked As Boolean
@@ -158,7 +154,6 @@ Namespace Microsoft.SqlServer.Management.Smo
     Public NotInheritable Class Trigger
         Inherits NamedSmoObject
 
-        Public Property Parent As SqlSmoObject
         Public Property TextHeader As String
         Public Property TextBody As String
         Public Property IsEnabled As Boolean
@@ -205,7 +200,7 @@ Namespace Microsoft.SqlServer.Management.Smo
         Public Property DefaultValue As String = ""
     End Class
 
-    Public NotInheritable Class UserDefinedFunctionParameter : Inherits Parameter : Public Property Parent As UserDefinedFunction : End Class
+    Public NotInheritable Class UserDefinedFunctionParameter : Inherits Parameter : End Class
 
     Public NotInheritable Class UserDefinedDataType
         Inherits ScriptSchemaObjectBase

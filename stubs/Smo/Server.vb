@@ -34,6 +34,7 @@ Namespace Microsoft.SqlServer.Management.Smo
         Public Property Information As New Information
         Public Property Settings As New Settings
         Public Property UserOptions As New UserOptions
+        Friend ReadOnly Property Processes As New List(Of Process)
 
         Friend Overrides Function UrnKeys() As String
             Return "[@Name=" & Quote(Name) & "]"
@@ -43,9 +44,17 @@ Namespace Microsoft.SqlServer.Management.Smo
             Return PermissionsOf(Of ServerPermissionInfo)()
         End Function
 
-        ' The stand-in runs no queries: no processes are listed.
+        ' One row a process of the catalogue, one column an attribute.
         Public Function EnumProcesses() As DataTable
-            Return New DataTable
+            Dim table As New DataTable
+            For Each entry In Processes
+                Dim row = table.Rows.Add()
+                For Each attribute In entry.Extra
+                    If Not table.Columns.Contains(attribute.Name) Then table.Columns.Add(attribute.Name)
+                    row(attribute.Name) = attribute.Value
+                Next
+            Next
+            Return table
         End Function
 
         ' Fields are not fetched ahead: every property is already read from the catalogue.
@@ -116,7 +125,6 @@ Namespace Microsoft.SqlServer.Management.Smo
     Public NotInheritable Class ServerRole
         Inherits NamedSmoObject
 
-        Public Property Parent As Server
         ' The catalogue's comma-separated member names.
         Friend Property Members As String = ""
 
@@ -131,9 +139,12 @@ Namespace Microsoft.SqlServer.Management.Smo
         End Function
     End Class
 
-    Public NotInheritable Class Credential : Inherits NamedSmoObject : Public Property Parent As Server : End Class
-    Public NotInheritable Class LinkedServer : Inherits NamedSmoObject : Public Property Parent As Server : End Class
-    Public NotInheritable Class BackupDevice : Inherits NamedSmoObject : Public Property Parent As Server : End Class
-    Public NotInheritable Class ServerDdlTrigger : Inherits NamedSmoObject : Public Property Parent As Server : End Class
+    ' A process the catalogue lists: its attributes are kept among its Properties.
+    Public NotInheritable Class Process : Inherits SqlSmoObject : End Class
+
+    Public NotInheritable Class Credential : Inherits NamedSmoObject : End Class
+    Public NotInheritable Class LinkedServer : Inherits NamedSmoObject : End Class
+    Public NotInheritable Class BackupDevice : Inherits NamedSmoObject : End Class
+    Public NotInheritable Class ServerDdlTrigger : Inherits NamedSmoObject : End Class
 
 End Namespace

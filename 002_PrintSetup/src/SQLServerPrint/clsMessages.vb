@@ -31,7 +31,7 @@ Namespace Global.SQLServerPrint
         End Sub
 
         ''' <summary>
-        ''' Always looks in the COMMON form's section, whatever form is calling.
+        ''' Always looks in the FORM_COMMON form's section, whatever form is calling.
         ''' </summary>
         Friend Function GetMessage(ByVal sKey As String) As String
             GetMessage = GetMessageText(GetTypeForForm(PrintGlobals.enFORM_IDS.FORM_COMMON), sKey)
