@@ -21,7 +21,7 @@ Friend Module ProgramSupport
         Dim keywords As String = IO.Path.GetDirectoryName(GetType(ReportBuilder).Assembly.Location) & EncodedStrings.LookupString(1149208787, 0)
         If Not IO.File.Exists(keywords) Then IO.File.WriteAllText(keywords, "<root />")
         ' The object-tree layout that a connect loads, beside the entry program (here the test runner) as LoadObjectTree reads it.
-        Dim layout As String = DatabaseReportPrinter.CombinePath(PrintSetup.My.MyProject.Application.Info.DirectoryPath, PrintPreviewBuilder2.DecodeString(1710163827, 1), 0, 0)
+        Dim layout As String = IO.Path.Combine(PrintSetup.My.MyProject.Application.Info.DirectoryPath, PrintPreviewBuilder2.DecodeString(1710163827, 1))
         If Not IO.File.Exists(layout) Then IO.File.WriteAllText(layout, "<root />")
         PrintGlobals.Logger = New TraceLogger()
         PrintGlobals.UserOptions = New ReportSettings()
