@@ -7,6 +7,7 @@ Public Class S1MultiDocument
 #Region " Members "
 
     Private _mergeData As S1RenderSourceCode.CellState
+    Private _printerSettings As New PrinterSettings()
 
 #End Region
 
@@ -125,14 +126,12 @@ Public Class S1MultiDocument
     <System.ComponentModel.Description("Get/set the name of the current printer.")> _
 	Public Property Printer() As String
 		Get
-			' A new PrinterSettings starts on the system default printer, so this returns the
-			' default printer's name.
-			Dim prs As New PrinterSettings()
-			Return prs.PrinterName
+			' The stored settings start on the system default printer, so this returns the
+			' default printer's name until another printer is set.
+			Return Me._printerSettings.PrinterName
 		End Get
 		Set(ByVal value As String)
-			Dim prs As New PrinterSettings()
-			prs.PrinterName = value
+			Me._printerSettings.PrinterName = value
 		End Set
 	End Property
 
