@@ -53,6 +53,14 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
+    Public Sub StylesTakeTheColoursOfTheirFonts()
+        Dim fonts As New clsFonts()
+        fonts.Items.Add("TOKEN_Comment", 5, "Comment", "Arial", 10, "Red", "", False, False, False, False, True, False)
+        Dim doc As New S1PrintDocument(fonts, False)
+        Assert.Equal(System.Drawing.Color.Red.ToArgb(), doc.getStyle(enFonts.TOKEN_Comment).TextColor.ToArgb())
+    End Sub
+
+    <Fact>
     Public Sub OnlyAnInsertedDocumentGivesItsOrientation()
         Dim multi As New S1MultiDocument()
         multi.AddDocument(New S1PrintDocument() With {.Landscape = True}, False)

@@ -89,6 +89,7 @@ Public Class S1PrintDocument
     Private Sub AddEmptyPageAtStart()
         Dim roEmpty As New RenderEmpty
         roEmpty.Name = ""
+        roEmpty.BreakAfter = BreakEnum.Page
         ' make a new page
         Me.Body.Children.Insert(0, New RenderEmpty)
         Me.Body.Children.Insert(0, roEmpty)
@@ -491,10 +492,10 @@ Public Class S1PrintDocument
                 pobj_Style = CType(Me.classProperties.col_Styles(pstr_Style), C1.C1Preview.Style)
             Else
                 Me.AddStyle(objFontItem, ColorMode)
-                ' This relies on AddStyle storing the style under this same key. If the key is
-                ' missing, the Collection indexer throws, the catch reports it, and Nothing is
-                ' returned.
-                pobj_Style = CType(Me.classProperties.col_Styles(pstr_Style), C1.C1Preview.Style)
+                ' This relies on AddStyle storing the style in styleItems under the item's FontFor
+                ' key. If the key is missing, the Collection indexer throws, the catch reports it,
+                ' and Nothing is returned.
+                pobj_Style = CType(Me.styleItems(objFontItem.FontFor), C1.C1Preview.Style)
             End If
             '
         Catch Exp As Exception
@@ -594,6 +595,8 @@ Public Class S1PrintDocument
                     Else
                         .BackColor = Me.TranslateColor(oFontItem.Background)
                     End If
+                    ' Set Text Color
+                    .TextColor = Me.TranslateColor(oFontItem.Foreground)
                     ' Some Render Styles override.
                     Select Case objFonts.ColorUsing
                         Case enColorUsing.PRINTER_FONTS_AND_COLORS
