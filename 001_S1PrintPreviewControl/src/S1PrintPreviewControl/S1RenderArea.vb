@@ -208,6 +208,7 @@ Public Class S1RenderArea
     Public Sub RenderLine(ByVal color As Color, ByVal Thickness As Unit, ByVal PaddingTop As Unit, ByVal PaddingBottom As Unit)
         Dim rt As New RenderTable()
         With rt
+            .Style.Borders.Top = New LineDef(Thickness, color)
             .Style.Padding.Top = PaddingTop
             .Style.Padding.Bottom = PaddingBottom
         End With
