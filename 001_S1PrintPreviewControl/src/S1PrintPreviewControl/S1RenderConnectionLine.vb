@@ -39,16 +39,18 @@ Namespace S1PrintPreviewControl
 			Else
 				c = PreviewHelpers.TraceLogger.ColorFromName(t2, 12, 74)
 			End If
-			Dim regular As New Font("", 8.0F)
+			Using regular As New Font("", 8.0F)
 			PreviewHelpers.PreviewHelpers2.DrawText(g, "", regular, clsFontItem.ႤႠ(732, 732), New PointF(0.0F, 0.0F), 785, 856)
 			' Corner radius is half the font height, e.g. height 16 gives radius 8.
 			Dim filletDiam As Single = S1RenderDivider.GetFontHeight(regular, g, 669, 697) / 2.0F
 			Dim bRect As Rectangle = New Rectangle(CInt(Fix(clsFontItem.ႰႥ(CSng(clsFontItem.ႤႼ(drawBoundsPx, 136, 182) - filletDiam), 757, 711))), drawBoundsPx.Top, CInt(filletDiam), drawBoundsPx.Height)
-			Dim p As New Pen(c, CSng(w))
+			Using p As New Pen(c, CSng(w))
 			' The arc box is twice the radius, so each quarter arc spans exactly one radius.
 			g.DrawArc(p, bRect.Left, bRect.Top, bRect.Width * 2, bRect.Width * 2, -90, -90)
 			g.DrawLine(p, bRect.Left, bRect.Top + bRect.Width, bRect.Left, bRect.Bottom - bRect.Width)
 			g.DrawArc(p, bRect.Left, bRect.Bottom - bRect.Width * 2, bRect.Width * 2, bRect.Width * 2, -180, -90)
+			End Using
+			End Using
 		End Sub
 
 		<StructLayout(LayoutKind.Auto)>
