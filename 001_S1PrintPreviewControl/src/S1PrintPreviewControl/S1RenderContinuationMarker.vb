@@ -80,6 +80,8 @@ Public Class S1RenderContinuationMarker
 
         pen.Dispose()
         path.Dispose()
+        brush.Dispose()
+        font.Dispose()
     End Sub
 End Class
 End Namespace
