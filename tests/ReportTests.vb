@@ -100,6 +100,8 @@ Public Class ReportTests
     Public Sub KeysAreListedOnlyForTablesThatHaveThem()
         Dim server As Server = SampleServer()
         Assert.Contains("PK_Customers" & vbTab & "CustomerId", TableReport(server.Databases("Sales").Tables("Customers")))
+        ' Each index on the row straight after the one before it.
+        Assert.Matches("PK_Customers\tCustomerId\t[^\n]*\nIX_Customers_Name\t", TableReport(server.Databases("Sales").Tables("Customers")))
         Dim text As String = TableReport(server.Databases("Inventory").Tables("StockMoves"))
         Assert.Contains("MovedOn" & vbTab & "datetime", text)
         Assert.DoesNotContain("PK_", text)

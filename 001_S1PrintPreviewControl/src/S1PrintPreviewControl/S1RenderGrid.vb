@@ -103,7 +103,7 @@ Public Class S1RenderGrid
         Next
         ' The parts fill consecutive cells of the current row, starting at CurrentColumnIndex and
         ' advancing once per part. With no arguments, one empty cell is still written.
-        aParts = sRecord.Split("|"c)
+        aParts = sRecord.Split(m_sColSep)
         For I = 0 To aParts.Length - 1
             rt = New RenderText(aParts(I), TextStyle)
             ' Only the padding on the side the cell is aligned to is changed. Centered or
@@ -170,7 +170,7 @@ Public Class S1RenderGrid
             If sFormats = "" Then
                 sFormats = sFormatString
             Else
-                sFormats = sFormats & "" & sFormatString
+                sFormats = sFormats & m_sColSep & sFormatString
             End If
         Next
         ColumnFormats(sFormats)
@@ -300,7 +300,7 @@ Public Class S1RenderGrid
             Else
                 If Me.Cells(0, I).CellStyle.TextAlignHorz = AlignHorzEnum.Left Then
                     rt.Style.Padding.Left = ""
-                ElseIf Me.Cells(0, I).Style.TextAlignHorz = AlignHorzEnum.Right Then
+                ElseIf Me.Cells(0, I).CellStyle.TextAlignHorz = AlignHorzEnum.Right Then
                     rt.Style.Padding.Right = ""
                 End If
             End If
@@ -345,8 +345,8 @@ Public Class S1RenderGrid
         ' New rows are added after every existing row, including the heading row.
         iFirstRow = Me.Rows.Count
         For iRow = iFirstRow To iFirstRow + sRows.Length - 1
-            sParts = Data.Split("|"c)
-            For iCol = CurrentColumnIndex To sParts.Length - 1
+            sParts = sRows(iRow - iFirstRow).Split(m_sColSep)
+            For iCol = If(iRow = iFirstRow, CurrentColumnIndex, 0) To sParts.Length - 1
                 rt = New RenderText(sParts(iCol), TextStyle)
                 If Cells(iRow, iCol).CellStyle.TextAlignHorz = AlignHorzEnum.Left Then
                     rt.Style.Padding.Left = ""
@@ -365,10 +365,10 @@ Public Class S1RenderGrid
     ''' </summary>
     Public Sub InsertRow()
         Dim lLastRow As Integer
-        lLastRow = Me.Rows.Count - 1
+        lLastRow = Me.Rows.Count
         Rows.Insert(lLastRow, 1)
         Rows(lLastRow).SplitBehavior = SplitBehaviorEnum.SplitIfLarge
-        m_CurrentRow = Me.Rows.Count
+        m_CurrentRow = lLastRow
         m_CurrentColumn = 0
     End Sub
 
