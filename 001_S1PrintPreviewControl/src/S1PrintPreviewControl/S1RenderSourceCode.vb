@@ -278,7 +278,7 @@ Public Class S1RenderSourceCode
         Me.MergeTextColumns()
         ' MergeTextColumns has just pointed mTextCell at this row. Assigning before that call
         ' would overwrite the previous line's text cell.
-        mTextCell.RenderObject = mLineContent
+        mTextCell.RenderObject = text
         ' The document's roLineNumber is left referring to the text of the line just added.
         mPrintDocument.roLineNumber = mTextCell.RenderObject
 
