@@ -70,7 +70,7 @@ Public Class clsFontItems
     ''' <param name="Font">Checks for Font Item object by object instance.</param>
     ''' <returns>Boolean value showing whether the Font is in the collection or not.</returns>
     Public Function Contains(ByVal Font As clsFontItem) As Boolean
-        Contains = Dictionary.Contains([Enum].GetName(GetType(enFonts), Font.FontFor).ToUpper(BasPrintPreviewMain.Culture))
+        Contains = Dictionary.Contains(Font.FontFor.ToUpper(BasPrintPreviewMain.Culture))
     End Function
 
     ''' <summary>
