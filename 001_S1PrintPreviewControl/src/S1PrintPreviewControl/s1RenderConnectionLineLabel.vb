@@ -24,7 +24,7 @@ Public Class s1RenderConnectionLineLabel
 
         While indexInFragment <= indexInRenderTable
             Dim tableFragment As RenderTableFragment = CType(renderTable.Fragments(indexInFragment), RenderTableFragment)
-            endRow += tableFragment.StartRowIndex - tableFragment.EndRowIndex
+            endRow += tableFragment.EndRowIndex - tableFragment.StartRowIndex
             ' Header rows are subtracted for every fragment after the first.
             If indexInFragment > 0 Then
                 endRow -= tableFragment.HeaderRows
@@ -93,8 +93,7 @@ Public Class s1RenderConnectionLineLabel
 
         ' Keeps 16 px clear at the right, and the far alignment puts the glyph against that gap.
         drawBoundsPx.Width = drawBoundsPx.Width - 16
-        Dim col As Integer = TableCell.Col - 1
-        Dim text As String = txt.Substring(col, 1)
+        Dim text As String = txt
 
         Dim drawFont As Font = Style.Font
         Dim textColor As Color = Style.TextColor
