@@ -337,9 +337,9 @@ Partial Friend NotInheritable Class MainForm
                     ExportOptions = Nothing
                 End If
 
-                ' Only Print closes the view form here. Export already disposed it, and
+                ' Print and export close the view form here if it is still open, and
                 ' preview must keep it open.
-                If outputType = PrintGlobals.enOutputType.Print Then
+                If outputType = PrintGlobals.enOutputType.Print Or outputType = PrintGlobals.enOutputType.EXPORT Then
                     If GetViewOptions() IsNot Nothing Then
                         GetViewOptions().Close()
                         GetViewOptions().Dispose()
