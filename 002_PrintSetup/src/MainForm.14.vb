@@ -134,9 +134,11 @@ Partial Friend Class MainForm
 
                 ' Only the first root node and its descendants are written; an empty tree makes
                 ' Nodes(0) throw, and the error is logged below.
-                PrintNodes(GetTreeView().Nodes(0), fileNumber)
-
-                FileClose(fileNumber)
+                Try
+                    PrintNodes(GetTreeView().Nodes(0), fileNumber)
+                Finally
+                    FileClose(fileNumber)
+                End Try
             End If
 
         Catch ex As Exception
