@@ -77,8 +77,9 @@ Partial Friend NotInheritable Class MainForm
     End Sub
 
     Private Sub ShowAboutBox()
-        Dim aboutForm As New MainForm2()
-        ReportPreviewBuilder.ShowDialogResult(aboutForm, 801, 832)
+        Using aboutForm As New MainForm2()
+            ReportPreviewBuilder.ShowDialogResult(aboutForm, 801, 832)
+        End Using
     End Sub
 
     Private Sub ConnectToServer()
