@@ -19,6 +19,7 @@ Partial Friend NotInheritable Class MainForm
         Dim propertiesNode As TreeNode
         Dim tree As TreeView
         Dim smoServer As Server
+        Dim treeUpdating As Boolean = False
 
         Try
             anchor = New PrintGlobals.AnchorSettings
@@ -53,6 +54,7 @@ Partial Friend NotInheritable Class MainForm
                     ' Paired with EndUpdate after the loop, so the tree does not repaint while
                     ' nodes are added.
                     TraceLogger.BeginTreeUpdate(tree, 632, 592)
+                    treeUpdating = True
                     tree = Nothing
 
                     serverNode = RolePrinter.AddTreeNode(PrintPreviewBuilder3.GetNodes(GetTreeView(), 562, 616), ApplicationRolePrinter.GetServerName(PrintGlobals.CurrentServer, 980, 932), ApplicationRolePrinter.GetServerName(PrintGlobals.CurrentServer, 147, 227), 12, 12, 898, 921)
@@ -121,6 +123,7 @@ Partial Friend NotInheritable Class MainForm
                     serverNode.FirstNode.Expand()
 
                     GetTreeView().EndUpdate()
+                    treeUpdating = False
                 End If
             End If
 
@@ -146,6 +149,9 @@ Partial Friend NotInheritable Class MainForm
         Finally
             ' The cursor is reset on every path, including after an error.
             Me.Cursor = Cursors.Default
+            If treeUpdating Then
+                GetTreeView().EndUpdate()
+            End If
         End Try
 
     End Sub
