@@ -441,6 +441,7 @@ Friend Module PrintGlobals
 
             Return strText
         Catch ex As Exception
+            LogError(ex, Nothing)
         End Try
 
         Return strDefault
