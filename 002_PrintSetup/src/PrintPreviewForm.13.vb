@@ -288,10 +288,10 @@ Partial Friend NotInheritable Class PrintPreviewForm
             previewControl = Nothing
             Me.Cursor = Cursors.Default
         Catch ex As Exception
-            ' A failure anywhere in the build ends here with only the cursor restored.
-            ' Whatever was built up to that point stays in _controls, and no error reaches the
-            ' caller.
+            ' A failure anywhere in the build ends here with the cursor restored.
+            ' Whatever was built up to that point stays in _controls, and the error is logged.
             Me.Cursor = Cursors.Default
+            PrintGlobals.LogError(ex, Nothing)
         End Try
     End Sub
 
