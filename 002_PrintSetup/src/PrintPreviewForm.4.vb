@@ -133,10 +133,13 @@ Partial Friend NotInheritable Class PrintPreviewForm
                 Next
             End If
 
-            ' Paper sizes are reloaded only when the combo holds more than one printer.
+            ' Paper sizes are reloaded only when the combo holds at least one printer.
             ' Clearing first keeps repeated loads from stacking entries.
-            If ProfileCombo.Items.Count > 1 Then
+            If ProfileCombo.Items.Count > 0 Then
                 ThemeCombo.Items.Clear()
+                If ProfileCombo.SelectedItem IsNot Nothing Then
+                    document.PrinterSettings.PrinterName = CStr(ProfileCombo.SelectedItem)
+                End If
                 paperSizes = document.PrinterSettings.PaperSizes
 
                 count = paperSizes.Count
