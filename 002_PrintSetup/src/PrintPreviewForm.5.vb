@@ -242,6 +242,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
             For intLoop = 0 To oFonts.Families.Length - 1
                 GetComboBox20().Items.Add(oFonts.Families(intLoop).Name)
             Next
+            oFonts.Dispose()
 
             '-->Custom fonts
             customFonts = New SortedList()
