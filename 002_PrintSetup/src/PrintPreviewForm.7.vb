@@ -7,11 +7,6 @@ Partial Friend NotInheritable Class PrintPreviewForm
 
         If (IsA4) Then
             ' Limits of 5 inches here and 12.7 cm below are the same length in each unit.
-            GetPortUpDown().Maximum = 5D
-            GetRetryUpDown().Maximum = 5D
-            GetIntervalUpDown().Maximum = 5D
-            GetDelayUpDown().Maximum = 5D
-
             Try
                 ' Value * 0.394 turns centimetres into inches, e.g. 2.5 cm becomes 0.985 in. A
                 ' result outside Minimum..Maximum throws, and the field falls back to Minimum.
@@ -34,6 +29,10 @@ Partial Friend NotInheritable Class PrintPreviewForm
             Catch ex As Exception
                 GetDelayUpDown().Value = GetDelayUpDown().Minimum
             End Try
+            GetPortUpDown().Maximum = 5D
+            GetRetryUpDown().Maximum = 5D
+            GetIntervalUpDown().Maximum = 5D
+            GetDelayUpDown().Maximum = 5D
         Else
             ' Any unit other than the two handled leaves limits and values unchanged before
             ' saving.
@@ -103,6 +102,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 
     Private Sub ApplyFontChoice(ByVal fontName As String, Optional ByVal applyNow As Boolean = True)
         Dim S = "Format"
+        Dim started As Boolean = False
 
         Try
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149209004, 1), "opening...", LanguageRegistry.DecodeString(757235921, 8))
@@ -115,6 +115,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
             ' is set, the method does nothing.
             If (_controls.IsPreviewMode = False) Then
                 _controls.IsPreviewMode = True
+                started = True
 
                 fontItem = ObjectDetailsPrinter.GetFontItem(RolePrintPreview.GetCustomFontItems(PrintGlobals.UserOptions.Fonts, 72, 30), fontName, 238, 172)
 
@@ -195,6 +196,9 @@ Partial Friend NotInheritable Class PrintPreviewForm
         Catch ex As Exception
             ' S names the step for the error log.
             PrintGlobals.LogError(ex, S)
+            If (started) Then
+                _controls.IsPreviewMode = False
+            End If
 
         End Try
     End Sub
