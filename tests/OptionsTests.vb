@@ -31,10 +31,11 @@ Public Class OptionsTests
     Public Sub OptionsDialogOpensWithTheOptionsShowsItsSampleAndWritesBack()
         StartProgram()
         Dim options As ReportSettings = PrintGlobals.UserOptions
-        ' What the settings' load gives and the start fixture leaves out: the dividers, the scale, one
-        ' id a font, and each object kind's shown name (the section attribute the dialog's tree shows).
+        ' What the settings' load gives and the start fixture leaves out: the dividers, the scale (at
+        ' its largest), one id a font, and each object kind's shown name (the section attribute the
+        ' dialog's tree shows).
         If options._dividers Is Nothing Then options._dividers = New PrintGlobals.DividerSettings(15) {}
-        If options.Scale.Value = 0 Then options.Scale.Value = 1
+        options.Scale.Value = 100
         Dim id As Integer
         For Each font As DictionaryEntry In options.Fonts.Items
             DirectCast(font.Value, S1PrintPreviewControl.clsFontItem).ID = id : id += 1

@@ -84,10 +84,13 @@ Partial Friend NotInheritable Class PrintPreviewForm
                 End With
                 ShowDivider(PrintGlobals.enDividers.OBJECTS)
                 CheckBox47.Checked = .Scale.Enabled
-                ' Adds 0.0001 to the stored scale, so a scale of 75 gives 75.0001. A stored
+                ' Adds 0.0001 to a stored scale below the maximum, capped at the maximum, so a
+                ' scale of 75 gives 75.0001 and a scale of 100 stays 100. A stored
                 ' scale outside 1..100 raises an exception, which Catch logs, so the controls
                 ' set after this line keep their current values.
-                GetNumericUpDown46().Value = CDec(Decimal.Parse(CStr(.Scale.Value)) + 0.0001)
+                Dim scaleValue As Decimal = Decimal.Parse(CStr(.Scale.Value))
+                If scaleValue < GetNumericUpDown46().Maximum Then scaleValue = Math.Min(CDec(scaleValue + 0.0001), GetNumericUpDown46().Maximum)
+                GetNumericUpDown46().Value = scaleValue
                 ' The scale box is editable only while its check box is ticked.
                 GetNumericUpDown46().Enabled = CheckBox47.Checked
                 CheckBox48.Checked = .Margins.ShowGrid
