@@ -180,11 +180,12 @@ Friend NotInheritable Class SchemaPrintReport
                     Next
 
                     ' The grid is added only after every row is built. An exception inside the
-                    ' loop is swallowed by the inner Catch, and then nothing of the
+                    ' loop is logged by the inner Catch, and then nothing of the
                     ' owned-object list appears.
                     renderState.RenderArea.Children.Add(grid)
                 End If
             Catch ex As Exception
+                PrintGlobals.LogError(ex, routineName)
             End Try
 
             ' This runs after the inner Try whether or not it failed, but the early return
