@@ -542,9 +542,7 @@ Friend NotInheritable Class ServerPrintReport
                         sValue = LanguageRegistry.ToText(PrintPreviewPane.GetPropertyValue(oProperty, 11, 124), 805, 812)
                     End If
 
-                    ' The value cell converts the property value directly, and does not use
-                    ' sValue.
-                    oCell = .AppendCellText(New String() {PrintGlobals.EscapeHtml(ControlHelpers.GetPropertyName(oProperty, 414, 471)), LanguageRegistry.ToText(PrintPreviewPane.GetPropertyValue(oProperty, 353, 278), 132, 141)})
+                    oCell = .AppendCellText(New String() {PrintGlobals.EscapeHtml(ControlHelpers.GetPropertyName(oProperty, 414, 471)), sValue})
                     Me.RegisterRenderObject(PrintGlobals.EscapeHtml(oProperty.Name), oCell)
                     .InsertRow()
                 Next
@@ -601,7 +599,7 @@ Friend NotInheritable Class ServerPrintReport
                         sValue = LanguageRegistry.ToText(PrintPreviewPane.GetPropertyValue(oProperty, 771, 884), 102, 111)
                     End If
 
-                    oCell = .AppendCellText(New String() {PrintGlobals.EscapeHtml(ControlHelpers.GetPropertyName(oProperty, 857, 784)), LanguageRegistry.ToText(PrintPreviewPane.GetPropertyValue(oProperty, 694, 705), 621, 612)})
+                    oCell = .AppendCellText(New String() {PrintGlobals.EscapeHtml(ControlHelpers.GetPropertyName(oProperty, 857, 784)), sValue})
                     Me.RegisterRenderObject(PrintGlobals.EscapeHtml(oProperty.Name), oCell)
                     .InsertRow()
                 Next
