@@ -37,9 +37,9 @@ Friend NotInheritable Class ApplicationRolePrinter
             nodeText = LanguageRegistry.DecodeString(757235933, 4)
             objectText = LanguageRegistry.DecodeString(757235931, 2)
 
-            ' PrintGlobals.IsConnected is checked again before each later section; once it is
+            ' PrintGlobals.IsOutputCancelled is checked again before each later section; once it is
             ' True, nothing further is added for this role.
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -50,7 +50,7 @@ Friend NotInheritable Class ApplicationRolePrinter
             PrintGlobals.CurrentDatabase = role.Parent
             PrintGlobals.CurrentObject = role
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -59,7 +59,7 @@ Friend NotInheritable Class ApplicationRolePrinter
 
             Me.RenderTreeNode(roleNode, role, True, nodeText)
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -73,22 +73,22 @@ Friend NotInheritable Class ApplicationRolePrinter
                     ' extended-property section; any error reading the properties is swallowed
                     ' so the later sections still print.
                     If role.ExtendedProperties.Count = 1 And role.ExtendedProperties(0).Name = ObjectPrintPreview.DecodeResourceString(676699346, 8) Then
-                    ElseIf details.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsConnected Then
+                    ElseIf details.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsOutputCancelled Then
                         Me.RenderExtendedProperties(role)
                     End If
                 End If
             Catch ex As Exception
             End Try
 
-            If details.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintDependencies) And Not PrintGlobals.IsConnected Then
+            If details.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintDependencies) And Not PrintGlobals.IsOutputCancelled Then
                 Me.RenderDependencies(role)
             End If
 
-            If details.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintSecurables) And Not PrintGlobals.IsConnected Then
+            If details.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintSecurables) And Not PrintGlobals.IsOutputCancelled Then
                 Me.RenderPermissionList(role.EnumObjectPermissions())
             End If
 
-            If details.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintOwnedSchemas) And Not PrintGlobals.IsConnected Then
+            If details.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintOwnedSchemas) And Not PrintGlobals.IsOutputCancelled Then
                 PrintOwnedSchemas(role)
             End If
 
@@ -124,7 +124,7 @@ Friend NotInheritable Class ApplicationRolePrinter
 
             ownedSchemas = New Collection
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 

@@ -81,14 +81,14 @@ Friend NotInheritable Class DatabaseReportPrinter
             PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS
             settings = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(db, 783, 833))
 
-            ' CurrentDatabase and CurrentObject are set before the IsConnected check, so they
+            ' CurrentDatabase and CurrentObject are set before the IsOutputCancelled check, so they
             ' point to this database even when nothing is rendered.
             PrintGlobals.CurrentDatabase = db
             PrintGlobals.CurrentObject = db
 
-            ' While PrintGlobals.IsConnected is True, nothing is rendered. Each section method
+            ' While PrintGlobals.IsOutputCancelled is True, nothing is rendered. Each section method
             ' repeats the same check except PrintDatabasePermissions.
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -163,7 +163,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
             selectedProperties = New SortedList
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -258,7 +258,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
             selectedProperties = New SortedList
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -376,7 +376,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
             selectedProperties = New SortedList
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -710,7 +710,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
         ' Groups entries by grantee and prints one block per grantee in the list's key order.
         ' An empty array prints the header text and no grid. Unlike the other sections, this
-        ' method has no IsConnected check.
+        ' method has no IsOutputCancelled check.
         Dim granteeList As SortedList
         Dim index As Integer
         Dim granteePermission As DatabasePermissionInfo
@@ -785,7 +785,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
         ' Reads properties from the database's options object, not from the database itself,
         ' filtered by the fixed list below. This method is Friend, so it can be called apart
-        ' from PrintDatabase, and it does its own IsConnected check.
+        ' from PrintDatabase, and it does its own IsOutputCancelled check.
         Dim index As Integer
         Dim grid As S1PrintPreviewControl.S1RenderGrid
         Dim prop As [Property]
@@ -801,7 +801,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
             selectedProperties = New SortedList
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -904,7 +904,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
             selectedProperties = New SortedList
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -958,7 +958,7 @@ Friend NotInheritable Class DatabaseReportPrinter
 
             selectedProperties = New SortedList
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The progress and output window of a running preview, print or export. Cancel raises
-''' Cancelled, which MainForm.SetLoaded handles by setting the abort flag that every report
+''' Cancelled, which MainForm.CancelOutput handles by setting the abort flag that every report
 ''' builder reads.
 ''' </summary>
 Partial Friend NotInheritable Class ExportOptions

@@ -62,7 +62,7 @@ Partial Friend NotInheritable Class MainForm
 
                 ' When this flag is set, the job stops here. Exit Sub inside the Try still
                 ' runs the Finally block, which clears the flag and resets the operation.
-                If PrintGlobals.IsConnected Then
+                If PrintGlobals.IsOutputCancelled Then
 
                     PrintGlobals.CurrentOperation = PrintGlobals.enOperations.NO_OPERATION
                     PrintGlobals.Logger.WriteLog(LanguageRegistry.DecodeString(757240433, 7))
@@ -139,7 +139,7 @@ Partial Friend NotInheritable Class MainForm
                 End If
 
                 ' Cleared before building so the guard above does not stop the next job.
-                PrintGlobals.IsConnected = False
+                PrintGlobals.IsOutputCancelled = False
                 PrintGlobals.PageCount = 1
                 ViewOptions = New PrintPreviewForm2()
                 ExportOptions = New ExportOptions()
@@ -349,7 +349,7 @@ Partial Friend NotInheritable Class MainForm
 
                 System.Windows.Forms.Cursor.Current = Cursors.Default
                 ' Reset so that the next call passes the guards at the start of the job.
-                PrintGlobals.IsConnected = False
+                PrintGlobals.IsOutputCancelled = False
                 PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_NOTHING
                 PrintGlobals.CurrentOperation = PrintGlobals.enOperations.NO_OPERATION
 

@@ -101,7 +101,7 @@ Partial Class MainForm
                     Call ScriptTreeNodes(node, counter)
                 End If
 
-                If PrintGlobals.IsConnected Then
+                If PrintGlobals.IsOutputCancelled Then
                     Exit For
                 End If
             Next

@@ -111,8 +111,8 @@ Partial Friend NotInheritable Class MainForm
 	End Sub
 	
 	
-	Private Sub SetLoaded(ByVal loaded As Boolean) Handles ExportOptions.Cancelled
-		PrintGlobals.IsConnected = True
+	Private Sub CancelOutput(ByVal cancel As Boolean) Handles ExportOptions.Cancelled
+		PrintGlobals.IsOutputCancelled = True
 	End Sub
 	
 	Private Sub ApplyOptions()

@@ -63,7 +63,7 @@ Friend NotInheritable Class ObjectDetailsPrintForm
             objectType = LanguageRegistry.DecodeString(757235928, 1)
             objectTypes = LanguageRegistry.DecodeString(757235935, 6)
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -78,9 +78,9 @@ Friend NotInheritable Class ObjectDetailsPrintForm
 
             PrintGlobals.CurrentObject = userFunction
 
-            ' IsConnected is checked again between stages, so the work stops at the next check
+            ' IsOutputCancelled is checked again between stages, so the work stops at the next check
             ' once it turns True.
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -91,7 +91,7 @@ Friend NotInheritable Class ObjectDetailsPrintForm
 
             Me.RenderTreeNode(node, userFunction, True, objectType)
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -106,7 +106,7 @@ Friend NotInheritable Class ObjectDetailsPrintForm
                     ' With Option Compare Text this name test ignores case; a lone property with
                     ' this name is not printed.
                     If Not (userFunction.ExtendedProperties.Count = 1 And userFunction.ExtendedProperties(0).Name = ObjectPrintPreview.DecodeResourceString(676699355, 1)) Then
-                        If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsConnected Then
+                        If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsOutputCancelled Then
                             Me.RenderExtendedProperties(userFunction)
                         End If
                     End If
@@ -124,11 +124,11 @@ Friend NotInheritable Class ObjectDetailsPrintForm
             If userFunction.IsSystemObject Then
                 Me.PrintFunctionParameters(userFunction)
             Else
-                If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintPermissions) And Not PrintGlobals.IsConnected Then
+                If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintPermissions) And Not PrintGlobals.IsOutputCancelled Then
                     Me.RenderPermissionList(userFunction.EnumObjectPermissions())
                 End If
 
-                If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintDependencies) And Not PrintGlobals.IsConnected Then
+                If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintDependencies) And Not PrintGlobals.IsOutputCancelled Then
                     Me.RenderDependencies(userFunction)
                 End If
             End If
@@ -175,7 +175,7 @@ Friend NotInheritable Class ObjectDetailsPrintForm
 
             caption = LanguageRegistry.DecodeString(757235921, 8)
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -253,7 +253,7 @@ Friend NotInheritable Class ObjectDetailsPrintForm
             objectType = LanguageRegistry.DecodeString(757235930, 3)
             caption = LanguageRegistry.DecodeString(757235921, 8)
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 

@@ -39,9 +39,9 @@ Friend NotInheritable Class ObjectDetailsPrinter
             File = New ArrayList
             TempFileName = LanguageRegistry.DecodeString(757235929, 0)
 
-            ' Nothing is rendered while IsConnected is set; the sub returns before the page
+            ' Nothing is rendered while IsOutputCancelled is set; the sub returns before the page
             ' setup or any global state changes.
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Exit Sub
             End If
 
@@ -58,8 +58,8 @@ Friend NotInheritable Class ObjectDetailsPrinter
             Me.RenderTreeNode(Node, Trigger, True, TempFileName)
 
             ' VB And evaluates both operands. The script prints only when the option is on and
-            ' IsConnected is false.
-            If ThisDetailLevel.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintScript) And Not PrintGlobals.IsConnected Then
+            ' IsOutputCancelled is false.
+            If ThisDetailLevel.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintScript) And Not PrintGlobals.IsOutputCancelled Then
 
                 ' The comparison ignores case (third argument True). When the property text
                 ' matches the decoded value, no script is printed.
@@ -81,7 +81,7 @@ Friend NotInheritable Class ObjectDetailsPrinter
                 Call Me.RenderProperties(Trigger)
             End If
 
-            If ThisDetailLevel.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsConnected Then
+            If ThisDetailLevel.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsOutputCancelled Then
 
                 If ObjectAccessors.GetCollectionCount(LanguageRegistry.GetExtendedProperties(Trigger, 83, 122), 421, 472) > 0 Then
 
@@ -122,7 +122,7 @@ Friend NotInheritable Class ObjectDetailsPrinter
             FirstText = LanguageRegistry.DecodeString(757235921, 8)
             SecondText = LanguageRegistry.DecodeString(757235933, 4)
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Exit Sub
             End If
 

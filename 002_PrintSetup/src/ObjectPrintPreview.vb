@@ -53,9 +53,9 @@ Friend NotInheritable Class ObjectPrintPreview
 			strScript = LanguageRegistry.DecodeString(757235928, 1)
 			save_mvarstrExtendedPropertiesHeader = LanguageRegistry.DecodeString(757235929, 0)
 
-			' IsConnected is read again before each stage, and a True value ends the run with
+			' IsOutputCancelled is read again before each stage, and a True value ends the run with
 			' no further output.
-			blnContinue = PrintGlobals.IsConnected
+			blnContinue = PrintGlobals.IsOutputCancelled
 			If blnContinue Then
 				Exit Sub
 			End If
@@ -66,7 +66,7 @@ Friend NotInheritable Class ObjectPrintPreview
 			PrintGlobals.CurrentDatabase = TocBuilder.GetParentDatabase(objObjectToPrint, 868, 808)
 			PrintGlobals.CurrentObject = objObjectToPrint
 
-			blnContinue = PrintGlobals.IsConnected
+			blnContinue = PrintGlobals.IsOutputCancelled
 			If blnContinue Then
 				Exit Sub
 			End If
@@ -77,7 +77,7 @@ Friend NotInheritable Class ObjectPrintPreview
 
 			Call Me.RenderTreeNode(tnObjectTree, objObjectToPrint, True, strScript)
 
-			blnContinue = PrintGlobals.IsConnected
+			blnContinue = PrintGlobals.IsOutputCancelled
 			If blnContinue Then
 				Exit Sub
 			End If
@@ -100,7 +100,7 @@ Friend NotInheritable Class ObjectPrintPreview
 					blnPrint = ObjectAccessors.GetCollectionCount(TablePrintReport.GetExtendedProperties(objObjectToPrint, 664, 705), 221, 160) = 1 And _
 						PrintPreviewBuilder2.CompareStrings(UtilityModule.GetObjectName(ViewPrinter.GetExtendedProperty(TablePrintReport.GetExtendedProperties(objObjectToPrint, 519, 606), 0, 863, 814), 293, 349), "", True, 1007, 980) = 0
 					If Not blnPrint Then
-						blnPrint = ObjDescription.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsConnected
+						blnPrint = ObjDescription.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsOutputCancelled
 						If blnPrint Then
 							Call Me.RenderExtendedProperties(objObjectToPrint)
 						End If
@@ -109,7 +109,7 @@ Friend NotInheritable Class ObjectPrintPreview
 			Catch ex As Exception
 			End Try
 
-			blnPrint = ObjDescription.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintScript) And Not PrintGlobals.IsConnected
+			blnPrint = ObjDescription.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintScript) And Not PrintGlobals.IsOutputCancelled
 			If blnPrint Then
 				' When this named property's text matches the compared string, a message box
 				' is shown and the script is not printed.
@@ -123,12 +123,12 @@ Friend NotInheritable Class ObjectPrintPreview
 				End If
 			End If
 
-			blnPrint = ObjDescription.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintPermissions) And Not PrintGlobals.IsConnected
+			blnPrint = ObjDescription.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintPermissions) And Not PrintGlobals.IsOutputCancelled
 			If blnPrint Then
 				Call Me.RenderPermissionList(objObjectToPrint.EnumObjectPermissions())
 			End If
 
-			blnPrint = ObjDescription.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintDependencies) And Not PrintGlobals.IsConnected
+			blnPrint = ObjDescription.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintDependencies) And Not PrintGlobals.IsOutputCancelled
 			If blnPrint Then
 				Call Me.RenderDependencies(objObjectToPrint)
 			End If
@@ -168,8 +168,8 @@ Friend NotInheritable Class ObjectPrintPreview
 			strDBOList = LanguageRegistry.DecodeString(757235935, 6)
 			line = LanguageRegistry.DecodeString(757235931, 2)
 
-			' Stops before anything is rendered when IsConnected is True.
-			If PrintGlobals.IsConnected Then
+			' Stops before anything is rendered when IsOutputCancelled is True.
+			If PrintGlobals.IsOutputCancelled Then
 				Exit Sub
 			End If
 

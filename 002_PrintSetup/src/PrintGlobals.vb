@@ -53,7 +53,7 @@ Friend Module PrintGlobals
     ''' defaults.
     ''' </summary>
     Friend Logger As TraceLogger
-    Friend IsConnected As Boolean
+    Friend IsOutputCancelled As Boolean
     Friend AppTitle As String
     Friend ShowHeaders As Boolean
     Friend ShowFooters As Boolean

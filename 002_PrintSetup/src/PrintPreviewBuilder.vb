@@ -60,9 +60,9 @@ Friend NotInheritable Class PrintPreviewBuilder
 			PrintGlobals.CurrentDatabase = RolePrinter.GetParentDatabase(rule, 941, 897)
 			PrintGlobals.CurrentObject = rule
 
-			' Being connected ends the whole section before the grid is created, so a
-			' connected run prints nothing for this rule.
-			doPrint = PrintGlobals.IsConnected
+			' A cancelled output ends the whole section before the grid is created, so a
+			' cancelled run prints nothing for this rule.
+			doPrint = PrintGlobals.IsOutputCancelled
 			If doPrint Then
 				Exit Sub
 			End If
@@ -77,7 +77,7 @@ Friend NotInheritable Class PrintPreviewBuilder
 			RenderTreeNode(node, rule, True, nodeText)
 
 			' The script prints only when its detail option is on and there is no connection.
-			doPrint = settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintScript) And Not (PrintGlobals.IsConnected)
+			doPrint = settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintScript) And Not (PrintGlobals.IsOutputCancelled)
 
 			'OUTPUT THE SCRIPT:
 			If (doPrint) Then
@@ -86,7 +86,7 @@ Friend NotInheritable Class PrintPreviewBuilder
 						ViewPrinter.GetRuleText(rule, 489, 404), 385, 387))
 			End If
 
-			doPrint = settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintDependencies) And Not (PrintGlobals.IsConnected)
+			doPrint = settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintDependencies) And Not (PrintGlobals.IsOutputCancelled)
 
 			'OUTPUT DEPENDENCIES
 			If (doPrint) Then
@@ -114,7 +114,7 @@ Friend NotInheritable Class PrintPreviewBuilder
 						ObjectPrintPreview.DecodeResourceString(676699358, 4), True, 142, 181) = 0)
 
 				If Not (checkFlag) Then
-					checkFlag = settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not (PrintGlobals.IsConnected)
+					checkFlag = settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not (PrintGlobals.IsOutputCancelled)
 
 					'PRINT THE EXTENDED PROPERTIES
 					If (checkFlag) Then
@@ -141,7 +141,7 @@ Friend NotInheritable Class PrintPreviewBuilder
 	End Sub
 
 	''' <summary>
-	''' Renders the message first, then the script below it. Nothing is rendered when connected.
+	''' Renders the message first, then the script below it. Nothing is rendered once the output is cancelled.
 	''' </summary>
 	Private Sub OutputScript(ByVal script As String)
 
@@ -157,7 +157,7 @@ Friend NotInheritable Class PrintPreviewBuilder
 
 			caption = LanguageRegistry.DecodeString(757235921, 8)
 			title = LanguageRegistry.DecodeString(757235934, 7)
-			skip = PrintGlobals.IsConnected
+			skip = PrintGlobals.IsOutputCancelled
 
 			If (skip) Then
 				Exit Sub

@@ -66,9 +66,9 @@ Friend NotInheritable Class PrintPreviewBuilder2
             items = New ArrayList()
             nodeText = LanguageRegistry.DecodeString(757235933, 4)
             headerText = LanguageRegistry.DecodeString(757235921, 8)
-            ' Checked again after each setup stage. Whenever PrintGlobals.IsConnected is True
+            ' Checked again after each setup stage. Whenever PrintGlobals.IsOutputCancelled is True
             ' the method returns at once, and the closing AppendLine calls are not written.
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -80,7 +80,7 @@ Friend NotInheritable Class PrintPreviewBuilder2
             options = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(userDataType, 235, 165))
             PrintGlobals.CurrentDatabase = RolePrintPreview.GetDataTypeDatabase(userDataType, 856, 781)
             PrintGlobals.CurrentObject = userDataType
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -89,7 +89,7 @@ Friend NotInheritable Class PrintPreviewBuilder2
             ' print-on-new-page detail flag of this section.
             Me.ApplyPageSetup(options.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintOnNewPage))
             Me.RenderTreeNode(parentNode, userDataType, True, nodeText)
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -109,7 +109,7 @@ Friend NotInheritable Class PrintPreviewBuilder2
                     ' read even when the count is not 1; the check above guarantees that index
                     ' exists. Option Compare Text makes this = comparison ignore case.
                     If Not (ObjectAccessors.GetCollectionCount(ObjectAccessors.GetUserTypeExtendedProperties(userDataType, 419, 404), 380, 257) = 1 And UtilityModule.GetObjectName(ViewPrinter.GetExtendedProperty(ObjectAccessors.GetUserTypeExtendedProperties(userDataType, 523, 572), 0, 967, 950), 232, 144) = ObjectPrintPreview.DecodeResourceString(676699346, 8)) Then
-                        If options.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsConnected Then
+                        If options.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsOutputCancelled Then
                             Me.RenderExtendedProperties(userDataType)
                         End If
                     End If
@@ -117,14 +117,14 @@ Friend NotInheritable Class PrintPreviewBuilder2
             Catch ex As Exception
             End Try
 
-            ' Bound columns print only when the option is on and IsConnected is still False at
+            ' Bound columns print only when the option is on and IsOutputCancelled is still False at
             ' this point.
-            If options.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintBoundColumns) And Not PrintGlobals.IsConnected Then
+            If options.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintBoundColumns) And Not PrintGlobals.IsOutputCancelled Then
                 Me.PrintColumns(userDataType)
             End If
 
             ' Permissions are fetched from the data type only when this detail is enabled.
-            If options.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintPermissions) And Not PrintGlobals.IsConnected Then
+            If options.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintPermissions) And Not PrintGlobals.IsOutputCancelled Then
                 Me.RenderPermissionList(ApplicationRolePrinter.GetObjectPermissions(userDataType, 349, 301))
             End If
 
@@ -162,7 +162,7 @@ Friend NotInheritable Class PrintPreviewBuilder2
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207766, 0), DecodeString(1710165807, 8), LanguageRegistry.DecodeString(757235928, 1))
             columns = New Collection()
             headerText = LanguageRegistry.DecodeString(757235928, 1)
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -206,7 +206,7 @@ Friend NotInheritable Class PrintPreviewBuilder2
                     ' the header columns.
                     PrintPreviewHelper.AppendCellText(columnGrid, New String() {ObjectAccessors.GetColumnName(dataColumn, 445, 457), ObjectDetailsPrintForm.ToText(ObjectPrintPreview.GetParentObject(dataColumn, 878, 866), 672, 691)}, 406, 431)
                     columnGrid.InsertRow()
-                    If PrintGlobals.IsConnected Then
+                    If PrintGlobals.IsOutputCancelled Then
                         Return
                     End If
                     PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS

@@ -28,9 +28,9 @@ Partial Friend NotInheritable Class PrintPreviewForm
 			block = LanguageRegistry.DecodeString(757235931, 2)
 			blocks = SQLServerPrint.clsMessages.SplitString(LanguageRegistry.DecodeString(757235930, 3), New Char() {ChrW(0)}, 717, 652)
 
-			' When connected, the method returns before PageCount is reset or the source area
+			' Once the output is cancelled, the method returns before PageCount is reset or the source area
 			' is replaced, so nothing is rendered.
-			If PrintGlobals.IsConnected Then Exit Sub
+			If PrintGlobals.IsOutputCancelled Then Exit Sub
 
 			If resetPageCount Then
 				' PageCount also serves as the start line number passed to SetStartLineNumber,
@@ -61,7 +61,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 			source = ObjectDetailsPrinter.ReplaceText(sourceText, PrintPreviewBuilder2.DecodeString(1710164571, 2), ObjectPrintPreview.DecodeString(273805158, 0), 1, -1, CompareMethod.Binary, 748, 766)
 
 			' Nothing below assigns source directly. The outer loop ends only through
-			' IsConnected or through the calls that take source moving it toward the end
+			' IsOutputCancelled or through the calls that take source moving it toward the end
 			' value.
 			line = PrintGlobals.TrimQuotes(source)
 			PrintGlobals.ErrorCount = 1
@@ -71,7 +71,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 			' end TrimQuotes gives the line-break token, which would add lines forever.
 			While source <> LanguageRegistry.DecodeString(757235929, 0) And Len(source) > 0
 				PrintGlobals.InitializeSettings()
-				If PrintGlobals.IsConnected Then Exit While
+				If PrintGlobals.IsOutputCancelled Then Exit While
 
 				' Page break: a new line is added, PageCount goes up, and line numbering
 				' restarts at the new PageCount.

@@ -30,7 +30,7 @@ Friend NotInheritable Class PrintPreviewHelper
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149209899, 4), ObjectPrintPreview.DecodeString(273804311, 1), LanguageRegistry.DecodeString(757235933, 4))
             objectType = LanguageRegistry.DecodeString(757235928, 1)
             caption = LanguageRegistry.DecodeString(757235933, 4)
-            skip = PrintGlobals.IsConnected
+            skip = PrintGlobals.IsOutputCancelled
             If skip Then
                 Return
             End If
@@ -39,7 +39,7 @@ Friend NotInheritable Class PrintPreviewHelper
 
             ' The flag is read again after CurrentPrinting changes, so returning here leaves
             ' CurrentPrinting at object details with nothing rendered.
-            skip = PrintGlobals.IsConnected
+            skip = PrintGlobals.IsOutputCancelled
             If skip Then
                 Return
             End If

@@ -8,7 +8,7 @@ Imports Microsoft.SqlServer.Management.Smo
 
 ''' <summary>
 ''' Print preview section for one SQL Server default object. Every section checks
-''' PrintGlobals.IsConnected first, so setting that flag stops output between sections.
+''' PrintGlobals.IsOutputCancelled first, so setting that flag stops output between sections.
 ''' </summary>
 Friend NotInheritable Class PrintPreviewPane
 	Inherits ReportBuilder
@@ -59,7 +59,7 @@ Friend NotInheritable Class PrintPreviewPane
             Dim retVal As String = LanguageRegistry.DecodeString(757235929, 0)
 
             ' Checked again after each step so that setting the flag stops further output.
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Exit Sub
             End If
 
@@ -71,7 +71,7 @@ Friend NotInheritable Class PrintPreviewPane
             PrintGlobals.CurrentDatabase = TablePrintReport.GetParentDatabase(oObject, 615, 586)
             PrintGlobals.CurrentObject = oObject
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Exit Sub
             End If
 
@@ -83,7 +83,7 @@ Friend NotInheritable Class PrintPreviewPane
 
             Me.RenderTreeNode(oNode, oObject, True, sText)
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Exit Sub
             End If
 
@@ -99,7 +99,7 @@ Friend NotInheritable Class PrintPreviewPane
                     ' count is not 1. The outer count > 0 check keeps that index valid. The
                     ' section is skipped when the only property has the fixed name checked here.
                     If Not (ObjectAccessors.GetCollectionCount(SQLServerPrint.ColorEventArgs.GetExtendedProperties(oObject, 706, 684), 898, 1023) = 1 And PrintPreviewBuilder2.CompareStrings(UtilityModule.GetObjectName(ViewPrinter.GetExtendedProperty(SQLServerPrint.ColorEventArgs.GetExtendedProperties(oObject, 554, 580), 0, 764, 653), 232, 144), ObjectPrintPreview.DecodeResourceString(676699359, 5), True, 963, 1016) = 0) Then
-                        If oTagValues.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsConnected Then
+                        If oTagValues.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsOutputCancelled Then
                             Call Me.RenderExtendedProperties(oObject)
                         End If
                     End If
@@ -108,15 +108,15 @@ Friend NotInheritable Class PrintPreviewPane
             End Try
 
             '*** STEP 3 ***
-            If oTagValues.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintBoundColumns) And Not PrintGlobals.IsConnected Then
+            If oTagValues.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintBoundColumns) And Not PrintGlobals.IsOutputCancelled Then
                 Call Me.PrintColumns(oObject)
             End If
 
-            If oTagValues.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintBoundDataTypes) And Not PrintGlobals.IsConnected Then
+            If oTagValues.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintBoundDataTypes) And Not PrintGlobals.IsOutputCancelled Then
                 Call Me.PrintDataTypes(oObject)
             End If
 
-            If oTagValues.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintScript) And Not PrintGlobals.IsConnected Then
+            If oTagValues.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintScript) And Not PrintGlobals.IsOutputCancelled Then
                 ' The script is printed only when this property differs from the fixed value
                 ' compared here.
                 If Not (PrintPreviewBuilder2.CompareStrings(My.MyComputer.GetPropertyString(ObjectAccessors.GetPropertyByName(TablePrintReport.GetProperties(oObject, 990, 937), EncodedStrings.LookupString(1149208880, 6), 194, 156), 588, 595), LanguageRegistry.DecodeString(757235933, 4), True, 109, 86) = 0) Then
@@ -163,7 +163,7 @@ Friend NotInheritable Class PrintPreviewPane
             Dim retVal As String = LanguageRegistry.DecodeString(757235933, 4)
             Dim sCurrentFilePath As String = LanguageRegistry.DecodeString(757235933, 4)
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Exit Sub
             End If
 
@@ -197,7 +197,7 @@ Friend NotInheritable Class PrintPreviewPane
             Dim dbItems As New Collection
             Dim sText As String = LanguageRegistry.DecodeString(757235921, 8)
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Exit Sub
             End If
 
@@ -242,7 +242,7 @@ Friend NotInheritable Class PrintPreviewPane
 
                     ' Leaving here skips adding the grid to the render area, so the rows already
                     ' built do not appear. It also skips InitializeSettings.
-                    If PrintGlobals.IsConnected Then
+                    If PrintGlobals.IsOutputCancelled Then
                         Exit Sub
                     End If
 
@@ -281,7 +281,7 @@ Friend NotInheritable Class PrintPreviewPane
             Dim dbItems As New Collection
             Dim sText As String = LanguageRegistry.DecodeString(757235932, 5)
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Exit Sub
             End If
 
@@ -325,7 +325,7 @@ Friend NotInheritable Class PrintPreviewPane
                     PrintPreviewBuilder2.InsertGridRow(oGrid, 899, 933)
 
                     ' As in PrintColumns, leaving here discards the partly filled grid.
-                    If PrintGlobals.IsConnected Then
+                    If PrintGlobals.IsOutputCancelled Then
                         Exit Sub
                     End If
 

@@ -4,7 +4,7 @@ Option Compare Text
 ''' Builds the sections of a printed report into one render area: object headers, property,
 ''' permission and trigger grids, dependency lists and highlighted scripts. Initialize must be
 ''' called first. Render methods log their errors and return instead of throwing, and most
-''' render nothing while PrintGlobals.IsConnected is true.
+''' render nothing while PrintGlobals.IsOutputCancelled is true.
 ''' </summary>
 Friend Class ReportBuilder
 
@@ -427,7 +427,7 @@ Friend Class ReportBuilder
 
     ''' <summary>
     ''' Lists the item's Parents dependency tree, then its Children tree, each sorted by key.
-    ''' Nothing is rendered for system objects or while IsConnected is true.
+    ''' Nothing is rendered for system objects or while IsOutputCancelled is true.
     ''' </summary>
     Friend Sub RenderDependencies(ByVal item As Object)
         Dim tree As Microsoft.SqlServer.Management.Smo.DependencyTree
@@ -448,7 +448,7 @@ Friend Class ReportBuilder
             ' Static, so the list lives as long as this ReportBuilder. A dependency line
             ' already rendered for any earlier item is not rendered again, in either section.
             Static renderedItems As New System.Collections.SortedList
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -697,7 +697,7 @@ Friend Class ReportBuilder
             PrintGlobals.Logger.Record(PrintPreviewBuilder2.DecodeString(1710164121, 1), ObjectPrintPreview.DecodeResourceString(676699187, 7), LanguageRegistry.DecodeString(757235931, 2))
             word = LanguageRegistry.DecodeString(757235933, 4)
             ' Returns before any source-code object is created or appended to.
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
             If resetLineNumbers Then
@@ -729,13 +729,13 @@ Friend Class ReportBuilder
             PrintGlobals.ErrorCount = 1
             TypeResolver.SetStartLine(m_SourceCode, PrintGlobals.PageCount, 986, 907)
 
-            ' The loop also stops when IsConnected becomes true. Exit Do still reaches NewLine
+            ' The loop also stops when IsOutputCancelled becomes true. Exit Do still reaches NewLine
             ' and FinaliseSourceCodeLines below, so a partly rendered script is still closed.
             ' It also stops when the text runs out: the end value compared here is hidden, and at
             ' the end TrimQuotes gives the line-break token, which would add lines forever.
             Do While Not (remaining = LanguageRegistry.DecodeString(757235921, 8)) And Len(remaining) > 0
                 PrintGlobals.InitializeSettings()
-                If PrintGlobals.IsConnected Then
+                If PrintGlobals.IsOutputCancelled Then
                     Exit Do
                 End If
 
@@ -953,7 +953,7 @@ Friend Class ReportBuilder
         Try
             PrintGlobals.Logger.Record(PrintPreviewBuilder2.DecodeString(1710164125, 5), ViewPrinter.ResolveText(1555218375, 4), LanguageRegistry.DecodeString(757235932, 5))
             description = LanguageRegistry.DecodeString(757235933, 4)
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
             Me.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, EncodedStrings.LookupString(1149209988, 4)))
@@ -1001,7 +1001,7 @@ Friend Class ReportBuilder
                                 End Select
                                 ' Checked per property and per trigger so long output can stop
                                 ' part way; a grid already built is still added.
-                                If PrintGlobals.IsConnected Then
+                                If PrintGlobals.IsOutputCancelled Then
                                     Exit For
                                 End If
                             Next
@@ -1013,7 +1013,7 @@ Friend Class ReportBuilder
                     ' script.
                     Me.RenderTextBlock(triggerItem.TextHeader & PrintPreviewBuilder2.DecodeString(1710164572, 5) & triggerItem.TextBody)
                     PrintGlobals.InitializeSettings()
-                    If PrintGlobals.IsConnected Then
+                    If PrintGlobals.IsOutputCancelled Then
                         Exit For
                     End If
                 Next
@@ -1049,7 +1049,7 @@ Friend Class ReportBuilder
 
     ''' <summary>
     ''' Lists only the properties named in the filter for the item's type name, sorted by
-    ''' property name. Nothing is rendered while IsConnected is true.
+    ''' property name. Nothing is rendered while IsOutputCancelled is true.
     ''' </summary>
     Friend Sub RenderProperties(ByVal item As Object)
         Dim index As Integer
@@ -1062,7 +1062,7 @@ Friend Class ReportBuilder
         Try
             PrintGlobals.Logger.Record(PrintPreviewBuilder2.DecodeString(1710164121, 1), LanguageRegistry.DecodeString(757236791, 7), LanguageRegistry.DecodeString(757235928, 1))
             selected = New System.Collections.SortedList
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
             Me.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, ViewPrinter.ResolveText(1555218199, 1)))
@@ -1117,7 +1117,7 @@ Friend Class ReportBuilder
         Dim errorContext As String = LanguageRegistry.DecodeString(757235929, 0)
         Try
             PrintGlobals.Logger.Record(PrintPreviewBuilder2.DecodeString(1710164121, 1), ObjectPrintPreview.DecodeResourceString(676699539, 2), LanguageRegistry.DecodeString(757235933, 4))
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
             ' The grid is added only when the extended-property count check passes.

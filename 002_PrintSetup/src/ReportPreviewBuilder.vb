@@ -60,9 +60,9 @@ Friend NotInheritable Class ReportPreviewBuilder : Inherits ReportBuilder
             sPrintTitle = "Assembly"
             sObjSQL = "sp_helpassembly"
 
-            ' Checked again after each stage, so once IsConnected is true the remaining sections
+            ' Checked again after each stage, so once IsOutputCancelled is true the remaining sections
             ' are skipped and the page stays partial.
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Exit Sub
             End If
 
@@ -75,7 +75,7 @@ Friend NotInheritable Class ReportPreviewBuilder : Inherits ReportBuilder
             ' Seteo el objeto actual
             PrintGlobals.CurrentObject = oAssembly
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Exit Sub
             End If
 
@@ -88,7 +88,7 @@ Friend NotInheritable Class ReportPreviewBuilder : Inherits ReportBuilder
             ' Nombre del objeto
             Call RenderTreeNode(oNode, CObj(oAssembly), True, sPrintTitle)
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Exit Sub
             End If
 
@@ -107,7 +107,7 @@ Friend NotInheritable Class ReportPreviewBuilder : Inherits ReportBuilder
                     ' extended-properties section is left out.
                     If oAssembly.ExtendedProperties.Count = 1 And oAssembly.ExtendedProperties(0).Name = ObjectPrintPreview.DecodeResourceString(676699352, 2) Then
                     ' Propiedades extendidas
-                    ElseIf cItem.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsConnected Then
+                    ElseIf cItem.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsOutputCancelled Then
                         Call RenderExtendedProperties(oAssembly)
                     End If
                 End If
@@ -115,14 +115,14 @@ Friend NotInheritable Class ReportPreviewBuilder : Inherits ReportBuilder
             End Try
 
             ' Dependencias
-            If cItem.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintDependencies) And Not PrintGlobals.IsConnected Then
+            If cItem.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintDependencies) And Not PrintGlobals.IsOutputCancelled Then
                 ' Like the other optional sections, this runs only if its detail level is enabled
-                ' and IsConnected is false.
+                ' and IsOutputCancelled is false.
                 Call RenderDependencies(oAssembly)
             End If
 
             ' Permisos
-            If cItem.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintSecurables) And Not PrintGlobals.IsConnected Then
+            If cItem.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintSecurables) And Not PrintGlobals.IsOutputCancelled Then
                 Call RenderPermissionList(oAssembly.EnumObjectPermissions())
             End If
 

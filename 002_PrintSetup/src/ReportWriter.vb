@@ -62,9 +62,9 @@ Friend NotInheritable Class ReportWriter
 
             PrintGlobals.CurrentDatabase = Nothing
             PrintGlobals.CurrentObject = oLogin
-            ' The exit is taken when IsConnected is True. CurrentDatabase and CurrentObject
+            ' The exit is taken when IsOutputCancelled is True. CurrentDatabase and CurrentObject
             ' are already set at that point, so they stay set even though nothing is rendered.
-            If PrintGlobals.IsConnected Then Exit Sub
+            If PrintGlobals.IsOutputCancelled Then Exit Sub
 
             oGrid = PrintGlobals.CreateRenderGrid(renderHolder.RenderArea)
             ApplyPageSetup(oOptions.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintOnNewPage))
@@ -73,19 +73,19 @@ Friend NotInheritable Class ReportWriter
             ' The flag is checked again before each section, so a section is skipped if it
             ' turned True during an earlier one. And does not short-circuit, so both sides are
             ' always evaluated.
-            If oOptions.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintServerRoles) And Not PrintGlobals.IsConnected Then
+            If oOptions.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintServerRoles) And Not PrintGlobals.IsOutputCancelled Then
                 PrintServerRoles(oLogin)
             End If
 
-            If oOptions.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintUserMapping) And Not PrintGlobals.IsConnected Then
+            If oOptions.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintUserMapping) And Not PrintGlobals.IsOutputCancelled Then
                 PrintDatabaseMappings(oLogin)
             End If
 
-            If oOptions.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintSecurables) And Not PrintGlobals.IsConnected Then
+            If oOptions.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintSecurables) And Not PrintGlobals.IsOutputCancelled Then
                 RenderPermissionList(PrintPreviewBuilder.GetLoginPermissions(oLogin, 841, 820))
             End If
 
-            ' Properties are the only section printed without the IsConnected check.
+            ' Properties are the only section printed without the IsOutputCancelled check.
             If oOptions.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintProperties) Then
                 RenderProperties(oLogin)
             End If
@@ -126,7 +126,7 @@ Friend NotInheritable Class ReportWriter
         Try
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207096, 6), EncodedStrings.LookupString(1149207054, 3), LanguageRegistry.DecodeString(757235929, 0))
             oRoles = New SortedList()
-            If PrintGlobals.IsConnected Then Exit Sub
+            If PrintGlobals.IsOutputCancelled Then Exit Sub
 
             RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, PrintPreviewBuilder2.DecodeString(1710165880, 3)))
 
@@ -173,10 +173,10 @@ Friend NotInheritable Class ReportWriter
 
         Try
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207094, 8), PrintPreviewBuilder2.DecodeString(1710165877, 0), LanguageRegistry.DecodeString(757235928, 1))
-            ' The style is fetched before the IsConnected check, so it is read even when the
+            ' The style is fetched before the IsOutputCancelled check, so it is read even when the
             ' method exits early.
             oStyle = PrintPreviewPane.GetFontStyle(ObjectAccessors.GetPrintDocument(renderHolder.RenderArea, 61, 112), CType(29, enFonts), 939, 1021)
-            If PrintGlobals.IsConnected Then Exit Sub
+            If PrintGlobals.IsOutputCancelled Then Exit Sub
 
             oRoles = LicenseValidator.GetUserRoles(oUser, 603, 616)
             ' The heading with the database name is printed even when the user has no roles.
@@ -221,7 +221,7 @@ Friend NotInheritable Class ReportWriter
         Try
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207094, 8), LanguageRegistry.DecodeString(757238086, 7), LanguageRegistry.DecodeString(757235930, 3))
             oSortedMappings = New SortedList()
-            If PrintGlobals.IsConnected Then Exit Sub
+            If PrintGlobals.IsOutputCancelled Then Exit Sub
 
             RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, ViewPrinter.ResolveText(1555216671, 5)))
             oOptions = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(oLogin, 503, 441))

@@ -59,9 +59,9 @@ Friend NotInheritable Class RolePrintPreview
             strNodeText = LanguageRegistry.DecodeString(757235934, 7)
             strMessage = LanguageRegistry.DecodeString(757235933, 4)
 
-            ' Every step returns early once PrintGlobals.IsConnected is True. The flag is
+            ' Every step returns early once PrintGlobals.IsOutputCancelled is True. The flag is
             ' checked again between steps so that no further output is added after it is set.
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Exit Sub
             End If
 
@@ -72,7 +72,7 @@ Friend NotInheritable Class RolePrintPreview
             ' routine enumerates schemas from it rather than from the role.
             PrintGlobals.CurrentDatabase = SQLServerPrint.ColorEventArgs.GetParentDatabase(R, 579, 588)
             PrintGlobals.CurrentObject = R
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Exit Sub
             End If
 
@@ -83,7 +83,7 @@ Friend NotInheritable Class RolePrintPreview
             ApplyPageSetup(objDetails.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintOnNewPage))
 
             RenderTreeNode(objNode, R, True, strNodeText)
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Exit Sub
             End If
 
@@ -106,7 +106,7 @@ Friend NotInheritable Class RolePrintPreview
                             And PrintPreviewBuilder2.CompareStrings(UtilityModule.GetObjectName(ViewPrinter.GetExtendedProperty(ReportWriter.GetExtendedProperties(R, 631, 538), 0, 941, 988), 997, 925), ObjectPrintPreview.DecodeResourceString(676699352, 2), True, 804, 799) = 0 Then
 
                     ElseIf objDetails.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) _
-                            And Not PrintGlobals.IsConnected Then
+                            And Not PrintGlobals.IsOutputCancelled Then
                         RenderExtendedProperties(R)
                     End If
 
@@ -117,17 +117,17 @@ Friend NotInheritable Class RolePrintPreview
 
             '   Print role membership information
             If objDetails.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintOwnedSchemas) _
-                    And Not PrintGlobals.IsConnected Then
+                    And Not PrintGlobals.IsOutputCancelled Then
                 PrintOwnedSchemas(R)
             End If
             If objDetails.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintMembers) _
-                    And Not PrintGlobals.IsConnected Then
+                    And Not PrintGlobals.IsOutputCancelled Then
                 PrintRoleMembers(R)
             End If
 
             '   Print role securables information
             If objDetails.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintSecurables) _
-                    And Not PrintGlobals.IsConnected Then
+                    And Not PrintGlobals.IsOutputCancelled Then
                 RenderPermissionList(R.EnumObjectPermissions())
             End If
 
@@ -166,7 +166,7 @@ Friend NotInheritable Class RolePrintPreview
 
             '   Initialise
             colSchemas = New Collection
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Exit Sub
             End If
 
@@ -227,7 +227,7 @@ Friend NotInheritable Class RolePrintPreview
             '   Store details of this operation for messaging purposes
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207069, 4), PrintPreviewBuilder2.DecodeString(1710165945, 2), LanguageRegistry.DecodeString(757235921, 8))
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Exit Sub
             End If
 

@@ -71,7 +71,7 @@ Friend NotInheritable Class RolePrinter
             PrintGlobals.CurrentObject = dbSLRole
             ' Returning here leaves CurrentDatabase and CurrentObject as just set, prints
             ' nothing, and skips InitializeSettings.
-            If PrintGlobals.IsConnected Then Exit Sub
+            If PrintGlobals.IsOutputCancelled Then Exit Sub
 
             rfHeasderStyle = PrintGlobals.CreateRenderGrid(areaHolder.RenderArea)
 
@@ -81,8 +81,8 @@ Friend NotInheritable Class RolePrinter
             Call RenderTreeNode(ContainerNode, dbSLRole, True, strTitle)
 
             'Si hay que añadir los roles que forman parte de este rol
-            If paramsDetails.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintMembers) And (Not PrintGlobals.IsConnected) Then
-                ' IsConnected is checked again because the member list is skipped if it has
+            If paramsDetails.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintMembers) And (Not PrintGlobals.IsOutputCancelled) Then
+                ' IsOutputCancelled is checked again because the member list is skipped if it has
                 ' become true since the first check; And still evaluates both sides.
                 Call AddServerRoleMember(dbSLRole)
             End If
@@ -123,7 +123,7 @@ Friend NotInheritable Class RolePrinter
 
         Try
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207275, 2), PrintPreviewBuilder2.DecodeString(1710165944, 3), LanguageRegistry.DecodeString(757235933, 4))
-            If PrintGlobals.IsConnected Then Exit Sub
+            If PrintGlobals.IsOutputCancelled Then Exit Sub
 
             Call RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, LanguageRegistry.DecodeString(757238067, 6), New Object() {}))
 

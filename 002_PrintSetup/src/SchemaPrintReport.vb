@@ -56,10 +56,10 @@ Friend NotInheritable Class SchemaPrintReport
 
             sectionName = LanguageRegistry.DecodeString(757235928, 1)
 
-            ' Each return on IsConnected keeps whatever was already rendered. It also skips
+            ' Each return on IsOutputCancelled keeps whatever was already rendered. It also skips
             ' the InitializeSettings call at the end, and the shared CurrentPrinting,
             ' CurrentDatabase and CurrentObject values stay as set.
-            If PrintGlobals.IsConnected Then Return
+            If PrintGlobals.IsOutputCancelled Then Return
 
             ' These shared values are set before any rendering, and they are not reset if a
             ' return or an exception stops the method.
@@ -69,7 +69,7 @@ Friend NotInheritable Class SchemaPrintReport
             PrintGlobals.CurrentDatabase = RolePrintPreview.GetSchemaDatabase(schema, 342, 280)
             PrintGlobals.CurrentObject = schema
 
-            If PrintGlobals.IsConnected Then Return
+            If PrintGlobals.IsOutputCancelled Then Return
 
             grid = PrintGlobals.CreateRenderGrid(renderState.RenderArea)
             ' Page setup comes before the heading, so the new-page option takes effect before
@@ -79,13 +79,13 @@ Friend NotInheritable Class SchemaPrintReport
             'Show headers
             Me.RenderTreeNode(node, schema, True, sectionName)
 
-            If PrintGlobals.IsConnected Then Return
+            If PrintGlobals.IsOutputCancelled Then Return
 
-            If options.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintOwnedObjects) And Not PrintGlobals.IsConnected Then
+            If options.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintOwnedObjects) And Not PrintGlobals.IsOutputCancelled Then
                 Me.PrintOwnedObjects(schema)
             End If
 
-            If options.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintPermissions) And Not PrintGlobals.IsConnected Then
+            If options.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintPermissions) And Not PrintGlobals.IsOutputCancelled Then
                 Me.RenderPermissionList(ObjectDetailsPrintForm.EnumPermissions(schema, 723, 757))
             End If
 
@@ -99,7 +99,7 @@ Friend NotInheritable Class SchemaPrintReport
                 ' when the single extended property matches the name compared here; with two
                 ' or more properties it is still considered.
                 If Not (ObjectAccessors.GetCollectionCount(GetExtendedProperties(schema, 693, 696), 992, 925) = 1 And PrintPreviewBuilder2.CompareStrings(UtilityModule.GetObjectName(ViewPrinter.GetExtendedProperty(GetExtendedProperties(schema, 898, 911), 0, 561, 576), 56, 64), ObjectPrintPreview.DecodeResourceString(676699353, 3), True, 289, 282) = 0) Then
-                    If options.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsConnected Then
+                    If options.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsOutputCancelled Then
                         Me.RenderExtendedProperties(schema)
                     End If
                 End If
@@ -146,7 +146,7 @@ Friend NotInheritable Class SchemaPrintReport
             ' that reaches sorting.
             sortedUrns = New SortedList
 
-            If PrintGlobals.IsConnected Then Return
+            If PrintGlobals.IsOutputCancelled Then Return
 
             Me.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, PrintPreviewBuilder2.DecodeString(1710165898, 1), New Object() {}))
 

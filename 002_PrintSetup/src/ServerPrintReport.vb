@@ -51,9 +51,9 @@ Friend NotInheritable Class ServerPrintReport
             ' the current object is set to the server.
             PrintGlobals.CurrentDatabase = Nothing
             PrintGlobals.CurrentObject = oServer
-            ' When IsConnected is True, the method returns here. Nothing is rendered and the
+            ' When IsOutputCancelled is True, the method returns here. Nothing is rendered and the
             ' closing InitializeSettings call is skipped.
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -357,7 +357,7 @@ Friend NotInheritable Class ServerPrintReport
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207210, 8), ObjectPrintPreview.DecodeResourceString(676699019, 5), LanguageRegistry.DecodeString(757235929, 0))
 
             htProperties = New SortedList
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -423,7 +423,7 @@ Friend NotInheritable Class ServerPrintReport
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207207, 5), ViewPrinter.ResolveText(1555216756, 0), LanguageRegistry.DecodeString(757235928, 1))
 
             htConfigs = New SortedList
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -517,7 +517,7 @@ Friend NotInheritable Class ServerPrintReport
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207203, 1), ObjectPrintPreview.DecodeString(273803919, 6), LanguageRegistry.DecodeString(757235935, 6))
 
             htProperties = New SortedList
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -574,7 +574,7 @@ Friend NotInheritable Class ServerPrintReport
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207206, 4), EncodedStrings.LookupString(1149207365, 0), LanguageRegistry.DecodeString(757235921, 8))
 
             htProperties = New SortedList
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -628,7 +628,7 @@ Friend NotInheritable Class ServerPrintReport
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207200, 2), PrintPreviewBuilder2.DecodeString(1710165079, 6), LanguageRegistry.DecodeString(757235935, 6))
 
             htList = New SortedList
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 

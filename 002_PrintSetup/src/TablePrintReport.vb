@@ -75,9 +75,9 @@ Friend NotInheritable Class TablePrintReport
             columnInfo = Nothing
             printColumnDetails = True
 
-            ' Whenever PrintGlobals.IsConnected is True the method stops here, and nothing of this
+            ' Whenever PrintGlobals.IsOutputCancelled is True the method stops here, and nothing of this
             ' table is added to the render area.
-            If PrintGlobals.IsConnected Then Return
+            If PrintGlobals.IsOutputCancelled Then Return
 
             PrintGlobals.CurrentPrinting = PrintGlobals.enPrinting.PRINTING_OBJECT_DETAILS
             settings = PrintGlobals.UserOptions.Sections.GetEntry(PrintPreviewHelper.GetTypeName(sourceTable, 940, 994))
@@ -87,7 +87,7 @@ Friend NotInheritable Class TablePrintReport
             PrintGlobals.CurrentDatabase = PrintPreviewHelper.GetParentDatabase(sourceTable, 397, 396)
             PrintGlobals.CurrentObject = sourceTable
 
-            If PrintGlobals.IsConnected Then Return
+            If PrintGlobals.IsOutputCancelled Then Return
 
             ' легенда столбцов таблицы
             grid = PrintGlobals.CreateRenderGrid(ds.RenderArea)
@@ -118,7 +118,7 @@ Friend NotInheritable Class TablePrintReport
                 UtilityModule.SortList(sortColumns, 864, 875)
             End If
 
-            If PrintGlobals.IsConnected Then Return
+            If PrintGlobals.IsOutputCancelled Then Return
 
             ' перечисляем поля
             For columnIndex = 0 To ObjectAccessors.GetCollectionCount(ReportPreviewBuilder.GetColumns(sourceTable, 113, 126), 958, 963) - 1
@@ -323,7 +323,7 @@ Friend NotInheritable Class TablePrintReport
                 context = PrintPreviewBuilder2.FormatString(ObjectPrintPreview.DecodeString(273803991, 2), ObjectAccessors.GetColumnName(tableColumn, 79, 59), TypeResolver.GetTableName(sourceTable, 50, 119), 902, 1005)
 
                 ' расширенные свойства поля
-                If settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsConnected Then
+                If settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsOutputCancelled Then
 
                     ' columnInfo is Nothing only while no description query has succeeded yet. In
                     ' that case no extended properties are printed for the column.
@@ -413,7 +413,7 @@ Friend NotInheritable Class TablePrintReport
 
                 ' Stops listing further columns, but the grid built so far is still attached
                 ' below.
-                If PrintGlobals.IsConnected Then Exit For
+                If PrintGlobals.IsOutputCancelled Then Exit For
 
                 PrintGlobals.InitializeSettings()
 
@@ -425,19 +425,19 @@ Friend NotInheritable Class TablePrintReport
             ' ключи
             context = String.Format(LanguageRegistry.DecodeString(757238327, 8), sourceTable.Name)
             ' Primary keys and foreign keys are both controlled by the dlPrintKeys detail.
-            If settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintKeys) And Not PrintGlobals.IsConnected Then
+            If settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintKeys) And Not PrintGlobals.IsOutputCancelled Then
                 Me.PrintPrimaryKeys(sourceTable)
             End If
 
             ' внешние ключи
             context = String.Format(ObjectPrintPreview.DecodeResourceString(676698116, 6), sourceTable.Name)
-            If settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintKeys) And Not PrintGlobals.IsConnected Then
+            If settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintKeys) And Not PrintGlobals.IsOutputCancelled Then
                 Me.PrintForeignKeys(sourceTable)
             End If
 
             ' триггеры
             context = String.Format(ViewPrinter.ResolveText(1555216917, 6), sourceTable.Name)
-            If settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintTriggers) And Not PrintGlobals.IsConnected Then
+            If settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintTriggers) And Not PrintGlobals.IsOutputCancelled Then
                 ' Triggers print their properties only when the dlPrintProperties detail is also
                 ' on.
                 Me.RenderTriggers(sourceTable.Triggers, settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintProperties))
@@ -445,19 +445,19 @@ Friend NotInheritable Class TablePrintReport
 
             ' индексы
             context = String.Format(LanguageRegistry.DecodeString(757238281, 3), sourceTable.Name)
-            If settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintIndices) And Not PrintGlobals.IsConnected Then
+            If settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintIndices) And Not PrintGlobals.IsOutputCancelled Then
                 Me.PrintIndexes(sourceTable)
             End If
 
             ' проверочные ограничения
             context = String.Format(ObjectPrintPreview.DecodeResourceString(676698152, 4), sourceTable.Name)
-            If settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintChecks) And Not PrintGlobals.IsConnected Then
+            If settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintChecks) And Not PrintGlobals.IsOutputCancelled Then
                 Me.PrintChecks(sourceTable)
             End If
 
             ' зависимости
             context = String.Format(ViewPrinter.ResolveText(1555217023, 7), sourceTable.Name)
-            If settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintDependencies) And Not PrintGlobals.IsConnected Then
+            If settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintDependencies) And Not PrintGlobals.IsOutputCancelled Then
                 Me.RenderDependencies(sourceTable)
             End If
 
@@ -465,13 +465,13 @@ Friend NotInheritable Class TablePrintReport
 
             ' разрешения
             context = String.Format(ObjectPrintPreview.DecodeString(273803607, 2), sourceTable.Name)
-            If settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintPermissions) And Not PrintGlobals.IsConnected Then
+            If settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintPermissions) And Not PrintGlobals.IsOutputCancelled Then
                 Me.RenderPermissionList(sourceTable.EnumObjectPermissions())
             End If
 
             ' свойства
             context = String.Format(EncodedStrings.LookupString(1149207476, 8), sourceTable.Name)
-            ' Unlike the sections above, this one is not skipped when PrintGlobals.IsConnected is
+            ' Unlike the sections above, this one is not skipped when PrintGlobals.IsOutputCancelled is
             ' True.
             If settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintProperties) Then
                 Me.RenderProperties(sourceTable)
@@ -481,7 +481,7 @@ Friend NotInheritable Class TablePrintReport
 
                 If sourceTable.ExtendedProperties.Count > 0 Then
                     If Not (sourceTable.ExtendedProperties.Count = 1 And sourceTable.ExtendedProperties(0).Name = ObjectPrintPreview.DecodeResourceString(676699352, 2)) Then
-                        If settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsConnected Then
+                        If settings.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsOutputCancelled Then
                         End If
                     End If
                 End If
@@ -526,7 +526,7 @@ Friend NotInheritable Class TablePrintReport
 
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207532, 1), EncodedStrings.LookupString(1149207453, 5), LanguageRegistry.DecodeString(757235928, 1))
 
-            If PrintGlobals.IsConnected Then Return
+            If PrintGlobals.IsOutputCancelled Then Return
 
             Me.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, PrintPreviewBuilder2.DecodeString(1710165210, 7), New Object() {}))
 
@@ -601,7 +601,7 @@ Friend NotInheritable Class TablePrintReport
                             ' Runs for every index, including the ones that produced no row.
                             PrintGlobals.InitializeSettings()
 
-                            If PrintGlobals.IsConnected Then Exit For
+                            If PrintGlobals.IsOutputCancelled Then Exit For
 
                         Next
 
@@ -643,7 +643,7 @@ Friend NotInheritable Class TablePrintReport
 
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207531, 6), PrintPreviewBuilder2.DecodeString(1710165290, 5), LanguageRegistry.DecodeString(757235921, 8))
 
-            If PrintGlobals.IsConnected Then Return
+            If PrintGlobals.IsOutputCancelled Then Return
 
             Me.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, LanguageRegistry.DecodeString(757238739, 5), New Object() {}))
 
@@ -779,7 +779,7 @@ Friend NotInheritable Class TablePrintReport
 
                         PrintGlobals.InitializeSettings()
 
-                        If PrintGlobals.IsConnected Then Exit For
+                        If PrintGlobals.IsOutputCancelled Then Exit For
 
                     Next
 
@@ -813,7 +813,7 @@ Friend NotInheritable Class TablePrintReport
 
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207533, 0), PrintPreviewBuilder2.DecodeString(1710164571, 7), LanguageRegistry.DecodeString(757235930, 3))
 
-            If PrintGlobals.IsConnected Then Return
+            If PrintGlobals.IsOutputCancelled Then Return
 
             Me.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, ObjectPrintPreview.DecodeResourceString(676698575, 3), New Object() {}))
 
@@ -871,7 +871,7 @@ Friend NotInheritable Class TablePrintReport
                             ' that got a full row.
                             PrintGlobals.InitializeSettings()
 
-                            If PrintGlobals.IsConnected Then Exit For
+                            If PrintGlobals.IsOutputCancelled Then Exit For
 
                         End If
 
@@ -912,7 +912,7 @@ Friend NotInheritable Class TablePrintReport
             propertyText = LanguageRegistry.DecodeString(757235932, 5)
             isFirstCheck = True
 
-            If PrintGlobals.IsConnected Then Return
+            If PrintGlobals.IsOutputCancelled Then Return
 
             Me.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, PrintPreviewBuilder2.DecodeString(1710165252, 0), New Object() {}))
 
@@ -992,7 +992,7 @@ Friend NotInheritable Class TablePrintReport
                     checkArea.Children.Add(checkGrid)
                     ds.RenderArea.Children.Add(checkArea)
 
-                    If PrintGlobals.IsConnected Then Exit For
+                    If PrintGlobals.IsOutputCancelled Then Exit For
 
                 Next
 

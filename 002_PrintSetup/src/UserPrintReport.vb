@@ -88,7 +88,7 @@ Friend NotInheritable Class UserPrintReport
             PrintGlobals.CurrentDatabase = PrintPreviewCache.GetParentDatabase(o_usrThis, 653, 719)
             PrintGlobals.CurrentObject = o_usrThis
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -154,7 +154,7 @@ Friend NotInheritable Class UserPrintReport
                                       PrintPreviewBuilder2.DecodeString(1710165885, 8), _
                                       LanguageRegistry.DecodeString(757235935, 6))
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -206,7 +206,7 @@ Friend NotInheritable Class UserPrintReport
                                       EncodedStrings.LookupString(1149209489, 0), _
                                       LanguageRegistry.DecodeString(757235929, 0))
 
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 

@@ -21,7 +21,7 @@ Partial Friend Class ViewPrinter
         Dim description As String = ""
 
         Try
-            If PrintGlobals.IsConnected Then
+            If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
 
@@ -33,11 +33,11 @@ Partial Friend Class ViewPrinter
             Me.ApplyPageSetup(section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintOnNewPage))
             Me.RenderTreeNode(node, view, True, description)
 
-            If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintProperties) And Not PrintGlobals.IsConnected Then
+            If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintProperties) And Not PrintGlobals.IsOutputCancelled Then
                 Me.RenderProperties(view)
             End If
 
-            If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsConnected Then
+            If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintExtendedProperties) And Not PrintGlobals.IsOutputCancelled Then
                 ' As in the other report classes, a lone property of this name is left out.
                 If view.ExtendedProperties.Count > 0 AndAlso Not (view.ExtendedProperties.Count = 1 And view.ExtendedProperties(0).Name = ObjectPrintPreview.DecodeResourceString(676699355, 1)) Then
                     Me.RenderExtendedProperties(view)
@@ -45,15 +45,15 @@ Partial Friend Class ViewPrinter
             End If
 
             ' TextHeader and TextBody together give the complete view text.
-            If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintScript) And Not PrintGlobals.IsConnected Then
+            If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintScript) And Not PrintGlobals.IsOutputCancelled Then
                 Me.RenderSourceScript(view.TextHeader & view.TextBody, True)
             End If
 
-            If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintPermissions) And Not PrintGlobals.IsConnected Then
+            If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintPermissions) And Not PrintGlobals.IsOutputCancelled Then
                 Me.RenderPermissionList(view.EnumObjectPermissions())
             End If
 
-            If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintDependencies) And Not PrintGlobals.IsConnected Then
+            If section.IsDetailEnabled(PrintGlobals.enDetailLevel.dlPrintDependencies) And Not PrintGlobals.IsOutputCancelled Then
                 Me.RenderDependencies(view)
             End If
 

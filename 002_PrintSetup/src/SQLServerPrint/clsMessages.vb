@@ -234,9 +234,9 @@ Namespace Global.SQLServerPrint
             Try
                 ' This runs once per call, including each nested call for a child container.
                 PrintGlobals.Logger.Record(bln.sKeywords, ViewPrinter.ResolveText(1555217501, 1), "")
-                ' Returns False while connected and leaves every caption untouched. Otherwise the
+                ' Returns False once the output is cancelled and leaves every caption untouched. Otherwise the
                 ' result is True, even when an exception was logged.
-                If PrintGlobals.IsConnected Then
+                If PrintGlobals.IsOutputCancelled Then
                     Return False
                 End If
                 For Each cntrlKid In cntrlParent.Controls
