@@ -41,7 +41,7 @@ Friend Module PrintGlobals
     Friend HasErrors As Boolean
     Friend ObjectMap As New SortedList()
     Friend PageCount As Integer
-    Friend IsCancelled As Boolean
+    Friend IsLoadingSettings As Boolean
     Friend Settings As New LanguageRegistry()
     Friend MessageCatalog As clsMessages
     Friend UserOptions As ReportSettings

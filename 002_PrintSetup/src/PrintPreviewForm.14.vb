@@ -111,15 +111,15 @@ Partial Friend NotInheritable Class PrintPreviewForm
     End Sub
 
     Private Sub SyncFirstColor(ByVal sender As Object, ByVal e As EventArgs)
-        ' IsCancelled is set while HandleApplyClick reloads the settings, so control changes
+        ' IsLoadingSettings is set while HandleApplyClick reloads the settings, so control changes
         ' made by that reload are not copied back into the options.
-        If Not PrintGlobals.IsCancelled Then
+        If Not PrintGlobals.IsLoadingSettings Then
             PrintGlobals.UserOptions.Margins.ShowGrid = CheckBox48.Checked
         End If
     End Sub
 
     Private Sub SyncSecondColor(ByVal sender As Object, ByVal e As EventArgs)
-        If Not PrintGlobals.IsCancelled Then
+        If Not PrintGlobals.IsLoadingSettings Then
             PrintGlobals.UserOptions.Margins.ShowBorder = CheckBox45.Checked
         End If
     End Sub
@@ -130,7 +130,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 
         Try
 
-            If Not PrintGlobals.IsCancelled Then
+            If Not PrintGlobals.IsLoadingSettings Then
 
                 ' Stored as an HTML colour string, e.g. "#1A2B3C" for red 26, green 43, blue
                 ' 60. The value is read from the picker rather than from e.
@@ -182,7 +182,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 
         Try
 
-            If Not PrintGlobals.IsCancelled Then
+            If Not PrintGlobals.IsLoadingSettings Then
 
                 ' Unlike the other colours, the border colour is stored as a Color, and only
                 ' for _dividers(1).
@@ -200,7 +200,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
         Dim procName As String = LanguageRegistry.DecodeString(757235933, 4)
         Try
 
-            If Not PrintGlobals.IsCancelled Then
+            If Not PrintGlobals.IsLoadingSettings Then
 
                 ' The selected text is parsed as a Double and rounded to a Long with banker's
                 ' rounding, so "2.5" gives 2 and "1.5" gives 2. With no selection or
@@ -255,12 +255,12 @@ Partial Friend NotInheritable Class PrintPreviewForm
             ' The flag is held while LoadSettings fills the controls, so the change handlers
             ' neither write back nor rebuild the preview for each control. The preview is then
             ' built once after the flag is cleared.
-            PrintGlobals.IsCancelled = True
+            PrintGlobals.IsLoadingSettings = True
 
             GetPrintPreviewControl25().Capture = False
             LoadSettings()
 
-            PrintGlobals.IsCancelled = False
+            PrintGlobals.IsLoadingSettings = False
             BuildReportPreview(False)
             GetPrintPreviewControl25().Capture = True
 

@@ -5,26 +5,26 @@ Partial Friend NotInheritable Class PrintPreviewForm
     ''' The check box shows the inverse of ColorMode (see LoadSettings), so it is stored inverted.
     ''' </summary>
     Private Sub CheckBox19Changed(ByVal sender As Object, ByVal e As EventArgs)
-        If Not PrintGlobals.IsCancelled Then
+        If Not PrintGlobals.IsLoadingSettings Then
             PrintGlobals.UserOptions.Fonts.ColorMode = Not CheckBox19.Checked
             BuildReportPreview(False)
         End If
     End Sub
 
     Private Sub CheckBox33Changed(ByVal sender As Object, ByVal e As EventArgs)
-        If Not PrintGlobals.IsCancelled Then
+        If Not PrintGlobals.IsLoadingSettings Then
             PrintGlobals.UserOptions.Header.PageBreakAfter = CheckBox33.Checked
         End If
     End Sub
 
     Private Sub CheckBox35Changed(ByVal sender As Object, ByVal e As EventArgs)
-        If Not PrintGlobals.IsCancelled Then
+        If Not PrintGlobals.IsLoadingSettings Then
             PrintGlobals.UserOptions.Header.Enabled = CheckBox35.Checked
         End If
     End Sub
 
     Private Sub CheckBox40Changed(ByVal sender As Object, ByVal e As EventArgs)
-        If Not PrintGlobals.IsCancelled Then
+        If Not PrintGlobals.IsLoadingSettings Then
             PrintGlobals.UserOptions.Footer.Enabled = CheckBox40.Checked
         End If
     End Sub
@@ -34,7 +34,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
     ''' </summary>
     Private Sub CheckBox47Changed(ByVal sender As Object, ByVal e As EventArgs)
         NumericUpDown46.Enabled = CheckBox47.Checked
-        If Not PrintGlobals.IsCancelled Then
+        If Not PrintGlobals.IsLoadingSettings Then
             PrintGlobals.UserOptions.Scale.Enabled = CheckBox47.Checked
         End If
     End Sub
@@ -44,7 +44,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
     ''' </summary>
     Private Sub ComboBox20Changed(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            If Not PrintGlobals.IsCancelled Then
+            If Not PrintGlobals.IsLoadingSettings Then
                 For Each entry As ListEntry In ListBox16.SelectedItems
                     PrintGlobals.UserOptions.Fonts.CustomFontItems.Item(entry.GetSecondValue()).Name = CStr(ComboBox20.SelectedItem)
                 Next
@@ -59,7 +59,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 
     Private Sub ComboBox18Changed(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            If Not PrintGlobals.IsCancelled Then
+            If Not PrintGlobals.IsLoadingSettings Then
                 For Each entry As ListEntry In ListBox16.SelectedItems
                     PrintGlobals.UserOptions.Fonts.CustomFontItems.Item(entry.GetSecondValue()).Size = CSng(CStr(ComboBox18.SelectedItem))
                 Next
@@ -78,7 +78,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
     ''' </summary>
     Private Sub LanguageComboChanged(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            If Not PrintGlobals.IsCancelled Then
+            If Not PrintGlobals.IsLoadingSettings Then
                 PrintGlobals.UserOptions.PageSetup.Margins.Unit = DirectCast(LanguageCombo.SelectedItem, ListEntry).GetSecondValue()
                 SaveLayoutSettings()
                 BuildReportPreview(False)
@@ -93,7 +93,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
     ''' </summary>
     Private Sub ThemeComboChanged(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            If Not PrintGlobals.IsCancelled Then
+            If Not PrintGlobals.IsLoadingSettings Then
                 PrintGlobals.UserOptions.PageSetup.PaperKind = CType(CInt(DirectCast(ThemeCombo.SelectedItem, ListEntry).GetSecondValue()), System.Drawing.Printing.PaperKind)
                 BuildReportPreview(False)
             End If

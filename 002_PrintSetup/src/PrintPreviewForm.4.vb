@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
         Dim fontItem As S1PrintPreviewControl.clsFontItem
 
         Try
-            If Not PrintGlobals.IsCancelled Then
+            If Not PrintGlobals.IsLoadingSettings Then
                 For Each entry As ListEntry In ListBox16.SelectedItems
                     fontItem = PrintGlobals.UserOptions.Fonts.CustomFontItems.Item(entry.GetSecondValue())
                     fontItem.Foreground = ColorTranslator.ToHtml(e.color)
@@ -32,7 +32,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
     End Sub
 
     Private Sub InitializeSettings(ByVal sender As Object, ByVal e As EventArgs)
-        If Not PrintGlobals.IsCancelled Then
+        If Not PrintGlobals.IsLoadingSettings Then
             ' The chosen printer is stored before the paper list and preview are rebuilt from
             ' it.
             PrintGlobals.UserOptions.Printer.PrinterName = CStr(ProfileCombo.SelectedItem)
@@ -166,7 +166,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
     Private Sub ApplyFormSettings(ByVal sender As Object, ByVal e As EventArgs)
         Dim settings As ReportSettings
 
-        If Not PrintGlobals.IsCancelled Then
+        If Not PrintGlobals.IsLoadingSettings Then
             settings = PrintGlobals.UserOptions
 
             If sender Is FontCombo Then
@@ -203,15 +203,15 @@ Partial Friend NotInheritable Class PrintPreviewForm
 
     ''' <summary>
     ''' LoadSettings repopulates the controls, and their change handlers skip writing to
-    ''' UserOptions while IsCancelled is True, so the loaded values are not written straight
+    ''' UserOptions while IsLoadingSettings is True, so the loaded values are not written straight
     ''' back. Clearing IsPreviewMode afterwards lets colour changes redraw the preview again.
     ''' </summary>
     Private Sub RefreshTreeView(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        PrintGlobals.IsCancelled = True
+        PrintGlobals.IsLoadingSettings = True
 
         LoadSettings()
 
-        PrintGlobals.IsCancelled = False
+        PrintGlobals.IsLoadingSettings = False
 
         _controls.IsPreviewMode = False
 
@@ -221,7 +221,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
     Private Sub ApplyPreviewSettings(ByVal sender As Object, ByVal e As EventArgs)
         Dim settings As ReportSettings
 
-        If Not PrintGlobals.IsCancelled Then
+        If Not PrintGlobals.IsLoadingSettings Then
             settings = PrintGlobals.UserOptions
 
             If sender Is AlignCombo Then

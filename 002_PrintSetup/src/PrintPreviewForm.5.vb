@@ -43,7 +43,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 
             ' Stays True for the whole load. It is reset only at the end of the Try block, so
             ' an exception leaves it True.
-            PrintGlobals.IsCancelled = True
+            PrintGlobals.IsLoadingSettings = True
             ' Clearing first means the root nodes added below start at index 0, with Fonts
             ' first. The selection near the end depends on that order.
             ControlHelpers.ClearTreeNodes(PrintPreviewBuilder3.GetNodes(GetTreeView21(), 246, 172), 102, 71)
@@ -336,7 +336,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
             GetTreeView21().SelectedNode = GetTreeView21().Nodes(0)
 
             ' Reached only when every step above succeeded.
-            PrintGlobals.IsCancelled = False
+            PrintGlobals.IsLoadingSettings = False
 
         Catch oEx As Exception
             ' The error is logged and swallowed, so the caller is not told that the load

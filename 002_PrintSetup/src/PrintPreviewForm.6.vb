@@ -63,7 +63,7 @@ Partial Friend Class PrintPreviewForm
 	End Sub
 
 	Private Sub UpdateOptionsState(ByVal sender As Object, ByVal e As System.EventArgs)
-		If Not PrintGlobals.IsCancelled Then
+		If Not PrintGlobals.IsLoadingSettings Then
 			' Only a single selection applies a font. This call passes False, while
 			' ApplyNodeOptions passes True.
 			If ApplicationRolePrinter.GetSelectedItems(GetListBox16(), 667, 715).Count = 1 Then
@@ -126,7 +126,7 @@ Partial Friend Class PrintPreviewForm
 	End Sub
 
 	Private Sub OnOrientationChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-		If Not PrintGlobals.IsCancelled Then
+		If Not PrintGlobals.IsLoadingSettings Then
 			' Both radios raise this event when checked and when unchecked. Only the one now
 			' checked changes the orientation, so each switch acts once.
 			If sender Is Me.GetFirstRadio() Then

@@ -6,7 +6,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
             ' Raising this flag for the whole load keeps handlers that check it, such as the
             ' toolbar handler, from rebuilding the preview while controls are filled; Finally
             ' clears it even after an error.
-            PrintGlobals.IsCancelled = True
+            PrintGlobals.IsLoadingSettings = True
             Me.Cursor = Cursors.WaitCursor
             ' Each range is set before its value, because a NumericUpDown value outside
             ' Minimum..Maximum raises an exception.
@@ -121,14 +121,14 @@ Partial Friend NotInheritable Class PrintPreviewForm
             PrintGlobals.LogError(ex, LanguageRegistry.DecodeString(757235934, 7))
             Me.Cursor = Cursors.Default
         Finally
-            PrintGlobals.IsCancelled = False
+            PrintGlobals.IsLoadingSettings = False
         End Try
     End Sub
 
     Private Sub HandleToolBarButtonClick(ByVal sender As Object, ByVal e As ToolBarButtonClickEventArgs)
         Dim fontItem As S1PrintPreviewControl.clsFontItem
         Try
-            If Not PrintGlobals.IsCancelled Then
+            If Not PrintGlobals.IsLoadingSettings Then
                 ' The pressed button's state is applied to every selected font entry. The
                 ' preview is rebuilt once, after all of them have changed.
                 For Each item As ListEntry In GetListBox16().SelectedItems

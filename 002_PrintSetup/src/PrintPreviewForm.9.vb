@@ -63,13 +63,13 @@ Partial Friend NotInheritable Class PrintPreviewForm
 
     End Sub
     ''' <summary>
-    ''' This runs after validation. While PrintGlobals.IsCancelled is set, nothing is stored and the
+    ''' This runs after validation. While PrintGlobals.IsLoadingSettings is set, nothing is stored and the
     ''' preview is not rebuilt. It reads GetRetryUpDown, the control that ValidateLeftMargin checks.
     ''' </summary>
     Private Sub ApplyLeftMargin(sender As System.Object, e As System.EventArgs)
 
         Dim nValue As Decimal
-        If PrintGlobals.IsCancelled = False Then
+        If PrintGlobals.IsLoadingSettings = False Then
             nValue = GetRetryUpDown().Value
             PrintGlobals.UserOptions.PageSetup.Margins.Left = nValue
             BuildReportPreview(False)
@@ -81,7 +81,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
     ''' preview.
     ''' </summary>
     Private Sub ApplyTopMargin(sender As Object, e As EventArgs)
-        If PrintGlobals.IsCancelled = False Then PrintGlobals.UserOptions.Header.FileName = TextBox34.Text
+        If PrintGlobals.IsLoadingSettings = False Then PrintGlobals.UserOptions.Header.FileName = TextBox34.Text
 
     End Sub
     Private Sub ValidateTopMargin(sender As System.Object, e As System.ComponentModel.CancelEventArgs)
@@ -100,7 +100,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
     Private Sub ApplyRightMargin(sender As System.Object, e As System.EventArgs)
 
         Dim nValue As Decimal
-        If PrintGlobals.IsCancelled = False Then
+        If PrintGlobals.IsLoadingSettings = False Then
             nValue = GetIntervalUpDown().Value
             PrintGlobals.UserOptions.PageSetup.Margins.Right = nValue
             BuildReportPreview(False)
@@ -132,7 +132,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
     Private Sub ApplyBottomMargin(sender As Object, e As EventArgs)
 
         Dim nValue As Decimal
-        If PrintGlobals.IsCancelled = False Then
+        If PrintGlobals.IsLoadingSettings = False Then
             nValue = GetDelayUpDown().Value
             PrintGlobals.UserOptions.PageSetup.Margins.Bottom = nValue
             BuildReportPreview(False)
@@ -152,7 +152,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
     Private Sub ApplyLineWidth(sender As Object, e As EventArgs)
 
         Dim nValue As Decimal
-        If PrintGlobals.IsCancelled = False Then
+        If PrintGlobals.IsLoadingSettings = False Then
             nValue = GetPortUpDown().Value
             PrintGlobals.UserOptions.PageSetup.Margins.Top = nValue
             BuildReportPreview(False)
@@ -164,7 +164,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
     ''' The font family is stored without rebuilding the preview.
     ''' </summary>
     Private Sub ApplyFontFamily(sender As Object, e As System.EventArgs)
-        If PrintGlobals.IsCancelled = False Then PrintGlobals.UserOptions.Fonts.FamilyName = TextBox41.Text
+        If PrintGlobals.IsLoadingSettings = False Then PrintGlobals.UserOptions.Fonts.FamilyName = TextBox41.Text
     End Sub
 
 #End Region
