@@ -46,7 +46,7 @@ Public Class S1RenderArea
         ' CalcSize runs while the text sits in the document body, and the Remove right after keeps
         ' this measuring object out of the printed output.
         Me._S1PrintDocument.Body.Children.Add(rt)
-        Dim sz As SizeD = rt.CalcSize(CType(clsFonts.Ⴐ(2079971168, 3), Unit), CType(clsFonts.Ⴐ(2079971169, 2), Unit))
+        Dim sz As SizeD = rt.CalcSize(CType(clsFonts.DecodeString(2079971168, 3), Unit), CType(clsFonts.DecodeString(2079971169, 2), Unit))
         Me._S1PrintDocument.Body.Children.Remove(rt)
         CalcHeight = sz.Height()
     End Function
@@ -58,12 +58,12 @@ Public Class S1RenderArea
         Try
             rt = New RenderText(Text, TextStyle)
             Me._S1PrintDocument.Body.Children.Add(rt)
-            Dim sz As SizeD = rt.CalcSize(CType(clsFonts.Ⴐ(2079971170, 1), Unit), CType(clsFonts.Ⴐ(2079971173, 6), Unit))
+            Dim sz As SizeD = rt.CalcSize(CType(clsFonts.DecodeString(2079971170, 1), Unit), CType(clsFonts.DecodeString(2079971173, 6), Unit))
             Me._S1PrintDocument.Body.Children.Remove(rt)
             rt = Nothing
             tw = sz.Width
         Catch e As Exception
-            MsgBox(clsFonts.Ⴐ(2079971198, 6) + Text + clsFonts.Ⴐ(2079971173, 2) + e.ToString())
+            MsgBox(clsFonts.DecodeString(2079971198, 6) + Text + clsFonts.DecodeString(2079971173, 2) + e.ToString())
         End Try
         CalcText = tw
     End Function
@@ -89,9 +89,9 @@ Public Class S1RenderArea
             rt.Style.Parent = style
             rt.Style.AmbientParent = style
             'Special handling for special string
-            If FooterText.Trim() <> clsFonts.Ⴐ(2079971043, 4) Then
-                rt.Style.Borders.Top = New LineDef(CType(clsFonts.Ⴐ(2079971042, 0), Unit), Color.DarkGray)
-                rt.Style.Spacing.Top = CType(clsFonts.Ⴐ(2079971070, 6), Unit)
+            If FooterText.Trim() <> clsFonts.DecodeString(2079971043, 4) Then
+                rt.Style.Borders.Top = New LineDef(CType(clsFonts.DecodeString(2079971042, 0), Unit), Color.DarkGray)
+                rt.Style.Spacing.Top = CType(clsFonts.DecodeString(2079971070, 6), Unit)
             End If
         End If
         CreatePageFooter = rt
@@ -115,8 +115,8 @@ Public Class S1RenderArea
             rt.Style.Parent = style
             rt.Style.AmbientParent = style
 
-            rt.Style.Borders.Bottom = New LineDef(CType(clsFonts.Ⴐ(2079971044, 6), Unit), Color.DarkGray)
-            rt.Style.Spacing.Bottom = CType(clsFonts.Ⴐ(2079971067, 3), Unit)
+            rt.Style.Borders.Bottom = New LineDef(CType(clsFonts.DecodeString(2079971044, 6), Unit), Color.DarkGray)
+            rt.Style.Spacing.Bottom = CType(clsFonts.DecodeString(2079971067, 3), Unit)
         End If
         CreatePageHeader = rt
     End Function

@@ -19,7 +19,7 @@ Namespace S1PrintPreviewControl
 			Dim context As RenderFragment = TryCast(shapeParams.Context, RenderFragment)
 
 			Dim tableFragment As RenderTableFragment = TryCast(PreviewHelpers.TraceLogger.GetParentFragment(context, 905, 973), RenderTableFragment)
-			Dim f As RenderObject = clsFonts.ႳႠ(My.MyApplication.GetRenderFragment(S1RenderGrid.GetFragmentChildren(PreviewHelpers.TraceLogger.GetParentFragment(context, 153, 221), 1020, 914), S1RenderGrid.GetFragmentIndex(context, 287, 333), 444, 430), 717, 725)
+			Dim f As RenderObject = clsFonts.GetFragmentObject(My.MyApplication.GetRenderFragment(S1RenderGrid.GetFragmentChildren(PreviewHelpers.TraceLogger.GetParentFragment(context, 153, 221), 1020, 914), S1RenderGrid.GetFragmentIndex(context, 287, 333), 444, 430), 717, 725)
 			Dim str() As String = My.MyComputer.SplitString(My.MyComputer.ToStringValue(clsFontItems.GetUserData(f, 342, 327), 883, 810), New Char() {" "c}, 287, 308)
 			' The user data must hold at least two space-separated parts, or this index throws.
 			Dim t2 As String = str(1)
@@ -27,7 +27,7 @@ Namespace S1PrintPreviewControl
 			Dim check As Boolean = clsFontItems.IndexOfChar(t2, ","c, 525, 517) >= 0
 			Dim c As Color
 			If check Then
-				Dim t1() As String = clsFontItem.ႤႭ(t2, ",", -1, CompareMethod.Binary, 799, 881)
+				Dim t1() As String = clsFontItem.SplitText(t2, ",", -1, CompareMethod.Binary, 799, 881)
 				check = My.MyComputer.GetUpperBound(t1, 1, 581, 543) = 2
 				If check Then
 					c = My.MyApplication.MakeArgbColor(S1RenderDivider.ParseByte(t1(0), 681, 705), S1RenderDivider.ParseByte(t1(1), 153, 241), S1RenderDivider.ParseByte(t1(2), 829, 853), 464, 418)
@@ -40,10 +40,10 @@ Namespace S1PrintPreviewControl
 				c = PreviewHelpers.TraceLogger.ColorFromName(t2, 12, 74)
 			End If
 			Using regular As New Font("", 8.0F)
-			PreviewHelpers.PreviewHelpers2.DrawText(g, "", regular, clsFontItem.ႤႠ(732, 732), New PointF(0.0F, 0.0F), 785, 856)
+			PreviewHelpers.PreviewHelpers2.DrawText(g, "", regular, clsFontItem.GetTextBrush(732, 732), New PointF(0.0F, 0.0F), 785, 856)
 			' Corner radius is half the font height, e.g. height 16 gives radius 8.
 			Dim filletDiam As Single = S1RenderDivider.GetFontHeight(regular, g, 669, 697) / 2.0F
-			Dim bRect As Rectangle = New Rectangle(CInt(Fix(clsFontItem.ႰႥ(CSng(clsFontItem.ႤႼ(drawBoundsPx, 136, 182) - filletDiam), 757, 711))), drawBoundsPx.Top, CInt(filletDiam), drawBoundsPx.Height)
+			Dim bRect As Rectangle = New Rectangle(CInt(Fix(clsFontItem.Floor(CSng(clsFontItem.GetRight(drawBoundsPx, 136, 182) - filletDiam), 757, 711))), drawBoundsPx.Top, CInt(filletDiam), drawBoundsPx.Height)
 			Using p As New Pen(c, CSng(w))
 			' The arc box is twice the radius, so each quarter arc spans exactly one radius.
 			g.DrawArc(p, bRect.Left, bRect.Top, bRect.Width * 2, bRect.Width * 2, -90, -90)

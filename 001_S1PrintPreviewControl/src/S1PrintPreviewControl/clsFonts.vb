@@ -38,17 +38,13 @@ Public Class clsFonts
         Return DecodeString(code, offset)
     End Function
 
-    Friend Shared Function Ⴐ(ByVal code As Integer, ByVal offset As Integer) As String
-        Return DecodeString(code, offset)
-    End Function
-
     Friend Shared Function GetApplicationInfo(ByVal application As Microsoft.VisualBasic.ApplicationServices.ApplicationBase, ByVal key1 As Integer, ByVal key2 As Integer) As Microsoft.VisualBasic.ApplicationServices.AssemblyInfo
         Do Until (key2 Xor key1) = 1
         Loop
         Return application.Info
     End Function
 
-    Friend Shared Function ႳႠ(ByVal fragment As C1.C1Preview.RenderFragment, ByVal key1 As Integer, ByVal key2 As Integer) As C1.C1Preview.RenderObject
+    Friend Shared Function GetFragmentObject(ByVal fragment As C1.C1Preview.RenderFragment, ByVal key1 As Integer, ByVal key2 As Integer) As C1.C1Preview.RenderObject
         Do Until (key2 Xor key1) = 24
         Loop
         Return fragment.RenderObject
@@ -125,25 +121,25 @@ Public Class clsFontItem
         switch.Enabled = value
     End Sub
 
-    Friend Shared Function ႤႠ(ByVal key1 As Integer, ByVal key2 As Integer) As Brush
+    Friend Shared Function GetTextBrush(ByVal key1 As Integer, ByVal key2 As Integer) As Brush
         Do Until (key2 Xor key1) = 0
         Loop
         Return Brushes.Black
     End Function
 
-    Friend Shared Function ႤႭ(ByVal text As String, ByVal delimiter As String, ByVal limit As Integer, ByVal compare As CompareMethod, ByVal key1 As Integer, ByVal key2 As Integer) As String()
+    Friend Shared Function SplitText(ByVal text As String, ByVal delimiter As String, ByVal limit As Integer, ByVal compare As CompareMethod, ByVal key1 As Integer, ByVal key2 As Integer) As String()
         Do Until (key2 Xor key1) = 110
         Loop
         Return Split(text, delimiter, limit, compare)
     End Function
 
-    Friend Shared Function ႤႼ(ByVal bounds As Rectangle, ByVal key1 As Integer, ByVal key2 As Integer) As Single
+    Friend Shared Function GetRight(ByVal bounds As Rectangle, ByVal key1 As Integer, ByVal key2 As Integer) As Single
         Do Until (key2 Xor key1) = 62
         Loop
         Return bounds.Right
     End Function
 
-    Friend Shared Function ႰႥ(ByVal value As Single, ByVal key1 As Integer, ByVal key2 As Integer) As Double
+    Friend Shared Function Floor(ByVal value As Single, ByVal key1 As Integer, ByVal key2 As Integer) As Double
         Do Until (key2 Xor key1) = 50
         Loop
         Return Math.Floor(value)
