@@ -4,7 +4,7 @@ Imports Microsoft.SqlServer.Management.Smo
 
 ''' <summary>
 ''' Each kind of report, called as ScriptTreeNodes calls it, holds its object's data from the sample catalogue.
-''' The user-defined function and the database DDL trigger are missing: their reports hold none of it (see issue 8).
+''' The user-defined function and the database DDL trigger are missing: a hidden property lookup ends their reports, which hold none of it.
 ''' </summary>
 Public Class ReportTests
     Private Shared Function Printed(ByVal smoObject As Object, ByVal print As Action(Of S1PrintDocument, Form, TreeNode)) As String
