@@ -574,7 +574,7 @@ Friend Module PrintGlobals
         Dim objStyle As Style
 
         objGrid = New S1RenderGrid(objArea)
-        objStyle = objArea.S1PrintDocument.getStyle(CType(192, enFonts))
+        objStyle = objArea.S1PrintDocument.getStyle(enFonts.TOKEN_COLUMN_HEADER)
 
         With objGrid
             .Style.GridLines.All = New LineDef(New Unit(LanguageRegistry.DecodeString(757235803, 7)), ParseColor(UserOptions.Margins.GridLineColor))
@@ -584,7 +584,7 @@ Friend Module PrintGlobals
             Else
                 .HeaderStyle.BackColor = Color.LightGray
             End If
-            .TextStyle = objArea.S1PrintDocument.getStyle(CType(29, enFonts))
+            .TextStyle = objArea.S1PrintDocument.getStyle(enFonts.TOKEN_Text)
         End With
 
         Return objGrid

@@ -42,7 +42,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 			_controls.RenderSourceCode = New S1RenderSourceCode(ObjectAccessors.GetPrintDocument(_controls.RenderAreaMain, 321, 268))
 
 			code = _controls.RenderSourceCode
-			lineNumberStyle = PrintPreviewPane.GetFontStyle(_controls.PrintDocumentMain, CType(2, enFonts), 809, 895)
+			lineNumberStyle = PrintPreviewPane.GetFontStyle(_controls.PrintDocumentMain, enFonts.TOKEN_Line_Number, 809, 895)
 			ApplicationRolePrinter.SetOutputLineNumbers(code, True, 236, 236)
 			ReportPreviewBuilder.SetLineNumberIncrement(code, PrintGlobals.UserOptions.Printing.LineNumberIncrement, 544, 568)
 			' The line-number style takes font 2 as both parent and ambient parent, so numbers
@@ -93,7 +93,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 
 				ElseIf PrintPreviewBuilder2.CompareStrings(line, ViewPrinter.ResolveText(1555218126, 5), False, 236, 215) = 0 Then
 					If PrintPreviewBuilder2.CompareStrings(PrintGlobals.ReplaceTokens(source), ObjectPrintPreview.DecodeResourceString(676699184, 8), False, 311, 268) = 0 Then
-						Me.ApplyFontStyle(CType(5, enFonts), False)
+						Me.ApplyFontStyle(enFonts.TOKEN_Comment, False)
 						renderObject = LoadRenderObject(line)
 						' This loop ends when source reaches the compared value or when the
 						' marker branch exits.
@@ -110,13 +110,13 @@ Partial Friend NotInheritable Class PrintPreviewForm
 							ElseIf PrintPreviewBuilder2.CompareStrings(line, ObjectPrintPreview.DecodeString(273805159, 1), False, 914, 937) = 0 Then
 								ReportPreviewBuilder.AppendNewLine(_controls.RenderSourceCode, 183, 243)
 								TypeResolver.SetStartLineNumber(_controls.RenderSourceCode, PrintGlobals.PageCount, 48, 97)
-								Me.ApplyFontStyle(CType(5, enFonts), False)
+								Me.ApplyFontStyle(enFonts.TOKEN_Comment, False)
 							Else
 								renderObject = LoadRenderObject(line)
 							End If
 						End While
 					Else
-						Me.ApplyFontStyle(CType(22, enFonts), False)
+						Me.ApplyFontStyle(enFonts.TOKEN_Identifier, False)
 						renderObject = LoadRenderObject(line)
 						line = PrintGlobals.TrimQuotes(source)
 					End If
@@ -155,9 +155,9 @@ Partial Friend NotInheritable Class PrintPreviewForm
 					' A block recognised as SQL gets font 23; anything else gets the plain
 					' font 22.
 					If PrintGlobals.Settings.CheckLanguageSupport(block, PrintGlobals.enSupportedLanguages.SQL) Then
-						Me.ApplyFontStyle(CType(23, enFonts), False)
+						Me.ApplyFontStyle(enFonts.TOKEN_Keyword, False)
 					Else
-						Me.ApplyFontStyle(CType(22, enFonts), False)
+						Me.ApplyFontStyle(enFonts.TOKEN_Identifier, False)
 					End If
 					renderObject = LoadRenderObject(block)
 
@@ -167,7 +167,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 					OrElse PrintPreviewBuilder2.CompareStrings(line, PrintPreviewBuilder2.DecodeString(1710164088, 8), False, 851, 872) = 0 Then
 					' Checks the transformed source without moving past the current line.
 					If PrintPreviewBuilder2.CompareStrings(PrintGlobals.ReplaceTokens(source), ObjectPrintPreview.DecodeResourceString(676699828, 6), False, 425, 402) = 0 Then
-						Me.ApplyFontStyle(CType(5, enFonts), False)
+						Me.ApplyFontStyle(enFonts.TOKEN_Comment, False)
 						renderObject = LoadRenderObject(line)
 						While True
 							line = PrintGlobals.TrimQuotes(source)
@@ -192,12 +192,12 @@ Partial Friend NotInheritable Class PrintPreviewForm
 								Exit While
 							End If
 						End While
-						Me.ApplyFontStyle(CType(29, enFonts), False)
+						Me.ApplyFontStyle(enFonts.TOKEN_Text, False)
 						renderObject = LoadRenderObject(block)
 					End If
 
 				ElseIf PrintPreviewBuilder2.CompareStrings(line, ViewPrinter.ResolveText(1555218408, 2), False, 823, 780) = 0 Then
-					Me.ApplyFontStyle(CType(28, enFonts), False)
+					Me.ApplyFontStyle(enFonts.TOKEN_String, False)
 					renderObject = LoadRenderObject(line)
 					While True
 						line = PrintGlobals.TrimQuotes(source)
@@ -220,7 +220,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 					End While
 
 				ElseIf PrintPreviewBuilder2.CompareStrings(line, ViewPrinter.ResolveText(1555218398, 8), False, 774, 829) = 0 Then
-					Me.ApplyFontStyle(CType(28, enFonts), False)
+					Me.ApplyFontStyle(enFonts.TOKEN_String, False)
 					renderObject = LoadRenderObject(line)
 					While True
 						line = PrintGlobals.TrimQuotes(source)
@@ -236,7 +236,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 					End While
 
 				ElseIf line = EncodedStrings.LookupString(1149210070, 3) Then
-					Me.ApplyFontStyle(CType(22, enFonts), False)
+					Me.ApplyFontStyle(enFonts.TOKEN_Identifier, False)
 					renderObject = LoadRenderObject(line)
 					While True
 						line = PrintGlobals.TrimQuotes(source)
@@ -258,7 +258,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 					blocks(CInt(blockIndex)) = block
 
 				Else
-					Me.ApplyFontStyle(CType(22, enFonts), False)
+					Me.ApplyFontStyle(enFonts.TOKEN_Identifier, False)
 					renderObject = LoadRenderObject(line)
 					' Unmatched lines are rendered in font 22, one at a time.
 					line = PrintGlobals.TrimQuotes(source)

@@ -39,7 +39,7 @@ Friend Class ReportBuilder
         m_IndexBuilder = index
         m_TocBuilder = toc
         m_Document = document
-        m_HeaderStyle = m_Document.getStyle(CType(190, S1PrintPreviewControl.enFonts))
+        m_HeaderStyle = m_Document.getStyle(S1PrintPreviewControl.enFonts.TOKEN_MAIN_HEADER)
         ' m_HeaderStyle is the parent of every cell in the header table built by
         ' RenderTreeNode, so changes here reach all of those cells.
         With m_HeaderStyle
@@ -50,8 +50,8 @@ Friend Class ReportBuilder
             End If
             .TextAlignHorz = CType(1, C1.C1Preview.AlignHorzEnum)
         End With
-        m_BodyStyle = m_Document.getStyle(CType(191, S1PrintPreviewControl.enFonts))
-        m_CaptionStyle = m_Document.getStyle(CType(29, S1PrintPreviewControl.enFonts))
+        m_BodyStyle = m_Document.getStyle(S1PrintPreviewControl.enFonts.TOKEN_SUB_HEADER)
+        m_CaptionStyle = m_Document.getStyle(S1PrintPreviewControl.enFonts.TOKEN_Text)
 
         productCode = CType(Me.CheckProductCode(PrintGlobals.UserOptions.Connection.UserName, PrintGlobals.UserOptions.Connection.SerialNumber), PrintGlobals.PRODUCT_CODES)
         ' Only these two product codes count as registered. Every other value clears the flag,
@@ -204,7 +204,7 @@ Friend Class ReportBuilder
         Dim errorContext As String = LanguageRegistry.DecodeString(757235931, 2)
         Try
             PrintGlobals.Logger.Record(PrintPreviewBuilder2.DecodeString(1710164120, 0), EncodedStrings.LookupString(1149209913, 1), LanguageRegistry.DecodeString(757235928, 1))
-            messageStyle = m_Document.getStyle(CType(191, S1PrintPreviewControl.enFonts))
+            messageStyle = m_Document.getStyle(S1PrintPreviewControl.enFonts.TOKEN_SUB_HEADER)
             Me.AppendLine(message)
             ReportPreviewBuilder.AddParagraph(m_Area, message, messageStyle, CType(ObjectPrintPreview.DecodeString(273804356, 7), C1.C1Preview.Unit), CType(LanguageRegistry.DecodeString(757235803, 7), C1.C1Preview.Unit), 149, 147)
         Catch ex As System.Exception
@@ -323,7 +323,7 @@ Friend Class ReportBuilder
                 End Try
             End With
 
-            captionStyle = m_Document.getStyle(CType(29, S1PrintPreviewControl.enFonts))
+            captionStyle = m_Document.getStyle(S1PrintPreviewControl.enFonts.TOKEN_Text)
             With typeCell
                 .Style.Parent = m_HeaderStyle
                 .Style.AmbientParent = m_HeaderStyle
@@ -333,7 +333,7 @@ Friend Class ReportBuilder
                     ' CurrentDatabase can be Nothing; the type text is then built without a
                     ' database name.
                     If PrintGlobals.CurrentDatabase IsNot Nothing Then
-                        .Text = PrintGlobals.GetFormMessage(CType(12, PrintGlobals.enFORM_IDS), ObjectPrintPreview.DecodeString(273804380, 5), TypeName(item), PrintGlobals.CurrentDatabase.Name)
+                        .Text = PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, ObjectPrintPreview.DecodeString(273804380, 5), TypeName(item), PrintGlobals.CurrentDatabase.Name)
                     Else
                         .Text = TablePrintReport.ReplaceText(PrintPreviewBuilder2.DecodeString(1710164267, 5), TypeName(item), LanguageRegistry.DecodeString(757236408, 8), 226, 224)
                     End If
@@ -348,7 +348,7 @@ Friend Class ReportBuilder
                 footerCell = table.Cells(2, 0)
             Else
                 descriptionCell = table.Cells(2, 0)
-                captionStyle = m_Document.getStyle(CType(5, S1PrintPreviewControl.enFonts))
+                captionStyle = m_Document.getStyle(S1PrintPreviewControl.enFonts.TOKEN_Comment)
                 With descriptionCell
                     .Style.Parent = m_HeaderStyle
                     .Style.AmbientParent = m_HeaderStyle
@@ -469,7 +469,7 @@ Friend Class ReportBuilder
                 Me.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, ViewPrinter.ResolveText(1555218350, 1)))
                 Me.AppendLine(TablePrintReport.ReplaceText(ObjectPrintPreview.DecodeResourceString(676699253, 2), CStr(CallByName(item, ObjectPrintPreview.DecodeResourceString(676699790, 1), CallType.Get)), ObjectPrintPreview.DecodeString(273804371, 5), 28, 30))
                 tree = scripter.DiscoverDependencies(objects, Microsoft.SqlServer.Management.Smo.DependencyType.Parents)
-                textStyle = m_Document.getStyle(CType(29, S1PrintPreviewControl.enFonts))
+                textStyle = m_Document.getStyle(S1PrintPreviewControl.enFonts.TOKEN_Text)
                 Me.CreateRenderObject(String.Format(ObjectPrintPreview.DecodeString(273804405, 5), item), textStyle, CType(ObjectPrintPreview.DecodeString(273804446, 1), C1.C1Preview.Unit), CType(ObjectPrintPreview.DecodeString(273804440, 7), C1.C1Preview.Unit), CType(PrintPreviewBuilder2.DecodeString(1710164260, 6), C1.C1Preview.Unit))
                 urns = New System.Collections.SortedList
                 If ControlHelpers.GetDependencyCount(tree, 601, 528) = 1 Then
@@ -486,7 +486,7 @@ Friend Class ReportBuilder
                     For index = 0 To urns.Count - 1
                         urn = CType(urns.GetByIndex(index), Microsoft.SqlServer.Management.Sdk.Sfc.Urn)
                         line = New C1.C1Preview.RenderText()
-                        textStyle = m_Document.getStyle(CType(29, S1PrintPreviewControl.enFonts))
+                        textStyle = m_Document.getStyle(S1PrintPreviewControl.enFonts.TOKEN_Text)
                         With line
                             .Style.Parent = textStyle
                             .Style.AmbientParent = textStyle
@@ -504,7 +504,7 @@ Friend Class ReportBuilder
 
                 Me.AppendLine(TablePrintReport.ReplaceText(EncodedStrings.LookupString(1149209865, 1), CStr(CallByName(item, ObjectPrintPreview.DecodeResourceString(676699785, 6), CallType.Get)), ObjectPrintPreview.DecodeString(273804373, 3), 582, 580))
                 tree = scripter.DiscoverDependencies(objects, Microsoft.SqlServer.Management.Smo.DependencyType.Children)
-                textStyle = m_Document.getStyle(CType(29, S1PrintPreviewControl.enFonts))
+                textStyle = m_Document.getStyle(S1PrintPreviewControl.enFonts.TOKEN_Text)
                 Me.CreateRenderObject(String.Format(LanguageRegistry.DecodeString(757236928, 5), item), textStyle, CType(ObjectPrintPreview.DecodeString(273804446, 1), C1.C1Preview.Unit), CType(ObjectPrintPreview.DecodeString(273804445, 2), C1.C1Preview.Unit), CType(PrintPreviewBuilder2.DecodeString(1710164257, 3), C1.C1Preview.Unit))
                 If ControlHelpers.GetDependencyCount(tree, 552, 609) = 1 Then
                     Me.AddTextAtOffset(CType(ObjectPrintPreview.DecodeString(273804436, 1), C1.C1Preview.Unit))
@@ -520,7 +520,7 @@ Friend Class ReportBuilder
                     For index = 0 To urns.Count - 1
                         urn = CType(urns.GetByIndex(index), Microsoft.SqlServer.Management.Sdk.Sfc.Urn)
                         line = New C1.C1Preview.RenderText()
-                        textStyle = m_Document.getStyle(CType(29, S1PrintPreviewControl.enFonts))
+                        textStyle = m_Document.getStyle(S1PrintPreviewControl.enFonts.TOKEN_Text)
                         With line
                             .Style.Parent = textStyle
                             .Style.AmbientParent = textStyle
@@ -706,7 +706,7 @@ Friend Class ReportBuilder
 
             m_SourceCode = New S1PrintPreviewControl.S1RenderSourceCode(m_Document)
             sourceCode = m_SourceCode
-            lineNumberStyle = m_Document.getStyle(CType(2, S1PrintPreviewControl.enFonts))
+            lineNumberStyle = m_Document.getStyle(S1PrintPreviewControl.enFonts.TOKEN_Line_Number)
             ApplicationRolePrinter.SetOutputLineNumbers(sourceCode, True, 716, 716)
             ReportPreviewBuilder.SetLineNumberIncrement(sourceCode, PrintGlobals.UserOptions.Printing.LineNumberIncrement, 452, 476)
             LanguageRegistry.GetLineNumberStyle(sourceCode, 891, 774).Parent = lineNumberStyle
@@ -762,7 +762,7 @@ Friend Class ReportBuilder
 
                     Case ViewPrinter.ResolveText(1555218124, 7)
                         If PrintGlobals.ReplaceTokens(remaining) = ObjectPrintPreview.DecodeResourceString(676699195, 3) Then
-                            Me.SetFontStyle(CType(5, S1PrintPreviewControl.enFonts), False)
+                            Me.SetFontStyle(S1PrintPreviewControl.enFonts.TOKEN_Comment, False)
                             renderObject = Me.RenderCode(token)
                             Do While Not (remaining = LanguageRegistry.DecodeString(757235930, 3))
                                 token = PrintGlobals.TrimQuotes(remaining)
@@ -778,20 +778,20 @@ Friend Class ReportBuilder
                                     Case token = ObjectPrintPreview.DecodeString(273805157, 3)
                                         ReportPreviewBuilder.AppendNewLine(m_SourceCode, 105, 45)
                                         TypeResolver.SetStartLine(m_SourceCode, PrintGlobals.PageCount, 876, 829)
-                                        Me.SetFontStyle(CType(5, S1PrintPreviewControl.enFonts), False)
+                                        Me.SetFontStyle(S1PrintPreviewControl.enFonts.TOKEN_Comment, False)
                                     Case Else
                                         renderObject = Me.RenderCode(token)
                                 End Select
                             Loop
                         Else
-                            Me.SetFontStyle(CType(22, S1PrintPreviewControl.enFonts), False)
+                            Me.SetFontStyle(S1PrintPreviewControl.enFonts.TOKEN_Identifier, False)
                             renderObject = Me.RenderCode(token)
                             token = PrintGlobals.TrimQuotes(remaining)
                         End If
 
                     Case LanguageRegistry.DecodeString(757235792, 8)
                         indent = 0
-                        Me.SetFontStyle(CType(3, S1PrintPreviewControl.enFonts), False)
+                        Me.SetFontStyle(S1PrintPreviewControl.enFonts.TOKEN_Visible_WhiteSpace, False)
                         Do While (token = LanguageRegistry.DecodeString(757235806, 6)) And Not (token = ObjectPrintPreview.DecodeString(273805159, 1))
                             token = PrintGlobals.TrimQuotes(remaining)
                             indent += 1
@@ -818,15 +818,15 @@ Friend Class ReportBuilder
                         ' Words the language settings accept as SQL get font 23; all others
                         ' get font 22.
                         If PrintGlobals.Settings.CheckLanguageSupport(word, PrintGlobals.enSupportedLanguages.SQL) Then
-                            Me.SetFontStyle(CType(23, S1PrintPreviewControl.enFonts), False)
+                            Me.SetFontStyle(S1PrintPreviewControl.enFonts.TOKEN_Keyword, False)
                         Else
-                            Me.SetFontStyle(CType(22, S1PrintPreviewControl.enFonts), False)
+                            Me.SetFontStyle(S1PrintPreviewControl.enFonts.TOKEN_Identifier, False)
                         End If
                         renderObject = Me.RenderCode(word)
 
                     Case ViewPrinter.ResolveText(1555217563, 2) To EncodedStrings.LookupString(1149210062, 7), EncodedStrings.LookupString(1149210067, 6), ObjectPrintPreview.DecodeResourceString(676699827, 1), PrintPreviewBuilder2.DecodeString(1710164080, 0)
                         If PrintGlobals.ReplaceTokens(remaining) = ObjectPrintPreview.DecodeResourceString(676699828, 6) Then
-                            Me.SetFontStyle(CType(5, S1PrintPreviewControl.enFonts), False)
+                            Me.SetFontStyle(S1PrintPreviewControl.enFonts.TOKEN_Comment, False)
                             renderObject = Me.RenderCode(token)
                             Do While True
                                 token = PrintGlobals.TrimQuotes(remaining)
@@ -851,12 +851,12 @@ Friend Class ReportBuilder
                                         Exit Do
                                 End Select
                             Loop
-                            Me.SetFontStyle(CType(29, S1PrintPreviewControl.enFonts), False)
+                            Me.SetFontStyle(S1PrintPreviewControl.enFonts.TOKEN_Text, False)
                             renderObject = Me.RenderCode(word)
                         End If
 
                     Case ViewPrinter.ResolveText(1555218412, 6)
-                        Me.SetFontStyle(CType(28, S1PrintPreviewControl.enFonts), False)
+                        Me.SetFontStyle(S1PrintPreviewControl.enFonts.TOKEN_String, False)
                         renderObject = Me.RenderCode(token)
                         Do While True
                             token = PrintGlobals.TrimQuotes(remaining)
@@ -881,7 +881,7 @@ Friend Class ReportBuilder
                         Loop
 
                     Case ViewPrinter.ResolveText(1555218386, 4)
-                        Me.SetFontStyle(CType(28, S1PrintPreviewControl.enFonts), False)
+                        Me.SetFontStyle(S1PrintPreviewControl.enFonts.TOKEN_String, False)
                         renderObject = Me.RenderCode(token)
                         Do While True
                             token = PrintGlobals.TrimQuotes(remaining)
@@ -900,7 +900,7 @@ Friend Class ReportBuilder
                         Loop
 
                     Case EncodedStrings.LookupString(1149210064, 5)
-                        Me.SetFontStyle(CType(22, S1PrintPreviewControl.enFonts), False)
+                        Me.SetFontStyle(S1PrintPreviewControl.enFonts.TOKEN_Identifier, False)
                         renderObject = Me.RenderCode(token)
                         Do While True
                             token = PrintGlobals.TrimQuotes(remaining)
@@ -922,7 +922,7 @@ Friend Class ReportBuilder
                     ' Any other token is rendered in font 22 and the next one read, so
                     ' unrecognised input always moves forward.
                     Case Else
-                        Me.SetFontStyle(CType(22, S1PrintPreviewControl.enFonts), False)
+                        Me.SetFontStyle(S1PrintPreviewControl.enFonts.TOKEN_Identifier, False)
                         renderObject = Me.RenderCode(token)
                         token = PrintGlobals.TrimQuotes(remaining)
                 End Select

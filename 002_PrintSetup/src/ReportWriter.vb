@@ -142,7 +142,7 @@ Friend NotInheritable Class ReportWriter
                 Next
 
                 ' One style is fetched once and shared by every role line.
-                oStyle = PrintPreviewPane.GetFontStyle(ObjectAccessors.GetPrintDocument(renderHolder.RenderArea, 1023, 946), CType(29, enFonts), 644, 722)
+                oStyle = PrintPreviewPane.GetFontStyle(ObjectAccessors.GetPrintDocument(renderHolder.RenderArea, 1023, 946), enFonts.TOKEN_Text, 644, 722)
 
                 ' The bound is the member count, so oRoles must hold one entry for every
                 ' member. For three members, indexes 0 to 2 are read from the sorted list.
@@ -175,12 +175,12 @@ Friend NotInheritable Class ReportWriter
             PrintGlobals.Logger.Record(EncodedStrings.LookupString(1149207094, 8), PrintPreviewBuilder2.DecodeString(1710165877, 0), LanguageRegistry.DecodeString(757235928, 1))
             ' The style is fetched before the IsOutputCancelled check, so it is read even when the
             ' method exits early.
-            oStyle = PrintPreviewPane.GetFontStyle(ObjectAccessors.GetPrintDocument(renderHolder.RenderArea, 61, 112), CType(29, enFonts), 939, 1021)
+            oStyle = PrintPreviewPane.GetFontStyle(ObjectAccessors.GetPrintDocument(renderHolder.RenderArea, 61, 112), enFonts.TOKEN_Text, 939, 1021)
             If PrintGlobals.IsOutputCancelled Then Exit Sub
 
             oRoles = LicenseValidator.GetUserRoles(oUser, 603, 616)
             ' The heading with the database name is printed even when the user has no roles.
-            CreateStyledObject(PrintGlobals.GetFormMessage(CType(12, PrintGlobals.enFORM_IDS), ViewPrinter.ResolveText(1555216676, 2), sDatabaseName), oStyle, ApplicationRolePrinter.ToUnit(PrintPreviewBuilder2.DecodeString(1710165826, 5), 151, 196))
+            CreateStyledObject(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, ViewPrinter.ResolveText(1555216676, 2), sDatabaseName), oStyle, ApplicationRolePrinter.ToUnit(PrintPreviewBuilder2.DecodeString(1710165826, 5), 151, 196))
 
             If ServerPrintReport.GetCount(oRoles, 1001, 980) = 0 Then
                 ' With no roles, only the offset text is added below the heading.

@@ -300,7 +300,7 @@ Friend NotInheritable Class TablePrintReport
                         ' The color is the foreground of custom font item 5 from the user's font
                         ' options.
                         RolePrinter.SetTextColor(SchemaPrintReport.GetGridTextStyle(columnsGrid, 1013, 1008),
-                                                 PrintGlobals.ParseColor(PrintPreviewCache.GetForeground(PrintPreviewPane.GetFontItem(RolePrintPreview.GetCustomFontItems(PrintGlobals.UserOptions.Fonts, 665, 719), CType(5, enFonts), 129, 149), 938, 1001)),
+                                                 PrintGlobals.ParseColor(PrintPreviewCache.GetForeground(PrintPreviewPane.GetFontItem(RolePrintPreview.GetCustomFontItems(PrintGlobals.UserOptions.Fonts, 665, 719), enFonts.TOKEN_Comment, 129, 149), 938, 1001)),
                                                  385, 448)
                         ReportPreviewBuilder.GetPadding(SchemaPrintReport.GetGridTextStyle(columnsGrid, 513, 516), 240, 147).Bottom = ApplicationRolePrinter.ToUnit(ObjectPrintPreview.DecodeString(273804439, 8), 520, 603)
 
@@ -352,7 +352,7 @@ Friend NotInheritable Class TablePrintReport
                                     ' matches the table text.
                                     TraceLogger.SetStyleFont(ReportPreviewBuilder.GetStyle(extendedTitle, 160, 224), TraceLogger.GetStyleFont(SchemaPrintReport.GetGridTextStyle(grid, 33, 36), 665, 761), 957, 976)
                                     RolePrinter.SetTextColor(ReportPreviewBuilder.GetStyle(extendedTitle, 1017, 953),
-                                                             PrintGlobals.ParseColor(PrintPreviewCache.GetForeground(PrintPreviewPane.GetFontItem(PrintPreviewHelper.GetEditorFontItems(PrintGlobals.UserOptions.Fonts, 298, 328), CType(5, enFonts), 203, 223), 461, 398)),
+                                                             PrintGlobals.ParseColor(PrintPreviewCache.GetForeground(PrintPreviewPane.GetFontItem(PrintPreviewHelper.GetEditorFontItems(PrintGlobals.UserOptions.Fonts, 298, 328), enFonts.TOKEN_Comment, 203, 223), 461, 398)),
                                                              756, 693)
                                     TraceLogger.SetStyleFontUnderline(ReportPreviewBuilder.GetStyle(extendedTitle, 886, 822), True, 780, 832)
 
@@ -368,7 +368,7 @@ Friend NotInheritable Class TablePrintReport
                                         ' restored after them, so the grid's style afterwards
                                         ' matches what it was on entry.
                                         savedTextColor = .TextStyle.TextColor
-                                        .TextStyle.TextColor = PrintGlobals.ParseColor(PrintGlobals.UserOptions.Fonts.CustomFontItems.Font(CType(5, enFonts)).Foreground)
+                                        .TextStyle.TextColor = PrintGlobals.ParseColor(PrintGlobals.UserOptions.Fonts.CustomFontItems.Font(enFonts.TOKEN_Comment).Foreground)
 
                                         ' Each matching row becomes three cells, then a row break:
                                         ' the value in field 2, a fixed separator and the value in
@@ -664,7 +664,7 @@ Friend NotInheritable Class TablePrintReport
                     columnNames = LanguageRegistry.DecodeString(757235930, 3)
                     ' One style, from font 29, is fetched once and shared as parent and ambient
                     ' parent by every key-name text.
-                    keyStyle = PrintPreviewPane.GetFontStyle(ObjectAccessors.GetPrintDocument(ds.RenderArea, 943, 994), CType(29, enFonts), 749, 699)
+                    keyStyle = PrintPreviewPane.GetFontStyle(ObjectAccessors.GetPrintDocument(ds.RenderArea, 943, 994), enFonts.TOKEN_Text, 749, 699)
 
                     For Each tableKey In ApplicationRolePrinter.GetForeignKeys(sourceTable, 731, 758)
 
@@ -931,7 +931,7 @@ Friend NotInheritable Class TablePrintReport
                     checkGrid = PrintGlobals.CreateRenderGrid(ds.RenderArea)
 
                     checkArea = New RenderArea()
-                    textStyle = PrintPreviewPane.GetFontStyle(ObjectAccessors.GetPrintDocument(ds.RenderArea, 752, 701), CType(191, enFonts), 889, 815)
+                    textStyle = PrintPreviewPane.GetFontStyle(ObjectAccessors.GetPrintDocument(ds.RenderArea, 752, 701), enFonts.TOKEN_SUB_HEADER, 889, 815)
 
                     ' заголовок - имя ограничения
                     DatabaseReportPrinter.SetText(titleText, UserPrintReport.GetCheckName(checkConstraint, 159, 211), 968, 922)
@@ -952,7 +952,7 @@ Friend NotInheritable Class TablePrintReport
                         ' not printed.
                         If PrintPreviewBuilder2.CompareStrings(propertyText, LanguageRegistry.DecodeString(757235933, 4), True, 496, 459) <> 0 Then
 
-                            textStyle = PrintPreviewPane.GetFontStyle(ObjectAccessors.GetPrintDocument(ds.RenderArea, 238, 163), CType(191, enFonts), 882, 804)
+                            textStyle = PrintPreviewPane.GetFontStyle(ObjectAccessors.GetPrintDocument(ds.RenderArea, 238, 163), enFonts.TOKEN_SUB_HEADER, 882, 804)
 
                             DatabaseReportPrinter.SetText(textBlock, propertyText, 132, 214)
                             ReportWriter.SetParentStyle(ReportPreviewBuilder.GetStyle(textBlock, 334, 270), textStyle, 83, 104)
