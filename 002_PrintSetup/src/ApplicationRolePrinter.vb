@@ -93,7 +93,7 @@ Friend NotInheritable Class ApplicationRolePrinter
             End If
 
             Me.AppendLine(LanguageRegistry.DecodeString(757235930, 3))
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
             role = Nothing
 
             rgTextBox = Nothing
@@ -160,7 +160,7 @@ Friend NotInheritable Class ApplicationRolePrinter
                 Next
             End If
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
         Catch objException As Exception
 

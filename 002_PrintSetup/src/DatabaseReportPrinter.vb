@@ -121,9 +121,9 @@ Friend NotInheritable Class DatabaseReportPrinter
             PrintGeneralProperties(db)
             AppendLine(LanguageRegistry.DecodeString(757235929, 0))
 
-            ' PrintFileGroups and PrintDataAndLogFiles also call InitializeSettings when they
+            ' PrintFileGroups and PrintDataAndLogFiles also call DoEvents when they
             ' finish without error.
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
             ' Clearing db changes only this ByVal parameter. The caller's reference and
             ' PrintGlobals.CurrentDatabase still hold the Database object.
@@ -926,9 +926,9 @@ Friend NotInheritable Class DatabaseReportPrinter
 
             renderHolder.RenderArea.Children.Add(grid)
 
-            ' InitializeSettings runs only when the section completes. An early return or an
+            ' DoEvents runs only when the section completes. An early return or an
             ' exception skips it.
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
         Catch ex As Exception
             PrintGlobals.LogError(ex, functionName)
@@ -994,9 +994,9 @@ Friend NotInheritable Class DatabaseReportPrinter
 
             renderHolder.RenderArea.Children.Add(grid)
 
-            ' InitializeSettings runs only when the section completes. An early return or an
+            ' DoEvents runs only when the section completes. An early return or an
             ' exception skips it.
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
         Catch ex As Exception
             PrintGlobals.LogError(ex, functionName)

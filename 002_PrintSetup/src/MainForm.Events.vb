@@ -129,7 +129,7 @@ Partial Friend NotInheritable Class MainForm
 			
 		Else
 			
-			PrintGlobals.InitializeSettings()
+			PrintGlobals.DoEvents()
 		End If
 	End Sub
 	

@@ -102,13 +102,13 @@ Partial Friend NotInheritable Class MainForm
             ' The toolstrip stays disabled unless the dialog returns OK, the connection is open
             ' and a server is set.
             TocBuilder.SetControlEnabled(Me.ToolStrip, False, 432, 394)
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
             result = ReportPreviewBuilder.ShowDialogResult(PageSetup, 757, 660)
             If result = Windows.Forms.DialogResult.OK Then
                 ' If the session is connected but this check fails, the tree and menus are still
                 ' enabled below while the toolstrip and title stay unchanged.
                 If PrintGlobals.UserOptions.Printing.State = PrintGlobals.enApplicationStates.STATE_CONNECTED AndAlso PrintPreviewPane.IsConnectionOpen(TypeResolver.GetConnectionContext(PrintGlobals.CurrentServer, 555, 557), 700, 682) Then
-                    PrintGlobals.InitializeSettings()
+                    PrintGlobals.DoEvents()
                     If PrintGlobals.CurrentServer IsNot Nothing Then
                         ' The window title is the assembly title with one substring replaced by
                         ' the server name.

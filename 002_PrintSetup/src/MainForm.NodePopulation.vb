@@ -56,7 +56,7 @@ Partial Friend NotInheritable Class MainForm
                 node.Nodes.RemoveAt(0)
             End If
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
             ' BeginUpdate suspends repainting while many nodes are added. The matching
             ' EndUpdate is in the Finally block, so the tree is repainted even when loading
             ' fails.

@@ -310,7 +310,7 @@ Partial Friend NotInheritable Class MainForm
                     ' must stay open for the user.
                     _formState.PreviewControl.ShowDocument(GetDocument())
                     GetViewOptions().Show()
-                    PrintGlobals.InitializeSettings()
+                    PrintGlobals.DoEvents()
 
                 End If
 

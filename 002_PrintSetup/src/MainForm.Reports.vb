@@ -23,13 +23,13 @@ Partial Friend NotInheritable Class MainForm
                     Dim splash As New SplashForm()
                     ObjectDetailsPrintForm.ShowOrRefresh(splash, 813, 880)
 
-                    PrintGlobals.InitializeSettings()
+                    PrintGlobals.DoEvents()
 
                     _formState.fontList = New PrintPreviewForm()
-                    PrintGlobals.InitializeSettings()
+                    PrintGlobals.DoEvents()
                     _formState.fontList.LoadOptionsTabs()
 
-                    PrintGlobals.InitializeSettings()
+                    PrintGlobals.DoEvents()
                     PrintPreviewBuilder3.DisposeComponent(splash, 116, 13)
                 End If
 

@@ -191,9 +191,9 @@ Partial Friend NotInheritable Class MainForm
             _formState.gridRenderState = New QueryForm()
             ObjectDetailsPrintForm.ShowOrRefresh(_formState.gridRenderState, 508, 417)
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
             TocBuilder.Pause(2000, 549, 591)
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
             ' Window tracking starts here, right before connecting, once the saved bounds have
             ' been restored.
@@ -203,7 +203,7 @@ Partial Friend NotInheritable Class MainForm
             UtilityModule.SetCurrentCursor(PrintPreviewPane.GetWaitCursor(605, 636), 592, 556)
             TraceLogger.SetItemText(StatusLabel3, ObjectPrintPreview.DecodeResourceString(676696365, 1), 786, 789)
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
         Catch ex As Exception
             PrintGlobals.LogError(ex, routineName)

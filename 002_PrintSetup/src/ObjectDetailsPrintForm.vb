@@ -134,7 +134,7 @@ Friend NotInheritable Class ObjectDetailsPrintForm
             End If
 
             Me.AppendLine(LanguageRegistry.DecodeString(757235932, 5))
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
             userFunction = Nothing
 
             grid = Nothing
@@ -219,10 +219,10 @@ Friend NotInheritable Class ObjectDetailsPrintForm
             ' The grid joins the render area only after every row is filled; an exception in the
             ' loop leaves it out.
             holder.RenderArea.Children.Add(grid)
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
             currentGrid = Nothing
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
             grid = Nothing
             fontItem = Nothing
@@ -261,7 +261,7 @@ Friend NotInheritable Class ObjectDetailsPrintForm
 
             ' The heading above is rendered first, so it precedes the script text.
             Me.RenderSourceScript(script, True)
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
         Catch ex As Exception
             PrintGlobals.LogError(ex, procName)
         End Try

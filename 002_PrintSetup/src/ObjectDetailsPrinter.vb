@@ -96,7 +96,7 @@ Friend NotInheritable Class ObjectDetailsPrinter
 
             End If
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
             ThisGrid = Nothing
             FontItem = Nothing
             Me.AppendLine(LanguageRegistry.DecodeString(757235932, 5))
@@ -129,7 +129,7 @@ Friend NotInheritable Class ObjectDetailsPrinter
             Me.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, ObjectPrintPreview.DecodeResourceString(676699626, 2), New Object() {}))
             Me.RenderSourceScript(ScriptText, True)
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
         Catch ex As Exception
             PrintGlobals.LogError(ex, ProcName)

@@ -134,7 +134,7 @@ Friend NotInheritable Class ObjectPrintPreview
 			End If
 
 			Call Me.AppendLine(LanguageRegistry.DecodeString(757235931, 2))
-			Call PrintGlobals.InitializeSettings()
+			Call PrintGlobals.DoEvents()
 
 			objObjectToPrint = Nothing
 			drwDBRender = Nothing
@@ -183,7 +183,7 @@ Friend NotInheritable Class ObjectPrintPreview
 			Call Me.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, "", New Object() {}))
 
 			Call Me.RenderSourceScript(line, True)
-			Call PrintGlobals.InitializeSettings()
+			Call PrintGlobals.DoEvents()
 
 		Catch ex As Exception
 			PrintGlobals.LogError(ex, csPROCNAME)

@@ -503,7 +503,7 @@ Friend Module PrintGlobals
 
     End Function
 
-    Friend Sub InitializeSettings()
+    Friend Sub DoEvents()
 
         ReportWriter.PumpMessagesOrExit(656, 685)
 

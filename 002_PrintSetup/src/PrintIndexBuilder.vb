@@ -54,7 +54,7 @@ Friend NotInheritable Class PrintIndexBuilder
             PrintGlobals.Logger.Record(m_sIndexTitle, ObjectPrintPreview.DecodeString(273804306, 4), LanguageRegistry.DecodeString(757235932, 5))
             ObjectAccessors.ApplyPageHeaderFooter(rreArea, PrintPreviewBuilder2.DecodeString(1710165870, 3), PrintGlobals.BuildSystemInfo(), 3, False, True, 688, 707)
             PrintGlobals.ShowFooters = True
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
             ' Letter headings
             ObjectDetailsPrinter.SetFontName(UserPrintReport.GetHeadingStyle(indARendr, 758, 728), EncodedStrings.LookupString(1149207086, 3), 446, 511)

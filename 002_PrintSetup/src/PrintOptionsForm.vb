@@ -72,12 +72,12 @@ Partial Friend NotInheritable Class PrintOptionsForm
                 ' The busy picture stays visible while saving and is hidden again if the save
                 ' throws.
                 Me.logoBox.Visible = True
-                PrintGlobals.InitializeSettings()
+                PrintGlobals.DoEvents()
                 If Trim(Me.pathTextBox.Text) = "" Then
                     MsgBox(String.Format(""), MsgBoxStyle.Information)
                     Me.pathTextBox.Focus()
                 ElseIf Me.parentForm.Save(Me.pathTextBox.Text, PrintGlobals.GetDataPath()) Then
-                    PrintGlobals.InitializeSettings()
+                    PrintGlobals.DoEvents()
                     ' Setting DialogResult closes the dialog when it is shown modally.
                     Me.DialogResult = Windows.Forms.DialogResult.OK
                 End If

@@ -125,7 +125,7 @@ Friend NotInheritable Class PrintPreviewBuilder
 
 			AppendLine(LanguageRegistry.DecodeString(757235931, 2))
 
-			Call PrintGlobals.InitializeSettings()
+			Call PrintGlobals.DoEvents()
 			rule = Nothing
 
 			grid = Nothing
@@ -168,7 +168,7 @@ Friend NotInheritable Class PrintPreviewBuilder
 			'SET THE BASE PATH
 			Call RenderSourceScript(script, True)
 
-			Call PrintGlobals.InitializeSettings()
+			Call PrintGlobals.DoEvents()
 
 		Catch ex As Exception
 			Call PrintGlobals.LogError(ex, procName)

@@ -131,7 +131,7 @@ Friend NotInheritable Class PrintPreviewBuilder2
             ' These two lines close the section; they run only when no early return or
             ' exception occurred.
             Me.AppendLine(LanguageRegistry.DecodeString(757235929, 0))
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
             userDataType = Nothing
             grid = Nothing
             fontItem = Nothing
@@ -217,7 +217,7 @@ Friend NotInheritable Class PrintPreviewBuilder2
                 previewHolder.RenderArea.Children.Add(firstGrid)
             End If
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
             firstGrid = Nothing
             fontItem = Nothing
             Me.AppendLine(LanguageRegistry.DecodeString(757235930, 3))

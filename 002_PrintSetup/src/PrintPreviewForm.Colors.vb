@@ -264,7 +264,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
             BuildReportPreview(False)
             GetPrintPreviewControl25().Capture = True
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
         End If
 

@@ -31,7 +31,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
         End Try
     End Sub
 
-    Private Sub InitializeSettings(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnPrinterChanged(ByVal sender As Object, ByVal e As EventArgs)
         If Not PrintGlobals.IsLoadingSettings Then
             ' The chosen printer is stored before the paper list and preview are rebuilt from
             ' it.

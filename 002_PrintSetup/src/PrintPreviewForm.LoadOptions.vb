@@ -130,7 +130,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
             AddHandler ColorPicker57.ColorChanged, AddressOf Me.HandleForeColorChanged
             AddHandler ColorPicker55.ColorChanged, AddressOf Me.HandleHighlightChanged
             AddHandler ColorPicker58.ColorChanged, AddressOf Me.HandleTextColorChanged
-            UserPrintReport.AddSelectedIndexChanged(ProfileCombo, New EventHandler(AddressOf InitializeSettings), 785, 840)
+            UserPrintReport.AddSelectedIndexChanged(ProfileCombo, New EventHandler(AddressOf OnPrinterChanged), 785, 840)
             ' Scale, font and size all go to ApplyFormSettings. Colour, alignment and border
             ' all go to ApplyPreviewSettings.
             ObjectDetailsPrinter.BindControlHandler(ScaleCombo, New EventHandler(AddressOf Me.ApplyFormSettings), 568, 555)
@@ -268,7 +268,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
                 ' dictionary's order.
                 For intLoop = 0 To customFonts.Count - 1
                     fontItem = CType(customFonts.GetByIndex(intLoop), S1PrintPreviewControl.clsFontItem)
-                    PrintGlobals.InitializeSettings()
+                    PrintGlobals.DoEvents()
                     .Items.Add(New ListEntry(fontItem.DisplayName, fontItem.FontFor))
                 Next
 
@@ -329,7 +329,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
                 .ZoomFactor = PrintGlobals.UserOptions.PreviewSettings.ZoomFactor
             End With
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
             ' Nodes(0) is the Fonts root because the tree was cleared and Fonts was added
             ' first. Selecting it opens that page when the dialog appears.

@@ -272,7 +272,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
             ' in the area's children, so it prints after the code listing.
             _controls.RenderAreaMain.Children.Add(grid)
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
             'Add the render area to the main body
             _controls.PrintDocumentMain.Body.Children.Add(_controls.RenderAreaMain)

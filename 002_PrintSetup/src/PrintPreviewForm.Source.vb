@@ -70,7 +70,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
 			' It also stops when the text runs out: the end value compared here is hidden, and at the
 			' end TrimQuotes gives the line-break token, which would add lines forever.
 			While source <> LanguageRegistry.DecodeString(757235929, 0) And Len(source) > 0
-				PrintGlobals.InitializeSettings()
+				PrintGlobals.DoEvents()
 				If PrintGlobals.IsOutputCancelled Then Exit While
 
 				' Page break: a new line is added, PageCount goes up, and line numbering

@@ -47,7 +47,7 @@ Friend NotInheritable Class PrintPreviewHelper
             grid = PrintGlobals.CreateRenderGrid(holder.RenderArea)
             RenderTextBlock(GetSummaryText())
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
             grid = Nothing
             fontItem = Nothing
             AppendLine(LanguageRegistry.DecodeString(757235929, 0))

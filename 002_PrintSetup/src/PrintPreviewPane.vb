@@ -133,7 +133,7 @@ Friend NotInheritable Class PrintPreviewPane
             End If
 
             AppendLine(LanguageRegistry.DecodeString(757235931, 2))
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
             ' oObject is passed ByVal, so this clears only the local copy. The caller's reference
             ' is unchanged.
             oObject = Nothing
@@ -171,7 +171,7 @@ Friend NotInheritable Class PrintPreviewPane
 
             '*** STEP 2 ***
             Call Me.RenderSourceScript(Script, True)
-            Call PrintGlobals.InitializeSettings()
+            Call PrintGlobals.DoEvents()
 
         Catch GenEx As Exception
             Call PrintGlobals.LogError(GenEx, sMethodName)
@@ -241,7 +241,7 @@ Friend NotInheritable Class PrintPreviewPane
                     PrintPreviewBuilder2.InsertGridRow(oGrid, 364, 330)
 
                     ' Leaving here skips adding the grid to the render area, so the rows already
-                    ' built do not appear. It also skips InitializeSettings.
+                    ' built do not appear. It also skips DoEvents.
                     If PrintGlobals.IsOutputCancelled Then
                         Exit Sub
                     End If
@@ -253,7 +253,7 @@ Friend NotInheritable Class PrintPreviewPane
 
             End If
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
             oGrid = Nothing
             fontText = Nothing
             AppendLine(LanguageRegistry.DecodeString(757235931, 2))
@@ -336,7 +336,7 @@ Friend NotInheritable Class PrintPreviewPane
 
             End If
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
             oGrid = Nothing
             fontText = Nothing
             AppendLine(LanguageRegistry.DecodeString(757235935, 6))

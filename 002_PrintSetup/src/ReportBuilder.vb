@@ -263,7 +263,7 @@ Friend Class ReportBuilder
 
     Friend Sub AppendLine(ByVal text As String)
         m_OutputForm.AddOutputLine(text)
-        PrintGlobals.InitializeSettings()
+        PrintGlobals.DoEvents()
     End Sub
 
     ''' <summary>
@@ -734,7 +734,7 @@ Friend Class ReportBuilder
             ' It also stops when the text runs out: the end value compared here is hidden, and at
             ' the end TrimQuotes gives the line-break token, which would add lines forever.
             Do While Not (remaining = LanguageRegistry.DecodeString(757235921, 8)) And Len(remaining) > 0
-                PrintGlobals.InitializeSettings()
+                PrintGlobals.DoEvents()
                 If PrintGlobals.IsOutputCancelled Then
                     Exit Do
                 End If
@@ -1012,7 +1012,7 @@ Friend Class ReportBuilder
                     ' Header and body are joined into one text so they render as one numbered
                     ' script.
                     Me.RenderTextBlock(triggerItem.TextHeader & PrintPreviewBuilder2.DecodeString(1710164572, 5) & triggerItem.TextBody)
-                    PrintGlobals.InitializeSettings()
+                    PrintGlobals.DoEvents()
                     If PrintGlobals.IsOutputCancelled Then
                         Exit For
                     End If
@@ -1029,7 +1029,7 @@ Friend Class ReportBuilder
     Friend Sub RenderTextBlock(ByVal text As String)
         Me.RenderErrorMessage(PrintGlobals.GetFormMessage(PrintGlobals.enFORM_IDS.OUTPUT_LAYOUT, ObjectPrintPreview.DecodeResourceString(676699631, 7)))
         Me.RenderSourceScript(text, True)
-        PrintGlobals.InitializeSettings()
+        PrintGlobals.DoEvents()
     End Sub
 
     ''' <summary>
@@ -1138,7 +1138,7 @@ Friend Class ReportBuilder
                 End With
                 m_Area.Children.Add(grid)
             End If
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
         Catch ex As System.Exception
             PrintGlobals.LogError(ex, errorContext)
         End Try

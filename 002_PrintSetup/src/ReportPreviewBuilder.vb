@@ -126,7 +126,7 @@ Friend NotInheritable Class ReportPreviewBuilder : Inherits ReportBuilder
                 Call RenderPermissionList(oAssembly.EnumObjectPermissions())
             End If
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
             Call AppendLine(LanguageRegistry.DecodeString(757235930, 3))
             oAssembly = Nothing
 

@@ -93,7 +93,7 @@ Friend NotInheritable Class ReportWriter
             ' The closing log lines are written only when every section completed without an
             ' exception.
             AppendLine(LanguageRegistry.DecodeString(757235930, 3))
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
             oLogin = Nothing
 
             oGrid = Nothing
@@ -103,7 +103,7 @@ Friend NotInheritable Class ReportWriter
         Catch ex As Exception
             ' Exceptions are logged and swallowed, so the caller never sees a failure.
             ' Whatever was rendered before the error stays in the document, and
-            ' InitializeSettings is skipped.
+            ' DoEvents is skipped.
             PrintGlobals.LogError(ex, sProcName)
         End Try
     End Sub
@@ -154,7 +154,7 @@ Friend NotInheritable Class ReportWriter
                 Next
             End If
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
         Catch ex As Exception
             PrintGlobals.LogError(ex, sProcName)
@@ -196,7 +196,7 @@ Friend NotInheritable Class ReportWriter
                 Next
             End If
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
         Catch ex As Exception
             PrintGlobals.LogError(ex, sProcName)
@@ -272,7 +272,7 @@ Friend NotInheritable Class ReportWriter
                 Next
             End If
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
         Catch ex As Exception
             PrintGlobals.LogError(ex, sProcName)

@@ -131,7 +131,7 @@ Friend NotInheritable Class RolePrintPreview
                 RenderPermissionList(R.EnumObjectPermissions())
             End If
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
             ' R is passed ByVal, so clearing it here only drops this method's copy of the
             ' reference, not the caller's.
             R = Nothing
@@ -205,7 +205,7 @@ Friend NotInheritable Class RolePrintPreview
                 Next
             End If
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
         Catch ex As Exception
             PrintGlobals.LogError(ex, strProc)
@@ -246,7 +246,7 @@ Friend NotInheritable Class RolePrintPreview
                 Next
             End If
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
         Catch ex As Exception
             PrintGlobals.LogError(ex, strProc)

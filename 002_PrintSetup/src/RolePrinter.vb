@@ -70,7 +70,7 @@ Friend NotInheritable Class RolePrinter
             PrintGlobals.CurrentDatabase = Nothing
             PrintGlobals.CurrentObject = dbSLRole
             ' Returning here leaves CurrentDatabase and CurrentObject as just set, prints
-            ' nothing, and skips InitializeSettings.
+            ' nothing, and skips DoEvents.
             If PrintGlobals.IsOutputCancelled Then Exit Sub
 
             rfHeasderStyle = PrintGlobals.CreateRenderGrid(areaHolder.RenderArea)
@@ -93,7 +93,7 @@ Friend NotInheritable Class RolePrinter
             End If
 
             Call AppendLine(LanguageRegistry.DecodeString(757235935, 6))
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
             ' Clearing a ByVal parameter affects only this local copy, not the caller's
             ' reference.
             dbSLRole = Nothing
@@ -105,7 +105,7 @@ Friend NotInheritable Class RolePrinter
 
         Catch ex As Exception
             ' Errors are logged and not rethrown, so the caller gets no signal; the remaining
-            ' steps, including InitializeSettings, are skipped.
+            ' steps, including DoEvents, are skipped.
             PrintGlobals.LogError(ex, SourceProc)
         End Try
 
@@ -147,7 +147,7 @@ Friend NotInheritable Class RolePrinter
             End If
 
             ' Only reached when every member was added without an exception.
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
         Catch ex As Exception
             PrintGlobals.LogError(ex, SourceProc)
         End Try

@@ -57,7 +57,7 @@ Friend NotInheritable Class SchemaPrintReport
             sectionName = LanguageRegistry.DecodeString(757235928, 1)
 
             ' Each return on IsOutputCancelled keeps whatever was already rendered. It also skips
-            ' the InitializeSettings call at the end, and the shared CurrentPrinting,
+            ' the DoEvents call at the end, and the shared CurrentPrinting,
             ' CurrentDatabase and CurrentObject values stay as set.
             If PrintGlobals.IsOutputCancelled Then Return
 
@@ -106,7 +106,7 @@ Friend NotInheritable Class SchemaPrintReport
             End If
 
             Me.AppendLine(LanguageRegistry.DecodeString(757235932, 5))
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
             ' Schema is passed ByVal, so this clears only the local copy of the reference; the
             ' caller's variable is unchanged.
             schema = Nothing
@@ -190,7 +190,7 @@ Friend NotInheritable Class SchemaPrintReport
 
             ' This runs after the inner Try whether or not it failed, but the early return
             ' above skips it.
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
         Catch ex As Exception
             PrintGlobals.LogError(ex, routineName)

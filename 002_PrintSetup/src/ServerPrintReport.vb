@@ -52,7 +52,7 @@ Friend NotInheritable Class ServerPrintReport
             PrintGlobals.CurrentDatabase = Nothing
             PrintGlobals.CurrentObject = oServer
             ' When IsOutputCancelled is True, the method returns here. Nothing is rendered and the
-            ' closing InitializeSettings call is skipped.
+            ' closing DoEvents call is skipped.
             If PrintGlobals.IsOutputCancelled Then
                 Return
             End If
@@ -77,7 +77,7 @@ Friend NotInheritable Class ServerPrintReport
             Me.PrintDataTables(oServer)
             Me.AppendLine(LanguageRegistry.DecodeString(757235930, 3))
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
             oServer = Nothing
             oGrid = Nothing
             Me.AppendLine(LanguageRegistry.DecodeString(757235933, 4))
@@ -491,7 +491,7 @@ Friend NotInheritable Class ServerPrintReport
 
             ' This reset runs at the end of the configuration section, so in
             ' PrintObjectDetails it happens before the permissions and process sections run.
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
         Catch ex As Exception
             PrintGlobals.LogError(ex, sProc)

@@ -415,7 +415,7 @@ Friend NotInheritable Class TablePrintReport
                 ' below.
                 If PrintGlobals.IsOutputCancelled Then Exit For
 
-                PrintGlobals.InitializeSettings()
+                PrintGlobals.DoEvents()
 
             Next
 
@@ -490,7 +490,7 @@ Friend NotInheritable Class TablePrintReport
 
             End Try
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
             columnsGrid = Nothing
             sourceTable = Nothing
@@ -599,7 +599,7 @@ Friend NotInheritable Class TablePrintReport
                             End If
 
                             ' Runs for every index, including the ones that produced no row.
-                            PrintGlobals.InitializeSettings()
+                            PrintGlobals.DoEvents()
 
                             If PrintGlobals.IsOutputCancelled Then Exit For
 
@@ -777,7 +777,7 @@ Friend NotInheritable Class TablePrintReport
                                                       LanguageRegistry.DecodeString(757235929, 0)})
                         .InsertRow()
 
-                        PrintGlobals.InitializeSettings()
+                        PrintGlobals.DoEvents()
 
                         If PrintGlobals.IsOutputCancelled Then Exit For
 
@@ -869,7 +869,7 @@ Friend NotInheritable Class TablePrintReport
 
                             ' Resetting settings and the connection check run only for indexes
                             ' that got a full row.
-                            PrintGlobals.InitializeSettings()
+                            PrintGlobals.DoEvents()
 
                             If PrintGlobals.IsOutputCancelled Then Exit For
 
@@ -985,7 +985,7 @@ Friend NotInheritable Class TablePrintReport
 
                     End With
 
-                    PrintGlobals.InitializeSettings()
+                    PrintGlobals.DoEvents()
 
                     ' The grid goes into the check's own area, and that area goes into the report,
                     ' once per constraint.
@@ -998,7 +998,7 @@ Friend NotInheritable Class TablePrintReport
 
             End If
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
         Catch ex As Exception
 

@@ -125,7 +125,7 @@ Friend NotInheritable Class UserPrintReport
             End If
 
             Me.AppendLine(LanguageRegistry.DecodeString(757235921, 8))
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
             o_usrThis = Nothing
 
             grdObjects = Nothing
@@ -179,7 +179,7 @@ Friend NotInheritable Class UserPrintReport
                 Next
             End If
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
         Catch ex As Exception
             PrintGlobals.LogError(ex, PROCNAME)
@@ -234,7 +234,7 @@ Friend NotInheritable Class UserPrintReport
                 Next
             End If
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
 
         Catch ex As Exception
             PrintGlobals.LogError(ex, PROCNAME)

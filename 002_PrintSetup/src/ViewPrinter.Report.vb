@@ -57,7 +57,7 @@ Partial Friend Class ViewPrinter
                 Me.RenderDependencies(view)
             End If
 
-            PrintGlobals.InitializeSettings()
+            PrintGlobals.DoEvents()
         Catch ex As Exception
             PrintGlobals.LogError(ex, TypeName(Me))
         End Try
