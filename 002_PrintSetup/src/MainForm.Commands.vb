@@ -186,7 +186,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub RefreshTree(sender As Object, e As EventArgs) Handles ButtonEighth.Click
+    Private Sub OnConnectClick(sender As Object, e As EventArgs) Handles ButtonEighth.Click
         Dim procedureName As String = LanguageRegistry.DecodeString(757235930, 3)
 
         Try

@@ -20,7 +20,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
                 Next
 
                 ' The preview is redrawn here only while IsPreviewMode is False; MarkChanged
-                ' sets it and RefreshTreeView clears it.
+                ' sets it and OnFormLoad clears it.
                 If Not _controls.IsPreviewMode Then
                     BuildReportPreview(False)
                 End If
@@ -206,7 +206,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
     ''' UserOptions while IsLoadingSettings is True, so the loaded values are not written straight
     ''' back. Clearing IsPreviewMode afterwards lets colour changes redraw the preview again.
     ''' </summary>
-    Private Sub RefreshTreeView(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         PrintGlobals.IsLoadingSettings = True
 
         LoadSettings()
