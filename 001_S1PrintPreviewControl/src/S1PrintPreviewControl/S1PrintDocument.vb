@@ -611,8 +611,6 @@ Public Class S1PrintDocument
                             If .BackColor = System.Drawing.Color.White Then
                                 .BackColor = System.Drawing.Color.Transparent
                             End If
-                            ' Set Text Color
-                            .TextColor = Me.TranslateColor(oFontItem.Foreground)
                     End Select
                     Select Case objFonts.ColorUsing
                         Case enColorUsing.PRINTER_FONTS_AND_COLORS
