@@ -45,6 +45,7 @@ Public Class OptionsTests
             If Not options.Sections.GetEntry(kind).Items().ContainsKey(shownName) Then options.Sections.GetEntry(kind).Items().Add(shownName, New EncodedStrings() With {.PrimaryText = shownName, .SecondaryText = kind})
         Next
         Dim showGrid As Boolean = options.Margins.ShowGrid
+        Dim margins As Decimal() = {options.PageSetup.Margins.Top, options.PageSetup.Margins.Left}
         options.Margins.ShowGrid = True
         Try
             Using closer As New MessageBoxCloser(), dialog As New PrintPreviewForm()
@@ -57,10 +58,15 @@ Public Class OptionsTests
                 Assert.Same(dialog.AdvancedTab, dialog.MainTabs.SelectedTab)
                 dialog.CheckBox48.Checked = False
                 Assert.False(options.Margins.ShowGrid)
+                ' Each margin box writes the margin it was loaded from.
+                dialog.RetryUpDown.Value = 3
+                dialog.PortUpDown.Value = 2
+                Assert.Equal({3D, 2D}, {options.PageSetup.Margins.Top, options.PageSetup.Margins.Left})
                 dialog.Close()
             End Using
         Finally
             options.Margins.ShowGrid = showGrid
+            options.PageSetup.Margins.Top = margins(0) : options.PageSetup.Margins.Left = margins(1)
         End Try
     End Sub
 

@@ -64,14 +64,15 @@ Partial Friend NotInheritable Class PrintPreviewForm
     End Sub
     ''' <summary>
     ''' This runs after validation. While PrintGlobals.IsLoadingSettings is set, nothing is stored and the
-    ''' preview is not rebuilt. It reads GetRetryUpDown, the control that ValidateLeftMargin checks.
+    ''' preview is not rebuilt. It reads GetRetryUpDown, the control that ValidateLeftMargin checks
+    ''' and that loading fills with the top margin, and stores the top margin.
     ''' </summary>
     Private Sub ApplyLeftMargin(sender As System.Object, e As System.EventArgs)
 
         Dim nValue As Decimal
         If PrintGlobals.IsLoadingSettings = False Then
             nValue = GetRetryUpDown().Value
-            PrintGlobals.UserOptions.PageSetup.Margins.Left = nValue
+            PrintGlobals.UserOptions.PageSetup.Margins.Top = nValue
             BuildReportPreview(False)
         End If
 
@@ -154,7 +155,7 @@ Partial Friend NotInheritable Class PrintPreviewForm
         Dim nValue As Decimal
         If PrintGlobals.IsLoadingSettings = False Then
             nValue = GetPortUpDown().Value
-            PrintGlobals.UserOptions.PageSetup.Margins.Top = nValue
+            PrintGlobals.UserOptions.PageSetup.Margins.Left = nValue
             BuildReportPreview(False)
         End If
 
