@@ -58,6 +58,10 @@ Public Class LibraryTests
         fonts.Items.Add("TOKEN_Comment", 5, "Comment", "Arial", 10, "Red", "", False, False, False, False, True, False)
         Dim doc As New S1PrintDocument(fonts, False)
         Assert.Equal(System.Drawing.Color.Red.ToArgb(), doc.getStyle(enFonts.TOKEN_Comment).TextColor.ToArgb())
+        ' Found again by its colours and bold setting; without colour, as the black style made for printing.
+        Assert.Same(doc.getStyle(enFonts.TOKEN_Comment), doc.getStyle("Red", "", False, True))
+        doc.AddStyle(fonts.Items("TOKEN_Comment"), False)
+        Assert.Same(doc.getStyle(enFonts.TOKEN_Comment), doc.getStyle("Red", "", False, False))
     End Sub
 
     <Fact>

@@ -445,9 +445,10 @@ Public Class S1PrintDocument
             ' if colormode is off
             ' set style for printing in black and white.
             '
+            ' Styles made without colour keep a transparent background (AddStyle, SetStyles).
             If Not ColorMode Then
                 Foreground = Drawing.Color.Black.Name
-                Background = Drawing.Color.White.Name
+                Background = Drawing.Color.Transparent.Name
             End If
             '
             If Background = "" Then Background = "Transparent"
@@ -455,11 +456,14 @@ Public Class S1PrintDocument
             pstr_Style = Replace(String.Format("{0}|{1}|{2}", Foreground, Background, Bold).Trim, " ", "")
             strProcName = String.Format("GetStyle({0})", pstr_Style)
             '
-            If Me.classProperties.col_Styles.Contains(pstr_Style) Then
-                '
-                pobj_Style = CType(Me.classProperties.col_Styles(pstr_Style), C1.C1Preview.Style)
-                '
-            End If
+            ' The stored keys also name the font and size, so a style is matched on the parts this
+            ' key holds: its colours and bold setting.
+            For Each pobj_Item As C1.C1Preview.Style In Me.classProperties.col_Styles
+                If String.Format("{0}|{1}|{2}", pobj_Item.TextColor.Name, pobj_Item.BackColor.Name, pobj_Item.FontBold).ToUpper() = pstr_Style.ToUpper() Then
+                    pobj_Style = pobj_Item
+                    Exit For
+                End If
+            Next
             '
         Catch Exp As System.Exception
             ReportError(Exp, strProcName)
